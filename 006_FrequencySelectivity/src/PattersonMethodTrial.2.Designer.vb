@@ -1,0 +1,49 @@
+Partial Class PattersonMethodTrial
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ControlButtonGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents ISILabel As System.Windows.Forms.Label
+    Friend WithEvents SignalDurationLabel As System.Windows.Forms.Label
+    Friend WithEvents ISITextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SignalDurationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SignalFrequencyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HzLabel1 As System.Windows.Forms.Label
+    Friend WithEvents SLabel2 As System.Windows.Forms.Label
+    Friend WithEvents SLabel1 As System.Windows.Forms.Label
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SignalGroupBox As System.Windows.Forms.GroupBox
+    Private WithEvents SignalFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents SubjectLabel As System.Windows.Forms.Label
+    Friend WithEvents SubjectTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents EarLabel As System.Windows.Forms.Label
+    Friend WithEvents EarTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StartButton As System.Windows.Forms.Button
+    Friend WithEvents HelpLabel As System.Windows.Forms.Label
+    Friend WithEvents HelpGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents SaveInDtataButton As System.Windows.Forms.Button
+    Friend WithEvents LoadInDataButton As System.Windows.Forms.Button
+    Friend WithEvents dBSPLLabel1 As System.Windows.Forms.Label
+    Friend WithEvents SignalLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SignalLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents MethodGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents DecisionComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents DecisionLabel As System.Windows.Forms.Label
+    Friend WithEvents MethodLabel As System.Windows.Forms.Label
+    Friend WithEvents MethodComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents QuitBackButton As System.Windows.Forms.Button
+    Friend WithEvents UpperBandGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents UpperBandwidthLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents UpperBandwidthLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents UpperBandwidthTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents UpperBandwidthLabel As System.Windows.Forms.Label
+    Friend WithEvents UpperGLabel As System.Windows.Forms.Label
+    Friend WithEvents UpperGTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents LowerBandGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents LowerBandwidthLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents LowerBandwidthLevelLabel As System.Windows.Forms.Label
+End Class

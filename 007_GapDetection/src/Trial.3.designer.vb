@@ -1,0 +1,50 @@
+Partial Class Trial
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MAINNoiseLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents InitialDeviationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents HzLabel3 As System.Windows.Forms.Label
+    Friend WithEvents ModulationRateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents LFMaskerLabel As System.Windows.Forms.Label
+    Friend WithEvents ModulationGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents MaskingTypeTimingGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents MaskingTypeComboBox As System.Windows.Forms.ComboBox
+    Private WithEvents MaskingTypeLabel As System.Windows.Forms.Label
+    Private WithEvents MaskingTimingLabel As System.Windows.Forms.Label
+    Friend WithEvents MaskingTimingComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents RiseDecayTimesTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents SignalLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents SignalFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents DeltaTTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MaskerSignalDeltaTLabel As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents ProbeDurationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ProbeDuratioLabel As System.Windows.Forms.Label
+    Friend WithEvents PSDLabel As System.Windows.Forms.Label
+    Friend WithEvents MAINPSDTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents dBPerHzLabel As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents HighCutOffFrequencyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HighCutOffFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents TotalNoiseLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents NoiseLevelSpecificationLabel As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents RiseDecayGapTime As System.Windows.Forms.Label
+    Friend WithEvents RiseDecayGAPTimeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents AdditionalNoiseGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents AddNoiseLabel1 As System.Windows.Forms.Label
+    Friend WithEvents AddNoiseLabel2 As System.Windows.Forms.Label
+    Friend WithEvents AddNoiseLevelSpecificationLabel3 As System.Windows.Forms.Label
+    Friend WithEvents AddNoiseTotalLevelLabel4 As System.Windows.Forms.Label
+    Friend WithEvents PSDAddNoiseLabel5 As System.Windows.Forms.Label
+    Friend WithEvents AddLowCutOffFrequencyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AddHighCutOffFrequencyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents AddNoiseLevelTypeComboBox As System.Windows.Forms.ComboBox
+End Class

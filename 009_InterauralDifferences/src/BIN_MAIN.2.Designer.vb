@@ -1,0 +1,55 @@
+Partial Class BIN_MAIN
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ISITextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StimulusDurationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SignalLevelInLeftEarTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StartingDifferenceLabel As System.Windows.Forms.Label
+    Friend WithEvents ISILabel As System.Windows.Forms.Label
+    Friend WithEvents StimulusDurationLabel As System.Windows.Forms.Label
+    Friend WithEvents SignalLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents FundamentalFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents SubjectLabel As System.Windows.Forms.Label
+    Friend WithEvents ToneFrequencyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SubjectTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents sLabel2 As System.Windows.Forms.Label
+    Friend WithEvents sLabel1 As System.Windows.Forms.Label
+    Friend WithEvents UnitLabel As System.Windows.Forms.Label
+    Friend WithEvents HzLabel1 As System.Windows.Forms.Label
+    Friend WithEvents dBSPLLabel2 As System.Windows.Forms.Label
+    Friend WithEvents SignalLevelInRightEarTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents LoadINputDataButton As System.Windows.Forms.Button
+    Friend WithEvents SaveInputDataButton As System.Windows.Forms.Button
+    Friend WithEvents StartButton As System.Windows.Forms.Button
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents OverTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SignalTypeIALabel As System.Windows.Forms.Label
+    Friend WithEvents SignalTypeIAComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents BandwidthIALabel As System.Windows.Forms.Label
+    Friend WithEvents BandwidthIATextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HzLabel2 As System.Windows.Forms.Label
+    Public WithEvents StartingTimeShiftTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MainChoiceComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents PocketHelpGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents BroadbandLabel As System.Windows.Forms.Label
+    Friend WithEvents MethodGroupBox As System.Windows.Forms.GroupBox
+End Class

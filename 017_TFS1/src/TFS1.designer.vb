@@ -1,0 +1,66 @@
+Partial Class TFS1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpTopicsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ABSTHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaskingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpTopicsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ABSTHToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaskingToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpIndexToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents SettingsToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaskingToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ABSTHToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaskingTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MainGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents NoCompsWithinPassbandTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NoButton As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents EarTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ThButton As System.Windows.Forms.Button
+    Friend WithEvents NoiseLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents EarLabel As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents X8TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents OverTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X7TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X6TextBox As System.Windows.Forms.TextBox
+    Private WithEvents StartingFrequencyDeviationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X5TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents QuitButton As System.Windows.Forms.Button
+    Friend WithEvents X4TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ISITextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X3TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StimulusDurationTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SignalLevelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X2TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents X1TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StartingFrequencyDeviationLabel As System.Windows.Forms.Label
+    Friend WithEvents ISILabel As System.Windows.Forms.Label
+    Friend WithEvents StimulusDurationLabel As System.Windows.Forms.Label
+    Friend WithEvents SignalLevelLabel As System.Windows.Forms.Label
+    Friend WithEvents CentreFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents FundamentalFrequencyLabel As System.Windows.Forms.Label
+    Friend WithEvents SubjectLabel As System.Windows.Forms.Label
+
+End Class
