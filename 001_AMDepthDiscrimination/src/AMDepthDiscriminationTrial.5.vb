@@ -497,4 +497,619 @@ Partial Public Class AMDepthDiscriminationTrial
     End Sub
 
 
+    ' The handlers below, from 013_ModulationIdentification's copy of this form (same controls), join the
+    ' boxes, check boxes, combos and the Quit/Back button that had none here.
+    Private Sub RLRTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RLRTextBox.MouseLeave
+
+        HelpLabel.Text = ""
+        RLRTextBox.ReadOnly = True
+        Try
+            Dim lvl As Double
+            lvl = Convert.ToDouble(DalroLix.CheckForComas(RLRTextBox.Text))
+            ' The roving range is 0 to 10 dB inclusive.
+            If lvl < 0 Or lvl > 10 Then
+                RLRTextBox.Text = ""
+                MsgBox("Number >=0 and <10 expected!", , "Warning message")
+            Else
+                MainStartup.SignalLevelRoving = lvl
+                RLRTextBox.Text = DalroLix.CheckForComas(RLRTextBox.Text)
+            End If
+        Catch
+            RLRTextBox.Text = ""
+        End Try
+
+    End Sub
+
+    Private Sub ExperimentTypeTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseLeave
+        Try
+            Dim s As String
+            s = ExperimentTypeTextBox.Text
+            If s <> "sin".ToUpper And s <> "nb".ToUpper Then
+                ExperimentTypeTextBox.Text = ""
+            Else
+                MainStartup.ExperimentType = s.ToUpper
+            End If
+        Catch
+            ExperimentTypeTextBox.Text = ""
+
+        End Try
+        MainStartup.ExperimentType = ExperimentTypeTextBox.Text.ToUpper
+        ExperimentTypeTextBox.Text = MainStartup.ExperimentType
+
+        ' Noise-band runs take no carrier frequency. The frequency box is disabled and the
+        ' centre/bandwidth group is shown instead.
+        If MainStartup.ExperimentType.ToUpper = "NB" Then
+            SignalFrequencyTextBox.Enabled = False
+            If MainStartup.ExperimentType.ToUpper = "NB" Then
+                NBGroupBox.Visible = True
+            End If
+        Else
+            SignalFrequencyTextBox.Enabled = True
+        End If
+
+        If MainStartup.ExperimentType.ToUpper <> "NB" Then
+            NBGroupBox.Visible = False
+        End If
+        ExperimentTypeTextBox.ReadOnly = True
+    End Sub
+
+    Private Sub ExperimentTypeTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseHover
+
+        HelpLabel.Text = "SIN and NB are available. In the SIN option, a Sine" & CR & _
+                          "Signal is a carrier while NB stands for Narrow Band" & CR & _
+                          "of noise. AM index gets constant predefined values."
+
+        ExperimentTypeTextBox.ReadOnly = False
+    End Sub
+
+
+    Private Sub AMModulationRateTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMModulationRateTextBox.MouseLeave
+
+
+        HelpLabel.Text = ""
+        AMModulationRateTextBox.ReadOnly = True
+        Try
+            Dim freq As Double
+            freq = Convert.ToDouble(DalroLix.CheckForComas(AMModulationRateTextBox.Text))
+            If freq < 0 Or freq > 100 Then
+                MsgBox("Number >0 and <100 expected!", , "Warning message")
+
+            Else
+                MainStartup.AMModulationRate = freq
+                AMModulationRateTextBox.Text = DalroLix.CheckForComas(AMModulationRateTextBox.Text)
+                ' 1000 × (0.5 / rate) is half the modulation period in ms, for example 50 ms at 10
+                ' Hz. A steady-state time longer than that no longer fits, so both duration boxes
+                ' are cleared.
+                If AMSteadyStateDurationTextBox.Text <> "" And MainStartup.SteadyStateDuration > 1000 * (0.5 / MainStartup.AMModulationRate) Then
+                    AMSteadyStateDurationTextBox.Text = ""
+                    TransitionDurationTextBox.Text = ""
+                    MsgBox("You have to specify steady state time", , MainStartup.Msg)
+                End If
+            End If
+        Catch
+
+            AMModulationRateTextBox.Text = ""
+        End Try
+    End Sub
+
+    Private Sub AMModulationRateTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMModulationRateTextBox.MouseHover
+
+        HelpLabel.Text = "Enter the AM modulation rate."
+        AMModulationRateTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub BaseLineAMDepthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BaseLineAMDepthTextBox.MouseLeave
+
+        HelpLabel.Text = ""
+
+        ' An empty box is skipped entirely, so the box stays editable and no series is computed.
+        If BaseLineAMDepthTextBox.Text <> "" Then
+            BaseLineAMDepthTextBox.ReadOnly = True
+            Try
+                Dim depth As Double
+                depth = Convert.ToDouble(DalroLix.CheckForComas(BaseLineAMDepthTextBox.Text))
+                ' Depth is a modulation index from 0 to 1 inclusive.
+                If depth < 0 Or depth > 1 Then
+                    BaseLineAMDepthTextBox.Text = ""
+                    MsgBox("Number >=0 and <=1 expected!", , "Warning message")
+                Else
+                    MainStartup.BaseLineAMModulationDepth = depth
+                    BaseLineAMDepthTextBox.Text = DalroLix.CheckForComas(BaseLineAMDepthTextBox.Text)
+                End If
+
+            Catch
+
+                BaseLineAMDepthTextBox.Text = ""
+            End Try
+
+            ' The series needs both ends. Without a maximum, the series display is cleared.
+            If MaxAMDepthTextBox.Text <> "" Then
+
+                ' Equal or inverted depths clear both depth boxes and the series, so both must be
+                ' entered again.
+                If MainStartup.MaxLineAMModulationDepth <= MainStartup.BaseLineAMModulationDepth Then
+                    MsgBox("Base-line AM depth must be smaller than the Max AM depth", , MainStartup.Msg)
+                    RemainingAMDepthsTextBox.Text = ""
+                    MaxAMDepthTextBox.Text = ""
+                    BaseLineAMDepthTextBox.Text = ""
+                ElseIf MainStartup.MaxLineAMModulationDepth > MainStartup.BaseLineAMModulationDepth Then
+                    If AMSpacingTypeComboBox.SelectedIndex = 0 Then
+                        Dim a As Double
+                        a = (MainStartup.MaxLineAMModulationDepth - MainStartup.BaseLineAMModulationDepth) / 5
+                        MainStartup.AMDepthsPsychometric(1) = MainStartup.BaseLineAMModulationDepth + a
+                        MainStartup.AMDepthsPsychometric(2) = MainStartup.BaseLineAMModulationDepth + 2 * a
+                        MainStartup.AMDepthsPsychometric(3) = MainStartup.BaseLineAMModulationDepth + 3 * a
+                        MainStartup.AMDepthsPsychometric(4) = MainStartup.BaseLineAMModulationDepth + 4 * a
+                        MainStartup.AMDepthsPsychometric(5) = MainStartup.MaxLineAMModulationDepth
+                    Else
+                        Dim dd As Double
+                        dd = ((MainStartup.MaxLineAMModulationDepth ^ 2) - (MainStartup.BaseLineAMModulationDepth ^ 2)) / 5
+                        MainStartup.AMDepthsPsychometric(1) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + dd)
+                        MainStartup.AMDepthsPsychometric(2) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 2 * dd)
+                        MainStartup.AMDepthsPsychometric(3) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 3 * dd)
+                        MainStartup.AMDepthsPsychometric(4) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 4 * dd)
+                        MainStartup.AMDepthsPsychometric(5) = Math.Sqrt((MainStartup.MaxLineAMModulationDepth ^ 2))
+
+                    End If
+
+
+                    Dim s As String = ""
+                    Dim i As Integer
+
+                    For i = 1 To 5
+                        s = s + Convert.ToString(Math.Round(MainStartup.AMDepthsPsychometric(i), 2)) + ";  "
+                        MainStartup.AMDDFinalRes(i, 1) = Math.Round(MainStartup.AMDepthsPsychometric(i), 4)
+                    Next i
+                    RemainingAMDepthsTextBox.Text = s
+                End If
+            Else
+                MaxAMDepthTextBox.Text = ""
+                RemainingAMDepthsTextBox.Text = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub BaseLineAMDepthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BaseLineAMDepthTextBox.MouseHover
+
+        HelpLabel.Text = "Enter the modulation depth (0 to 1 range)."
+        BaseLineAMDepthTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        DalroLix.CheckForComas("999,222")
+    End Sub
+
+
+    Private Sub NBCentreFrequencyTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NBCentreFrequencyTextBox.MouseLeave
+
+        NBCentreFrequencyTextBox.ReadOnly = True
+        HelpLabel.Text = ""
+        Try
+            Dim d As Double
+
+            d = Convert.ToDouble(DalroLix.CheckForComas(NBCentreFrequencyTextBox.Text))
+            ' The upper bound is one below half the sampling rate.
+            If d < 0 Or d > (MainStartup.SamplingRate / 2) - 1 Then
+                NBCentreFrequencyTextBox.Text = "  "
+                MsgBox("Number (>0 and <" & Convert.ToString((MainStartup.SamplingRate / 2) - 1) & " expected!!", , "Warning message")
+            Else : MainStartup.NBCentreFrequency = d
+                NBCentreFrequencyTextBox.Text = DalroLix.CheckForComas(NBCentreFrequencyTextBox.Text)
+
+            End If
+        Catch
+
+            NBCentreFrequencyTextBox.Text = ""
+        End Try
+
+    End Sub
+
+    Private Sub NBCentreFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles NBCentreFrequencyTextBox.MouseHover
+
+        HelpLabel.Text = "Enter centre frequency of the noiseband,"
+        NBCentreFrequencyTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub BandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NBBandwidthTextBox.MouseLeave
+
+        NBBandwidthTextBox.ReadOnly = True
+        HelpLabel.Text = ""
+        Try
+            Dim d As Double
+
+            d = Convert.ToDouble(DalroLix.CheckForComas(NBBandwidthTextBox.Text))
+            ' The bandwidth is tested against the centre frequency already stored. The centre
+            ' should therefore be entered first.
+            If (d < 0 Or d > (MainStartup.SamplingRate / 2) - 1) Or _
+                ((MainStartup.NBCentreFrequency + 0.5 * d > (MainStartup.SamplingRate / 2) - 1) Or (MainStartup.NBCentreFrequency - 0.5 * d <= 0)) Then
+                NBBandwidthTextBox.Text = "  "
+                MsgBox("The highest frequency in the band is higher than half of sampling rate," & vbCrLf & _
+                                             "or the lowest one is less than zero!!!", , "Warning message")
+            Else : MainStartup.NBBandwidth = d
+                NBBandwidthTextBox.Text = DalroLix.CheckForComas(NBBandwidthTextBox.Text)
+
+            End If
+        Catch
+
+            NBBandwidthTextBox.Text = ""
+        End Try
+    End Sub
+
+    Private Sub NBBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles NBBandwidthTextBox.MouseHover
+
+
+        HelpLabel.Text = "Enter bandwidth of the noiseband in Hertz,"
+        NBBandwidthTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub QuitBackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitBackButton.Click
+
+        'visiual set up: hide active windows and unhide the starting one
+        MainStartup.ModulationTrialSetupPresent = False
+        MainStartup.IntensityDiscriminationTrialSetupPresent = False
+        MainStartup.AMDepthDiscriminationTrialSetupPresent = False
+        MainStartup.FrequencyDiscriminationTrialSetupPresent = False
+        MainStartup.FMDepthDiscriminationTrialSetupPresent = False
+        MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
+
+        ' The window is closed after hiding, and the start form is shown and re-enabled
+        ' afterwards.
+        Hide()
+
+        Close()
+        MainStartup.Show()
+        MainStartup.EnableStartingForm()
+    End Sub
+
+    Public Sub AMDepthDiscriminationDataRestoration()
+        Console.WriteLine(CStr(OrderOfPresentationComboBox.SelectedIndex) & "    " & OrderOfPresentationComboBox.SelectedItem)
+        'Restore dialog box while coming back from performance of Session
+        ExperimentTypeTextBox.Text = MainStartup.ExperimentType
+        SubjectTextBox.Text = MainStartup.Subject
+        EarTextBox.Text = MainStartup.Ear
+        SignalFrequencyTextBox.Text = Convert.ToDouble(MainStartup.SignalFrequency)
+        SignalLevelTextBox.Text = Convert.ToDouble(MainStartup.SignalLevel)
+        SignalDurationTextBox.Text = Convert.ToDouble(MainStartup.SignalDuration)
+        ISITextBox.Text = Convert.ToDouble(MainStartup.isi)
+        AMModulationRateTextBox.Text = Convert.ToDouble(MainStartup.AMModulationRate)
+        BaseLineAMDepthTextBox.Text = Convert.ToDouble(MainStartup.BaseLineAMModulationDepth)
+        MaxAMDepthTextBox.Text = Convert.ToDouble(MainStartup.MaxLineAMModulationDepth)
+        RLRTextBox.Text = MainStartup.SignalLevelRoving
+        AMSpacingTypeComboBox.SelectedIndex = MainStartup.AMSpacingTypeIndex
+        AMSpacingTypeComboBox.SelectedItem = MainStartup.AMSpacingType
+        AMSteadyStateDurationTextBox.Text = Convert.ToDouble(MainStartup.SteadyStateDuration)
+        ' This uses the same half-period formula as the steady-state handler but without the 0.1
+        ' ms rounding.
+        MainStartup.TransitionDuration = ((1000 / MainStartup.AMModulationRate) / 2) - MainStartup.SteadyStateDuration
+        TransitionDurationTextBox.ReadOnly = False 'make it not ReadOnly, so that text can be changed
+        TransitionDurationTextBox.Text = Convert.ToString(MainStartup.TransitionDuration)
+        TransitionDurationTextBox.ReadOnly = True 'make it  ReadOnly, so that user cannot change the text
+        ' Items are indexed by the stored indices, which must lie in range, or the lookup throws.
+        OrderOfPresentationComboBox.Text = OrderOfPresentationComboBox.Items(MainStartup.OrderOfPresentation)
+        NumberofPairsComboBox.Text = NumberofPairsComboBox.Items(MainStartup.NumberOfPairs)
+        ModulatorStartingPhasesComboBox.Text = ModulatorStartingPhasesComboBox.Items(MainStartup.ModulatorStartingPhases)
+
+        If MainStartup.ExperimentType.ToUpper = "NB" Then
+            NBCentreFrequencyTextBox.Text = Convert.ToDouble(MainStartup.NBCentreFrequency)
+            NBBandwidthTextBox.Text = Convert.ToDouble(MainStartup.NBBandwidth)
+
+            MethodComboBox.Text = MainStartup.Method
+            DecisionComboBox.Text = MainStartup.Procedure
+        Else : MethodComboBox.Text = MainStartup.Method
+            DecisionComboBox.Text = MainStartup.Procedure
+        End If
+
+        IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
+
+        Select Case MainStartup.Method
+            Case "2 AFC", "3 AFC"
+            Case Else
+                Dim qq As Double
+                ' There is no Try in this method. The FormatException from these checks therefore
+                ' reaches whatever called the restoration.
+                qq = Convert.ToDouble("")
+        End Select
+
+        Select Case MainStartup.Procedure
+            Case "2d1u", "3d1u"
+            Case Else
+                Dim qq As Double
+                qq = Convert.ToDouble("")
+        End Select
+        ' The type is read back from the box just filled, so the checks below test the restored
+        ' value.
+        MainStartup.ExperimentType = ExperimentTypeTextBox.Text
+
+        Select Case MainStartup.ExperimentType
+            Case "sin".ToUpper, "nb".ToUpper
+            Case Else : ExperimentTypeTextBox.Text = ""
+
+                Dim p As Double
+                p = Convert.ToDouble("")
+        End Select
+
+        If MainStartup.ExperimentType <> "nb".ToUpper Then
+            NBGroupBox.Visible = False
+            SignalFrequencyTextBox.Enabled = True
+        End If
+
+        Select Case MainStartup.Ear
+            Case "r".ToUpper, "l".ToUpper
+            Case Else
+                Dim qq As Double
+                qq = Convert.ToDouble("")
+        End Select
+
+        If ExperimentTypeTextBox.Text.ToUpper = "NB" Then
+
+            SignalFrequencyTextBox.Enabled = False
+
+        End If
+        If ExperimentTypeTextBox.Text.ToUpper = "NB" Then
+
+            NBGroupBox.Visible = True
+        Else : NBGroupBox.Visible = False
+        End If
+
+        Dim s As String = ""
+        Dim i As Integer
+        ' This only rebuilds the display from stored depths. AMDDFinalRes is not refreshed here.
+        For i = 1 To 5
+            s = s + Convert.ToString(Math.Round(MainStartup.AMDepthsPsychometric(i), 2)) + ";  "
+
+        Next i
+        RemainingAMDepthsTextBox.Text = s
+
+    End Sub
+
+    Private Sub MaxAMDepthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaxAMDepthTextBox.MouseLeave
+
+
+        HelpLabel.Text = ""
+        MaxAMDepthTextBox.ReadOnly = True
+        If MaxAMDepthTextBox.Text <> "" Then
+
+            ' The maximum is only accepted after a base-line exists. Otherwise both the base-line
+            ' box and the series are cleared.
+            If BaseLineAMDepthTextBox.Text <> "" Then
+
+                Try
+                    Dim depth As Double
+                    depth = Convert.ToDouble(DalroLix.CheckForComas(MaxAMDepthTextBox.Text))
+                    If depth < 0 Or depth > 1 Then
+                        MaxAMDepthTextBox.Text = ""
+                        MsgBox("Number >=0 and <=1 expected!", , "Warning message")
+                    Else
+                        MainStartup.MaxLineAMModulationDepth = depth
+                        MaxAMDepthTextBox.Text = DalroLix.CheckForComas(MaxAMDepthTextBox.Text)
+                    End If
+
+                Catch
+                    MaxAMDepthTextBox.Text = ""
+                End Try
+                If BaseLineAMDepthTextBox.Text <> "" Then
+
+                    ' Equal or inverted depths clear both depth boxes and the series.
+                    If MainStartup.MaxLineAMModulationDepth <= MainStartup.BaseLineAMModulationDepth Then
+                        MsgBox("Base-line AM depth must be smaller than the Max AM depth", , MainStartup.Msg)
+                        RemainingAMDepthsTextBox.Text = ""
+                        MaxAMDepthTextBox.Text = ""
+                        BaseLineAMDepthTextBox.Text = ""
+                    ElseIf AMSpacingTypeComboBox.SelectedIndex = 0 Then
+                        Dim a As Double
+                        a = (MainStartup.MaxLineAMModulationDepth - MainStartup.BaseLineAMModulationDepth) / 5
+                        MainStartup.AMDepthsPsychometric(1) = MainStartup.BaseLineAMModulationDepth + a
+                        MainStartup.AMDepthsPsychometric(2) = MainStartup.BaseLineAMModulationDepth + 2 * a
+                        MainStartup.AMDepthsPsychometric(3) = MainStartup.BaseLineAMModulationDepth + 3 * a
+                        MainStartup.AMDepthsPsychometric(4) = MainStartup.BaseLineAMModulationDepth + 4 * a
+                        MainStartup.AMDepthsPsychometric(5) = MainStartup.MaxLineAMModulationDepth
+                    Else
+                        Dim dd As Double
+                        dd = ((MainStartup.MaxLineAMModulationDepth ^ 2) - (MainStartup.BaseLineAMModulationDepth ^ 2)) / 5
+                        MainStartup.AMDepthsPsychometric(1) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + dd)
+                        MainStartup.AMDepthsPsychometric(2) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 2 * dd)
+                        MainStartup.AMDepthsPsychometric(3) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 3 * dd)
+                        MainStartup.AMDepthsPsychometric(4) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 4 * dd)
+                        MainStartup.AMDepthsPsychometric(5) = Math.Sqrt((MainStartup.MaxLineAMModulationDepth ^ 2))
+                    End If
+
+                    Dim s As String = ""
+                    Dim i As Integer
+
+
+                    For i = 1 To 5
+                        s = s + Convert.ToString(Math.Round(MainStartup.AMDepthsPsychometric(i), 2)) + ";  "
+                        MainStartup.AMDDFinalRes(i, 1) = Math.Round(MainStartup.AMDepthsPsychometric(i), 4)
+                    Next i
+                    RemainingAMDepthsTextBox.Text = s
+                End If
+            Else : BaseLineAMDepthTextBox.Text = ""
+                RemainingAMDepthsTextBox.Text = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub MaxAMDepthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaxAMDepthTextBox.MouseHover
+
+        HelpLabel.Text = "Enter the modulation depth (0 to 1  range)."
+        MaxAMDepthTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub PsychometricFunctionCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PsychometricFunctionCheckBox.CheckedChanged
+        ' The two mode boxes are kept opposite to each other. Setting the other box's state raises
+        ' its handler once, and that handler then sets this box to the state it already has, so no
+        ' further event follows.
+        If PsychometricFunctionCheckBox.CheckState = CheckState.Checked Then
+            MethodProcedureCheckBox.CheckState = CheckState.Unchecked
+            MethodGroupBox.Enabled = False
+            PsychometricFunctionGroupBox.Enabled = True
+        End If
+        If PsychometricFunctionCheckBox.CheckState = CheckState.Unchecked Then
+            MethodProcedureCheckBox.CheckState = CheckState.Checked
+            MethodGroupBox.Enabled = True
+            PsychometricFunctionGroupBox.Enabled = False
+        End If
+    End Sub
+
+    Private Sub MethodProcedureCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MethodProcedureCheckBox.CheckedChanged
+        If MethodProcedureCheckBox.CheckState = CheckState.Checked Then
+            PsychometricFunctionCheckBox.CheckState = CheckState.Unchecked
+            PsychometricFunctionGroupBox.Enabled = False
+            MethodGroupBox.Enabled = True
+        End If
+        If MethodProcedureCheckBox.CheckState = CheckState.Unchecked Then
+            PsychometricFunctionCheckBox.CheckState = CheckState.Checked
+            PsychometricFunctionGroupBox.Enabled = True
+            MethodGroupBox.Enabled = False
+        End If
+    End Sub
+
+    Private Sub OrderOfPresentationComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OrderOfPresentationComboBox.SelectedIndexChanged
+        MainStartup.OrderOfPresentation = OrderOfPresentationComboBox.SelectedIndex
+    End Sub
+
+    Private Sub ModulatorStartingPhasesComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModulatorStartingPhasesComboBox.SelectedIndexChanged
+        MainStartup.ModulatorStartingPhases = ModulatorStartingPhasesComboBox.SelectedIndex
+    End Sub
+
+    Private Sub NumberofPairsComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberofPairsComboBox.SelectedIndexChanged
+        MainStartup.NumberOfPairs = NumberofPairsComboBox.SelectedIndex
+    End Sub
+
+    Private Sub ModulatorStartingPhasesComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ModulatorStartingPhasesComboBox.MouseHover
+        HelpLabel.Text = "ZERO - refers to zero phase in each intervals" & CR & "SAME - non zero phases but the same in two intervals" & CR & "RANDOM - random phases in two intervals"
+
+    End Sub
+
+    Private Sub OrderOfPresentationComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrderOfPresentationComboBox.MouseHover
+        HelpLabel.Text = "Random - refers to ranndom order of trials" & CR & "Max2Min - from the highest to lowest difference" & CR & "Min2Max- from the lowest to highest  difference"
+    End Sub
+
+    Private Sub NumberofPairsComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumberofPairsComboBox.MouseHover
+        HelpLabel.Text = "Number of signal pairs to be presented." & CR & "The avaliable options are 30 and 55." & CR & _
+                         "First 5 pairs are always practising ones." & CR & "The final score does not take them into accout."
+    End Sub
+
+    Private Sub RemainingAMDepthsTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RemainingAMDepthsTextBox.MouseHover
+        HelpLabel.Text = "This is a ReadOnly box. It shows AM depths " & CR & "automatically calculated based on Baseline" & CR & _
+        "and Max. AM depths"
+    End Sub
+
+    Private Sub NumberofPairsComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumberofPairsComboBox.MouseLeave
+        Me.HelpLabel.Text = ""
+    End Sub
+
+    Private Sub SpacingTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMSpacingTypeComboBox.MouseHover
+        Me.HelpLabel.Text = "Spacing between successive modulation depths"
+    End Sub
+
+    Private Sub SpacingTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMSpacingTypeComboBox.MouseLeave
+        Me.HelpLabel.Text = ""
+    End Sub
+
+    Private Sub SpacingTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AMSpacingTypeComboBox.SelectedIndexChanged
+        ' The series is recomputed only when both depths are present and the maximum exceeds the
+        ' base-line. Otherwise the old values are kept.
+        If MaxAMDepthTextBox.Text <> "" And BaseLineAMDepthTextBox.Text <> "" Then
+            If MainStartup.MaxLineAMModulationDepth - MainStartup.BaseLineAMModulationDepth > 0 Then
+                If AMSpacingTypeComboBox.SelectedIndex = 0 Then
+                    Dim a As Double
+                    a = (MainStartup.MaxLineAMModulationDepth - MainStartup.BaseLineAMModulationDepth) / 5
+                    MainStartup.AMDepthsPsychometric(1) = MainStartup.BaseLineAMModulationDepth + a
+                    MainStartup.AMDepthsPsychometric(2) = MainStartup.BaseLineAMModulationDepth + 2 * a
+                    MainStartup.AMDepthsPsychometric(3) = MainStartup.BaseLineAMModulationDepth + 3 * a
+                    MainStartup.AMDepthsPsychometric(4) = MainStartup.BaseLineAMModulationDepth + 4 * a
+                    MainStartup.AMDepthsPsychometric(5) = MainStartup.MaxLineAMModulationDepth
+                Else
+                    Dim dd As Double
+                    dd = ((MainStartup.MaxLineAMModulationDepth ^ 2) - (MainStartup.BaseLineAMModulationDepth ^ 2)) / 5
+                    MainStartup.AMDepthsPsychometric(1) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + dd)
+                    MainStartup.AMDepthsPsychometric(2) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 2 * dd)
+                    MainStartup.AMDepthsPsychometric(3) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 3 * dd)
+                    MainStartup.AMDepthsPsychometric(4) = Math.Sqrt((MainStartup.BaseLineAMModulationDepth ^ 2) + 4 * dd)
+                    MainStartup.AMDepthsPsychometric(5) = Math.Sqrt((MainStartup.MaxLineAMModulationDepth ^ 2))
+                End If
+                Dim s As String = ""
+                Dim i As Integer
+                For i = 1 To 5
+                    s = s + Convert.ToString(Math.Round(MainStartup.AMDepthsPsychometric(i), 2)) + ";  "
+                    MainStartup.AMDDFinalRes(i, 1) = Math.Round(MainStartup.AMDepthsPsychometric(i), 4)
+                Next i
+                RemainingAMDepthsTextBox.Text = s
+            End If
+        End If
+    End Sub
+
+    Private Sub SteadyStateDurationTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMSteadyStateDurationTextBox.MouseLeave
+
+
+        ' The steady-state limit depends on the AM rate, so an entry is refused until a rate is
+        ' present.
+        If AMModulationRateTextBox.Text = "" And AMSteadyStateDurationTextBox.Text <> "" Then
+            HelpLabel.Text = ""
+            MsgBox("Specify the AM rate first", , MainStartup.Msg)
+            AMSteadyStateDurationTextBox.Text = ""
+
+        Else
+
+            AMSteadyStateDurationTextBox.ReadOnly = True
+
+            Try
+                Dim d As Double
+                d = Convert.ToDouble(DalroLix.CheckForComas(AMSteadyStateDurationTextBox.Text))
+                ' The steady-state time may not exceed half the modulation period. 500 / rate
+                ' gives that half period in ms, for example 50 ms at 10 Hz.
+                If d < 0 Or d > (500 / MainStartup.AMModulationRate) Then
+                    MsgBox("Number >0 and <" & Convert.ToString(500 / MainStartup.AMModulationRate) & " expected!", , "Warning message")
+                    AMSteadyStateDurationTextBox.Text = ""
+                Else
+                    MainStartup.SteadyStateDuration = d
+                    AMSteadyStateDurationTextBox.Text = DalroLix.CheckForComas(AMSteadyStateDurationTextBox.Text)
+                    ' The transition time is half the modulation period minus the steady-state
+                    ' time, rounded to 0.1 ms. For example, at 10 Hz with 20 ms steady state it is
+                    ' 50 − 20 = 30 ms.
+                    MainStartup.TransitionDuration = Math.Round((1000 / MainStartup.AMModulationRate) / 2 - MainStartup.SteadyStateDuration, 1)
+                    TransitionDurationTextBox.ReadOnly = False 'make it not ReadOnly, so that text can be changed
+                    TransitionDurationTextBox.Text = Convert.ToString(MainStartup.TransitionDuration)
+                    TransitionDurationTextBox.ReadOnly = True 'make it  ReadOnly, so that user cannot change the text
+
+                End If
+
+            Catch
+                AMSteadyStateDurationTextBox.Text = ""
+            End Try
+
+        End If
+
+        HelpLabel.Text = ""
+
+    End Sub
+
+    Private Sub SteadyStateDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AMSteadyStateDurationTextBox.MouseHover
+
+        HelpLabel.Text = "Specify the steady state duration of the modulator"
+        AMSteadyStateDurationTextBox.ReadOnly = False
+    End Sub
+
+    Private Sub TransitionDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles TransitionDurationTextBox.MouseHover
+        HelpLabel.Text = "Transition duration is calculated based on AM rate" & CR & "and steady state duration. This field is Read Only."
+    End Sub
+
+    Private Sub RiseFallTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RiseFallTextBox.MouseLeave
+        HelpLabel.Text = ""
+        Try
+            Dim d As Double
+            d = Convert.ToDouble(DalroLix.CheckForComas(RiseFallTextBox.Text))
+            ' The rise/decay time must be from 1 to 50 ms inclusive.
+            If d < 1 Or d > 50 Then
+                RiseFallTextBox.Text = "  "
+                MsgBox("Number (>=1 and =< 50 ms expected!!", , MainStartup.Msg)
+            Else
+                MainStartup.RiseFallTime = d
+                RiseFallTextBox.Text = DalroLix.CheckForComas(RiseFallTextBox.Text)
+            End If
+        Catch
+            RiseFallTextBox.Text = ""
+        End Try
+    End Sub
+
 End Class

@@ -345,12 +345,12 @@ Public Class BMLD_1
 
     Private Sub NewTrialToolStripMenuItem_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If TrialSetupPresent Then
-            Trial.HelpLabel.Text = "Close the existing Trial Setup Form" & CR & "to open a new one"
+            BMLD_Trial.HelpLabel.Text = "Close the existing Trial Setup Form" & CR & "to open a new one"
         End If
     End Sub
 
     Private Sub NewTrialToolStripMenuItem_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Trial.HelpLabel.Text = ""
+        BMLD_Trial.HelpLabel.Text = ""
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
@@ -364,21 +364,21 @@ Public Class BMLD_1
     End Sub
 
     Private Sub ThresholdToolStripMenuItem_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Trial.HelpLabel.Text = "Press this button if you want to measure" & CR & "the absolute threshold." & CR & "Make sure that at least Subject field is not empty." & CR & "You cannot run this without subject's initials."
+        BMLD_Trial.HelpLabel.Text = "Press this button if you want to measure" & CR & "the absolute threshold." & CR & "Make sure that at least Subject field is not empty." & CR & "You cannot run this without subject's initials."
 
     End Sub
 
     Private Sub ThresholdToolStripMenuItem_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Trial.HelpLabel.Text = ""
+        BMLD_Trial.HelpLabel.Text = ""
 
     End Sub
 
     Private Sub SettingsToolStripMenuItem_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Trial.HelpLabel.Text = "Press this button to enter headphones parameters" & CR & "and output voltage produced by your audio system."
+        BMLD_Trial.HelpLabel.Text = "Press this button to enter headphones parameters" & CR & "and output voltage produced by your audio system."
     End Sub
 
     Private Sub SettingsToolStripMenuItem_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Trial.HelpLabel.Text = ""
+        BMLD_Trial.HelpLabel.Text = ""
     End Sub
 
 
@@ -617,7 +617,7 @@ Public Class BMLD_1
 
         ' The experiment type is set before the trial form opens.
         BMLDExperimentType = 1
-        Trial.Close()
+        BMLD_Trial.Close()
         ' This uses the default form instance, while the other items create a new instance on each
         ' click, so several trial forms can be open at once.
         BMLD_Trial.Show()
@@ -627,7 +627,7 @@ Public Class BMLD_1
     Private Sub BMLDMenuItem2_Click(sender As Object, e As EventArgs) Handles BMLDMenuItem2.Click
 
         BMLDExperimentType = 2
-        Trial.Close()
+        BMLD_Trial.Close()
         Dim BMLD_ As New BMLD_Trial
         BMLD_.Show()
         Me.Refresh()
@@ -637,7 +637,7 @@ Public Class BMLD_1
 
 
         BMLDExperimentType = 3
-        Trial.Close()
+        BMLD_Trial.Close()
         Dim BMLD_ As New BMLD_Trial
         BMLD_.Show()
         Me.Refresh()
@@ -646,7 +646,7 @@ Public Class BMLD_1
     Private Sub BMLDMenuItem4_Click(sender As Object, e As EventArgs) Handles BMLDMenuItem4.Click
 
         BMLDExperimentType = 4
-        Trial.Close()
+        BMLD_Trial.Close()
         Dim BMLD_ As New BMLD_Trial
         BMLD_.Show()
         Me.Refresh()
@@ -655,7 +655,7 @@ Public Class BMLD_1
     Private Sub BMLDMenuItem5_Click(sender As Object, e As EventArgs) Handles BMLDMenuItem5.Click
 
         BMLDExperimentType = 5
-        Trial.Close()
+        BMLD_Trial.Close()
         Dim BMLD_ As New BMLD_Trial
         BMLD_.Show()
         Me.Refresh()
@@ -664,14 +664,14 @@ Public Class BMLD_1
     Private Sub BMLDMenuItem6_Click(sender As Object, e As EventArgs) Handles BMLDMenuItem6.Click
 
         BMLDExperimentType = 6
-        Trial.Close()
+        BMLD_Trial.Close()
         Dim BMLD_ As New BMLD_Trial
         BMLD_.Show()
         Me.Refresh()
     End Sub
 
     Public Sub RunBMLD()
-        Trial.Close()
+        BMLD_Trial.Close()
         ' RunBMLD does not set BMLDExperimentType. It keeps 1 from startup or the last menu
         ' choice.
         Me.Hide()

@@ -25,6 +25,10 @@ Partial Public Class BMLD_Trial
     Public WithEvents ToneOrNoisebandAsSignalComboBox As System.Windows.Forms.ComboBox
     Public WithEvents ProbeTypeComboBox As System.Windows.Forms.ComboBox
 
+    ' Debug flags read by the response boxes (2 AFC: olek, 3 AFC: calrelin): they show the test button.
+    Public Shared olek As Boolean = False
+    Public Shared calrelin As Boolean = False
+
 #End Region
 
 #Region "BMLD Trial GUI Events"

@@ -71,8 +71,8 @@ Public Class ResponseBox_3AFC
 
         If BMLD_1.BMLDExperimentType = 0 Then
 
-            Trial.Show()
-            Trial.Enabled = True
+            BMLD_Trial.Show()
+            BMLD_Trial.Enabled = True
         Else
             BMLD_Trial.Show()
             BMLD_Trial.Enabled = True
@@ -842,11 +842,10 @@ Public Class ResponseBox_3AFC
 
                 End If
 
-                ' Either change raises the signal relative to the masker. The test reads
-                ' Trial.MaskingTypeComboBox, not the BMLD_Trial form.
+                ' Either change raises the signal relative to the masker.
                 BMLD_1.Direction = "up"
 
-                If Trial.MaskingTypeComboBox.SelectedIndex = 0 Then
+                If BMLD_Trial.MaskingTypeComboBox.SelectedIndex = 0 Then
 
                     BMLD_1.SignalLevel += SpecificStepSize
                 Else

@@ -1,3 +1,4 @@
+Imports Binaural_Unmasking_BMLD.BMLD_1
 ''' <summary>
 ''' A form with no controls of its own. Its methods build the probe and masker files for
 ''' forward-masking trials from shared settings.

@@ -155,11 +155,11 @@ Partial Public Class FrequencyDiscriminationTrial
                 ' difference 10 and no roving, the tones are 995 and 1005 Hz; both must stay
                 ' within 20 to 20000 Hz.
                 If 0.5 * HalfInitialFrequencyChange + MainStartup.SignalFrequency + (MainStartup.FrequencyRoving / 100.0) * 0.5 > 20000 Then
-                    NBBandwidthTextBox.Text = "  "
+                    InitialFrequencyDifferenceTextBox.Text = "  "
                     MsgBox("The frequency of a higher pulse is to high", MsgBoxStyle.OkOnly, MainStartup.Msg)
                     Dim err4 As String = Convert.ToDouble("")
                 ElseIf MainStartup.SignalFrequency - 0.5 * HalfInitialFrequencyChange - (MainStartup.FrequencyRoving / 100.0) * 0.5 < 20 Then
-                    NBBandwidthTextBox.Text = "  "
+                    InitialFrequencyDifferenceTextBox.Text = "  "
                     MsgBox("The frequency of a lower pulse is to low", MsgBoxStyle.OkOnly, MainStartup.Msg)
                     Dim err5 As String = Convert.ToDouble("")
                 Else

@@ -179,6 +179,8 @@ Public Class MainStartup
     ''' calibration files, mixer and output levels.
     ''' </summary>
     Public Sub POCZ()
+        ' A second start (the setup reopened from the menu) begins again from the folder above.
+        If ApplicationRootDirectory <> "" Then Directory.SetCurrentDirectory(Directory.GetParent(ApplicationRootDirectory).FullName)
         ApplicationRootDirectory = Directory.GetCurrentDirectory()
         If (Not (Directory.Exists("FreqDiscrimination"))) Then
             Directory.CreateDirectory("FreqDiscrimination")
@@ -203,6 +205,7 @@ Public Class MainStartup
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
         ' Runs before the calibration files are parsed with CDbl below.
         DalroLix.DecimalPointShapeChange()
 
@@ -379,6 +382,8 @@ Public Class MainStartup
 
         Dim SeparatorCharacter As Char = " "
         Dim OSWords = OperatingSystemFullName.Split(SeparatorCharacter)
+        ' This host (Mono on Unix) is taken as Windows 10, with the sndvol stand-in as its mixer.
+        If OperatingSystemFullName = "Unix" Then OSWords = "Unix Windows 10".Split(SeparatorCharacter)
         Dim OS As String = ""
         Dim I As Integer
         ' Third word of the full system name, e.g. "Microsoft Windows 10 Pro" gives "10". A name
@@ -418,6 +423,7 @@ Public Class MainStartup
                 OSName = "WINDOWS 11"
                 SystemMixer = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' When no Case matched, OSName keeps its initial empty value, so an unlisted system ends
         ' up here.
         If OSName <> "WIN-VISTA" And OSName <> "WIN7" And OSName <> "WINXP" And OSName <> "WIN2000" And OSName <> "WINDOWS 8" And OSName <> "WIN8.1" And OSName <> "WINDOWS 10" And OSName <> "WINDOWS 11" Then
@@ -549,8 +555,7 @@ Public Class MainStartup
     ''' Leaves InputFileID and FrequencyDiscriminationTrialSetupPresent unchanged.
     ''' </summary>
     Private Sub FrequencyDiscriminationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrequencyDiscriminationToolStripMenuItem.Click
-        Dim abc As New FrequencyDiscriminationTrial
-        abc.Show()
+        FrequencyDiscriminationTrial.Show()
         DisableStartingForm()
     End Sub
 
@@ -559,7 +564,7 @@ Public Class MainStartup
     ''' </summary>
     Private Sub FrequencyDiscriminationLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrequencyDiscriminationLabel.Click
         DisableStartingForm()
-        Dim LLL As New FrequencyDiscriminationTrial : LLL.Show() : InputFileID = "#000003"
+        FrequencyDiscriminationTrial.Show() : InputFileID = "#000003"
         FrequencyDiscriminationTrialSetupPresent = True
     End Sub
     ''' <summary>

@@ -25,7 +25,7 @@ Public Class SignalGenerationFrequencyDiscrimination
         GainAmt = MainStartup.SignalLevel + MainStartup.SignalLevelRoving * (Rnd() - 0.5)
         ' The centre frequency is roved once per trial, so all intervals of the trial share it and
         ' differ only by the frequency difference.
-        CFTest = MainStartup.SignalFrequency + MainStartup.FrequencyRoving * (Rnd() - 0.5)
+        CFTest = MainStartup.SignalFrequency * (1 + (MainStartup.FrequencyRoving / 100.0) * (Rnd() - 0.5))
 
         If MainStartup.Method = "2 AFC" Then
 
@@ -299,7 +299,7 @@ Public Class SignalGenerationFrequencyDiscrimination
         Dim A1() As Double
 
         GainAmt = MainStartup.SignalLevel + MainStartup.SignalLevelRoving * (Rnd() - 0.5)
-        CFTest = MainStartup.NBCentreFrequency + MainStartup.FrequencyRoving * (Rnd() - 0.5)
+        CFTest = MainStartup.NBCentreFrequency * (1 + (MainStartup.FrequencyRoving / 100.0) * (Rnd() - 0.5))
         BANDTEST = MainStartup.NBBandwidth
 
         If MainStartup.ExperimentType.ToUpper = "BN" Then

@@ -312,6 +312,7 @@ Public Class FreqSelMain
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
         '
         'Checking for existence of the file with customized shape of a decimal point
         '
@@ -463,6 +464,7 @@ Public Class FreqSelMain
         ' The name needs at least three space-separated words, otherwise words(2) throws
         ' IndexOutOfRangeException. Example: "Microsoft Windows 10 Pro" gives "10".
         Dim words As String() = OperatingSystemFullName.Split(c) ' bring the char and the operating string into the split function and declare a collection of strings that contain parts of the operating system string.
+        If OperatingSystemFullName = "Unix" Then words = {"Mono", "on", "10"} ' this host (Mono) is taken as Windows 10
         '
         Dim s3 As String = ""   ' s is just reusing a string to take the first 5 characters
         Dim s4 As String = words(2) ' grabs the third part of the string from the operating system
@@ -501,6 +503,7 @@ Public Class FreqSelMain
             Case Is = "10"
                 OSName = "WINDOWS 10"
                 SystemMixer = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
+                If OperatingSystemFullName = "Unix" Then SystemMixer = Application.StartupPath & "\sndvol.exe"
             Case Is = "11"
                 OSName = "WINDOWS 11"
                 SystemMixer = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"

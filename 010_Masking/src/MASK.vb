@@ -200,6 +200,7 @@ Public Class MASK
             End If
 
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
         ' Kept ahead of the text-to-number conversions below, which follow the current culture's
         ' decimal separator.
         Call DalroLix.DecimalPointShapeChange()
@@ -277,7 +278,7 @@ Public Class MASK
             ' The noise ceiling stays 12 dB below the sine ceiling.
             MaxLevelForNoise = MaxLevelForSine - 12
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
-            MaxLevelForSine = Math.Round(calibr.LevelCalc(MeasuredVoltage), 0)
+            MaxLevelForSine = Math.Floor(calibr.LevelCalc(MeasuredVoltage))
 
         Else     'we did not got here the sound card name and secret code
             Application.Exit()
@@ -341,6 +342,7 @@ Public Class MASK
         Dim myChar As Char = " "c
         Dim t As String = OperatingSystemFullName
         Dim tSplit() As String = t.Split(New Char() {myChar})
+        If OperatingSystemFullName = "Unix" Then tSplit = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         OS_short_name = ""
         ' Takes the third space-separated word, e.g. "Microsoft Windows 10 Pro" gives "10". A name
         ' with fewer than three words throws IndexOutOfRangeException.
@@ -380,6 +382,7 @@ Public Class MASK
                 OSName = "WINDOWS 11"
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
 
         ' When no case matches, OSName keeps its earlier value, which starts empty, so an
         ' unrecognised system ends up here.
@@ -478,7 +481,6 @@ Public Class MASK
             Dim OpsysArray(1) As String
             OpsysArray(0) = "16"
             SoundCardResolution = 16
-            TempDirectory = "C:\Users\Dana\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_DEMO\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", OpsysArray)
         End Try
     End Sub

@@ -692,7 +692,7 @@ no_signal_generation:
             MASK.SignalInterval = Int(2.0! * Rnd() + 1) 'decide in which interval the signal will be generated
 
             Przypadki_2AFC()
-            If DalroLix.FindMax(MASK.FinalSignals_FINAL) > 1.0! Then MsgBox("Levels are too high") : StopButton.PerformClick()
+            If DalroLix.FindMax(MASK.FinalSignals_FINAL) > 1.0! Then MsgBox("Levels are too high") : StopButton.PerformClick() : Exit Sub
 
         End If
 

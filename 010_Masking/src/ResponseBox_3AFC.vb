@@ -132,8 +132,13 @@ Public Class ResponseBox_3AFC
         ResponseButton2.BackColor = Color.LightGray
         ResponseButton2.Refresh()
 
+        ResponseButton3.Visible = True
+        ResponseButton3.BackColor = Color.LightGray
+        ResponseButton3.Refresh()
+
         ResponseButton1.Enabled = False
         ResponseButton2.Enabled = False
+        ResponseButton3.Enabled = False
 
         Me.Refresh()
 

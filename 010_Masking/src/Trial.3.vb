@@ -52,7 +52,7 @@ Partial Public Class Trial
             MaskingTypeComboBox.SelectedIndex = 0
             MaskingTypeComboBox.SelectedText = "Fixed M"
             NoiseLevelTypeComboBox.SelectedIndex = 0
-            NoiseLevelTypeComboBox.SelectedItem = "Total Level"
+            NoiseLevelTypeComboBox.SelectedItem = "Total Level "
 
         Else
             ' Exit is requested from inside Load, so nothing below runs when the main program is

@@ -1,3 +1,4 @@
+Imports Masking.MASK
 Imports System.IO.Ports
 Imports System.Math
 Imports System.Windows.Forms.DataVisualization

@@ -34,6 +34,7 @@ Public Class MainStartup
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
         With DalroLix
             .DecimalPointShapeChange()
@@ -131,10 +132,8 @@ Public Class MainStartup
                 ' maximum of 100 dB gives 0.7071 * 1e-5 = 7.07e-6.
                 UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
 
-                ' This runs after the minimums, the noise cap and UZeroDigital were taken from the
-                ' floored value, so those keep the floor. For example, 93.6 gives 93 for them but
-                ' 94 here.
-                MaxLevelForSine = Math.Round(.LevelCalc(MeasuredVoltage), 0)
+                ' Floored like the minimums, the noise cap and UZeroDigital above.
+                MaxLevelForSine = Math.Floor(.LevelCalc(MeasuredVoltage))
             End With
 
         Else
@@ -146,11 +145,12 @@ Public Class MainStartup
 
     ''' <summary>
     ''' Unlike POCZ, this reads the calibration files from the current directory as it stands, while
-    ''' the resolution probe still uses TempDirectory.
+    ''' the resolution probe uses TempDirectory.
     ''' </summary>
     Public Sub SWPTC_MAIN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ApplicationRootDirectory = System.IO.Directory.GetCurrentDirectory()
+        TempDirectory = If(Environment.GetEnvironmentVariable("PSYCHOACOUSTICS"), "C:\Users\Public\PSYCHOACOUSTICS")
 
 
         With DalroLix
@@ -329,6 +329,7 @@ Public Class MainStartup
         Dim Result() As String
 
         Result = OperatingSystemFullName.Split(delim)
+        If OperatingSystemFullName = "Unix" Then Result = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
 
         Dim UpperCase As String = ""
         Dim OSVersion As String = Result(2)
@@ -370,6 +371,7 @@ Public Class MainStartup
                 OSName = "WINDOWS 11"
                 SystemMixer = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
 
         ' OSName is Shared and set only by a matching case, so an unmatched name keeps its earlier
         ' value, which starts as "".
@@ -724,11 +726,10 @@ Public Class MainStartup
 
     ''' <summary>
     ''' Disables the menu first so no other experiment can start while this one is open. This opens
-    ''' a new instance, not the default instance used in POCZ.
+    ''' the default instance, the one POCZ and FinalRes use.
     ''' </summary>
     Private Sub ModulationTypeDiscriminationLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModulationTypeDiscriminationLabel.Click
         DisableStartingForm()
-        Dim ModulationTypeDiscriminationTrial As New ModulationTypeDiscriminationTrial
         ModulationTypeDiscriminationTrial.Show()
         InputFileID = "#000006"
         ModulationTypeDiscriminationTrialSetupPresent = True

@@ -65,7 +65,7 @@ Public Class ModulationTypeDiscriminationSignalGeneration
                 Next
 
                 If MainStartup.ModulatorStartingPhases = 2 Then StartingPhaseBin = CInt(MainStartup.SamplingRate * (1 / MainStartup.ModulationRate) * Rnd())
-                For i = StartingPhaseBin To StartingPhaseBin + MainStartup.SignalDuration * MainStartup.SamplingRate - 1
+                For i = StartingPhaseBin To StartingPhaseBin + MainStartup.SignalDuration * MainStartup.SamplingRate
                     OneSignalAmpModulator(i - StartingPhaseBin) = MainStartup.AMTrapezoidalModulator(i)
                 Next
                 AMModulator = CalculateAMSineSignalModDis(MainStartup.AMDepthsForDprime(4), OneSignalAmpModulator)

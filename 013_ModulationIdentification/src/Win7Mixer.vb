@@ -59,6 +59,21 @@ Public Class Win7Mixer
         ReDim Preserve MixerLines(mixeline - 1)
         Return MixerLines
     End Function
+    ''' <summary>
+    ''' Reads the master volume (dB) of each active endpoint into MixerLines, in the order of
+    ''' GetActiveCurrentMixerLinesWin7, and lists them when ShowMessages is set.
+    ''' </summary>
+    Public Sub GetPresentMixerStatus()
+        GetActiveCurrentMixerLinesWin7()
+        Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator()
+        Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
+        Dim MixerStatus As String = ""
+        For k = 0 To MixerLines.Length - 1
+            MixerLines(k).LineMasterVolume = endPoints.Item(MixerLines(k).LineIndex).AudioEndpointVolume.MasterVolumeLevel
+            MixerStatus = MixerStatus & MixerLines(k).LineName & "    " & MixerLines(k).LineMasterVolume & vbCrLf
+        Next
+        If ShowMessages Then MsgBox(MixerStatus)
+    End Sub
     Public Sub SavePresentMixerVolume()
         ShowMessages = False
         GetPresentMixerStatus()

@@ -48,7 +48,7 @@ Public Class Calibration
         System.IO.Directory.SetCurrentDirectory(PSYCHOACOUSTICS_Main.ApplicationRootDirectory)
         If PSYCHOACOUSTICS_Main.SoundCardResolution = 16 Then
             NoiseGeneration.SaveSignalToWaveFile(VAOutputSignal, VAOutputSignal, PSYCHOACOUSTICS_Main.ApplicationRootDirectory & _
-                                                        "\Calibration_tone_16B.wav", PSYCHOACOUSTICS_Main.SamplingRate, "B")
+                                                        "\Calibration_Tone_16B.wav", PSYCHOACOUSTICS_Main.SamplingRate, "B")
         End If
         If PSYCHOACOUSTICS_Main.SoundCardResolution = 24 Then
             NoiseGeneration.SaveSignalTo24BIT_WaveFile(VAOutputSignal, VAOutputSignal, System.IO.Directory.GetCurrentDirectory + "\Calibration_Tone_24B.wav", PSYCHOACOUSTICS_Main.SamplingRate)
@@ -71,8 +71,6 @@ Public Class Calibration
         ' Any resolution other than 16 opens the 24-bit file, which is only written when the
         ' resolution is 24.
         If PSYCHOACOUSTICS_Main.SoundCardResolution = 16 Then
-            ' Windows paths ignore case, so this opens the file written as
-            ' Calibration_tone_16B.wav.
             SignalBuffer = New SecondaryBuffer(System.IO.Directory.GetCurrentDirectory() + "\Calibration_Tone_16B.wav", TheBufferDescription, SoundDevice)
             If Not (SignalBuffer Is Nothing) Then SignalBuffer.Play(0, BufferPlayFlags.Default)
         Else
@@ -128,7 +126,7 @@ Public Class Calibration
         Vol_Slider_Values(0) = CStr(VolumeOfMaster)  'MASTER VOLUME
         Vol_Slider_Values(1) = CStr(VolumeONWave)    'WAVE VOLUME
 
-        Dim CalibFilePath As String = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.txt"
+        Dim CalibFilePath As String = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
         If System.IO.File.Exists(CalibFilePath) = True Then
             'ANSWER YES / NO
             Dim AnswYsNo As MsgBoxResult = MsgBox("You are about to change previously stored settings." + vbCrLf + _
@@ -141,10 +139,10 @@ Public Class Calibration
                     Or (PSYCHOACOUSTICS_Main.OSName = "WINDOWS 11") Then
                     CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\Win7MixerVolume.txt"
                     Win7Mixer.SavePresentMixerVolume()
-                    CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.txt"
+                    CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
                     System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
                 Else
-                    CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.txt"
+                    CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
                     System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
                 End If
                 MsgStr = "New positions of Master Volume control" + vbCr + _
@@ -164,10 +162,10 @@ Public Class Calibration
                     Or (PSYCHOACOUSTICS_Main.OSName = "WINDOWS 11") Then
                 CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\Win7MixerVolume.txt"
                 Win7Mixer.SavePresentMixerVolume()
-                CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.txt"
+                CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
                 System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
             Else
-                CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.txt"
+                CalibFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
                 System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
             End If
         End If

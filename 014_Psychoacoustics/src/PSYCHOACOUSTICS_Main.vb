@@ -216,6 +216,7 @@ Public Class PSYCHOACOUSTICS_Main
     Private Sub PSYCHO_Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This is the current directory, not the executable's folder. Every child program path and
         ' data file in this form is built from it.
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("PSYCHOACOUSTICS"))
         ApplicationRootDirectory = System.IO.Directory.GetCurrentDirectory
         ' Written to the working directory, holding the same path.
         File.WriteAllText("MainDIR.txt", ApplicationRootDirectory)
@@ -384,6 +385,8 @@ Public Class PSYCHOACOUSTICS_Main
         Dim Separators As Char = " "
         Dim SplitList() As String
         SplitList = OperatingSystemFullName.Split(Separators)
+        ' This host (Mono on Unix) is taken as Windows 10, with the system-mixer stand-in in the suite folder.
+        If OperatingSystemFullName = "Unix" Then SplitList = {"", "", "Unix"}
         Dim i As Integer
         Dim x As String = ""
         Dim y As String = ""
@@ -423,6 +426,9 @@ Public Class PSYCHOACOUSTICS_Main
             Case "11"
                 OSName = "WINDOWS 11"
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
+            Case "Unix"
+                OSName = "WINDOWS 10"
+                SystemMixer = ApplicationRootDirectory & "\sndvol.exe"
         End Select
         ' OSName is set only by the cases above, so any other word leads here. The message is
         ' shown and the form closes during Load.

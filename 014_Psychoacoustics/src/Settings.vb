@@ -50,7 +50,7 @@ Public Class Settings
                 HeadphonesButton.PerformClick()
             Else
                 Dim HeadphonesFilePath As Object
-                HeadphonesFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\HeadPhones\Flat.txt"
+                HeadphonesFilePath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\Headphones\Flat.txt"
                 ReadHeadpronesCharacteristicFile(HeadphonesFilePath)
                 CalibrateTexbox.Enabled = True
             End If
@@ -440,7 +440,7 @@ Public Class Settings
             TurnedIntoZeroPhase(i) = NimbustElements1(i - 2 * (NumberOfCoefficients) + 1)
         Next
 
-        FiltCoefICEP = DalroLix.iDFT(TurnedIntoZeroPhase)
+        FiltCoefICEP = ExtraFunctions.iDFT(TurnedIntoZeroPhase)
         'Now the time is to window the filter
         For i = 1 To NumberOfCoefficients
             ' Only the first N iDFT outputs are kept, weighted by 0.5*(1-cos(2*pi*i/(N-1))). With

@@ -49,7 +49,7 @@ Partial Public Class Threshold_Measurement_3AFC
 
 #End Region   ' Threshold Method
 
-    Private Sub Threshold_Measurement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Threshold_Measurement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim groupLocation As System.Drawing.Point
         Dim numlockPath As String
 

@@ -1,4 +1,5 @@
 #Region "Imports"
+Imports Psychoacoustics.PSYCHOACOUSTICS_Main
 
 Imports System
 Imports System.Runtime.InteropServices.Marshal
@@ -23,6 +24,9 @@ Partial Public Class Threshold_Measurement_3AFC
 
     Public InitialLevel As Double
     Public ThSignalLevel As Double
+    Public MaxNumberOfCorrectAnswers, ThNumberOfCOrrectAnswers, Discard As Integer
+    Public ThDirection, ThAnswer, ThPreviousAnswer As String
+    Public StepStep, ABS_Threshold, SD_ABS_Thershold, TH_InitialLevel, TH_ToneFrequency As Double
 #End Region
 
 

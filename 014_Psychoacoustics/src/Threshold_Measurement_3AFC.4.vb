@@ -502,8 +502,8 @@ Partial Public Class Threshold_Measurement_3AFC
         Dim VariAna As Double = 0
 
         ' Only turnpoints Discard + 1 to ThTotalNofTurnpoints are averaged. With 12 turnpoints
-        ' that is turnpoints 5 to 12, eight values. The sum starts from the current Threshold, so
-        ' Threshold must be 0 on entry.
+        ' that is turnpoints 5 to 12, eight values.
+        Threshold = 0
         For A = (Discard + 1) To ThTotalNofTurnpoints
             Threshold = Threshold + ThTurnpoints(A)
         Next

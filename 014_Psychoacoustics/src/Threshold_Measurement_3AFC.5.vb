@@ -436,9 +436,10 @@ Partial Public Class Threshold_Measurement_3AFC
                 n = Convert.ToDouble("")
             End If
             ToneFrequency = Convert.ToDouble(FrequencyTextBox.Text)
-            If ToneFrequency < 30 And ToneFrequency > 16000 Then
+            If ToneFrequency < 30 Or ToneFrequency > 16000 Then
                 strErrorMessage = "Tone frequency should be from the range of 30 to 16000 Hz"
                 FrequencyTextBox.Text = ""
+                n = Convert.ToDouble("")
             End If
 
             InitialLevel = Convert.ToDouble(InitialLevelTextBox.Text)

@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports System.IO 'for inout /output operations
+Imports Psychoacoustics.PSYCHOACOUSTICS_Main
 Partial Public Class Threshold_Measurement_3AFC
     Inherits System.Windows.Forms.Form
 
@@ -60,7 +61,7 @@ Partial Public Class Threshold_Measurement_3AFC
             AbsThISI_MS = Convert.ToDouble(InData(8)) : AbsThISI = AbsThISI_MS / 1000
             AbsThISITextBox.Text = AbsThISI_MS.ToString
 
-            If (Convert.ToInt16(InData(9)) < 0 And Convert.ToInt16(InData(9))) > 3 Then InData(9) = 0
+            If Convert.ToInt16(InData(9)) < 0 Or Convert.ToInt16(InData(9)) > 2 Then InData(9) = 0
             ThTotalNumberOfTurnpointsComboBox.Text = ThTotalNumberOfTurnpointsComboBox.Items(InData(9))
             ThTotalNofTurnpoints = Convert.ToInt16(ThTotalNumberOfTurnpointsComboBox.Text)
 

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Threshold_Measurement_3AFC
     Inherits System.Windows.Forms.Form
 

@@ -262,7 +262,7 @@ Public Class BIN_TFSFinalRes
             BIN_MAIN.BIN_Nazwa = InitialChoice.ApplicationRootDirectory + "\TFS1\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
             TextBox1.ReadOnly = True
         Else
-            JPEG_Name_INFO = "...\OUT_LF_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".jpg")
+            JPEG_Name_INFO = "...\Output_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".jpg")
             TextBox1.ReadOnly = False
             TextBox1.Text = "...\Output_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
             ' BIN_Nazwa records the full path of the .out file just named.
@@ -308,7 +308,7 @@ Public Class BIN_TFSFinalRes
                 ' treats as an empty string.
                 TurnpointString = Convert.ToString(Math.Round(BIN_MAIN.Turnpoints((J + (4 * (I - 1)))), 1))
 
-                Data(11 + I) = Data(11 + I) + String.Format("{0:16}", TurnpointString) + "     "
+                Data(11 + I) = Data(11 + I) + String.Format("{0,16}", TurnpointString) + "     "
             Next J
         Next I
 
@@ -424,8 +424,8 @@ Public Class BIN_TFSFinalRes
 
         FileName = BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
 
-        TextBox1.Text = "...\TFS1\out_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
-        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDirectory + "\TFS1\out_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+        TextBox1.Text = "...\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDirectory + "\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
 
         Data(0) = "TFSLF software J. Doe and R. Roe run at " + CStr(Date.Now) + ":" + Convert.ToString(Date.Now.Millisecond)
         Data(1) = "Headphones give ..................... = " + CStr(My.Forms.InitialChoice.HeadphonesEmits) + " dB SPL" + "   for " + CStr(My.Forms.InitialChoice.Voltage) + " V RMS"

@@ -6,7 +6,9 @@ Public Class InitialChoice
     ' ABOUT : Constructors etc.
     '**************************************************************************************************
     ' NAMESPACE TFS_TEST  
-    Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal milliseconds As Long)
+    Public Shared Sub Sleep(ByVal milliseconds As Long) ' kernel32's Sleep is not there under Mono
+        System.Threading.Thread.Sleep(CInt(milliseconds))
+    End Sub
     Public Const CR As String = Chr(13) & Chr(10)
     Public Const TwoPi As Double = 6.283185307179586
     Public Shared Cheet As Boolean = False
@@ -148,6 +150,7 @@ Public Class InitialChoice
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
 
         ExtraFunctions.DecimalPointShapeChange()
@@ -299,6 +302,7 @@ Public Class InitialChoice
         Dim result2 As String, i As Integer
         Dim result1 As String = ""
         result = OperatingSystemFullName.Split(" "c)
+        If OperatingSystemFullName = "Unix" Then result = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         ' The third space-separated word is the version. For example, "Microsoft Windows 10 Pro"
         ' gives "10". A name with fewer than three words throws here.
         result2 = result(2) 'Result2 is what we are looking for, for WindowXP the length("Windows XP")>5 and first 5 words are separated 
@@ -343,6 +347,7 @@ Public Class InitialChoice
         End Select
 
 
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' Any version not matched above leaves OSName unchanged (empty at start-up) and ends the
         ' program.
         If (OSName <> "WIN-VISTA") And (OSName <> "WIN7") And (OSName <> "WINXP") And (OSName <> "WIN2000") And (OSName <> "WINDOWS 8") And (OSName <> "WIN8.1") And (OSName <> "WINDOWS 10") And (OSName <> "WINDOWS 11") Then

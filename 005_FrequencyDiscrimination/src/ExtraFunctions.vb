@@ -1,0 +1,87 @@
+Imports System.IO
+
+''' <summary>
+''' Own copy of 014_Psychoacoustics' ExtraFunctions, holding only the members this program calls,
+''' with PSYCHOACOUSTICS_Main pointed at MainStartup.
+''' </summary>
+Public Class ExtraFunctions
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The file length divided by 8 gives the number of doubles, e.g. 160 bytes gives 20 values in
+    ''' result(1..20). Element 0 stays 0, which matches SaveBin skipping element 0.
+    ''' </summary>
+    Public Function LoadBinWhole(ByVal filename As String) As Double()
+        Dim f As New FileStream(filename, FileMode.Open)
+        Dim k As Integer
+        Dim br As New BinaryReader(f)
+        Dim fi As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(filename)
+        Dim n As Integer
+        n = fi.Length / 8
+        Dim result(n) As Double
+        For k = 1 To n
+            result(k) = br.ReadDouble()
+        Next
+        br.Close()
+        f.Close()
+        Return result
+    End Function
+
+    Public Function HeadPhoneToneCorrection(ByVal FREQ As Double) As Double
+        Dim Tab() As Double = LoadBinWhole(MainStartup.ApplicationRootDirectory & "\HeadPhonesFreqChar.bin")
+        Dim i As Integer
+        Dim j As Integer
+        ' A file of 20 doubles gives Tab length 21 and 10 frequency/level pairs in Fre(1..10) and
+        ' Lev(1..10).
+        Dim Fre(CInt((Tab.Length - 1) / 2)), Lev(CInt((Tab.Length - 1) / 2)) As Double
+        j = 0
+        For i = 1 To Tab.Length - 1 Step 2
+            j = j + 1
+            Fre(j) = Tab(i)
+            Lev(j) = Tab(i + 1)
+        Next
+
+        ' Outside the table the end levels are held. Inside it, the level is interpolated
+        ' linearly, e.g. 1000 Hz at 0 and 2000 Hz at -6 give -3 at 1500 Hz. Frequencies must
+        ' ascend for the bracket test to match a single pair.
+        If FREQ < Fre(1) Then
+            HeadPhoneToneCorrection = Lev(1)
+        ElseIf FREQ > Fre(Fre.Length - 1) Then
+            HeadPhoneToneCorrection = Lev(Lev.Length - 1)
+        Else
+            For i = 1 To Fre.Length - 1
+                If FREQ > Fre(i - 1) And FREQ <= Fre(i) Then
+                    HeadPhoneToneCorrection = Lev(i - 1) + (FREQ - Fre(i - 1)) * (Lev(i) - Lev(i - 1)) / (Fre(i) - Fre(i - 1))
+                End If
+            Next i
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' Output sample i is the sum of Coeffs(k)*sig(i-k) for k from 1. The output has the input's
+    ''' length, so the filter tail past the last sample is dropped.
+    ''' </summary>
+    Public Function Filtering(ByVal sig() As Double, ByVal Coeffs() As Double) As Double()
+        Dim NumberOfSamples As Integer
+        Dim Delay As Integer
+        Dim outs(sig.Length - 1) As Double
+        Dim longsig(sig.Length - 1 + Coeffs.Length - 1) As Double
+        Dim i As Integer
+        Dim k As Integer
+
+        ' The input is shifted right by Coeffs.Length-1 so terms with i-k below 1 read zero
+        ' padding instead of a negative index.
+        For i = 1 To sig.Length - 1
+            longsig(i + Coeffs.Length - 1) = sig(i)
+        Next i
+
+        For i = 1 To sig.Length - 1
+            For k = 1 To Coeffs.Length - 1
+                outs(i) = outs(i) + longsig(0 - k + i + Coeffs.Length - 1) * Coeffs(k)
+            Next k
+        Next i
+        Return outs
+    End Function
+End Class
+
