@@ -5,8 +5,8 @@ Partial Public Class AMDepthDiscriminationTrial
     ByVal e As System.EventArgs) Handles LoadInDataButton.Click
         ''checks if directory input_data is available, otherwise creates input_data directory
         System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
-        If Not (System.IO.Directory.Exists("Input_data")) Then System.IO.Directory.CreateDirectory("Input_data")
-        System.IO.Directory.SetCurrentDirectory("Input_data")
+        If Not (System.IO.Directory.Exists("Input_Data")) Then System.IO.Directory.CreateDirectory("Input_Data")
+        System.IO.Directory.SetCurrentDirectory("Input_Data")
 
         Dim i, k As Integer
         Dim Ofd As New OpenFileDialog
@@ -437,7 +437,7 @@ Partial Public Class AMDepthDiscriminationTrial
             rolevel = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelTextBox.Text))
             ' The two range checks below run one after the other, and each has its own Else that
             ' stores the level.
-            If ((MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM") And (rolevel > MainStartup.MaxLevelForSine Or rolevel < MainStartup.MinLevelForSine)) Then
+            If ((MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "SIN") And (rolevel > MainStartup.MaxLevelForSine Or rolevel < MainStartup.MinLevelForSine)) Then
                 MsgBox("Number from a range of (" + MainStartup.MinLevelForSine.ToString + " : " + MainStartup.MaxLevelForSine.ToString + ") expected!!", vbOKOnly, MainStartup.Msg)
                 SignalLevelTextBox.Text = ""
             Else
@@ -751,12 +751,12 @@ Partial Public Class AMDepthDiscriminationTrial
         MainStartup.FMDepthDiscriminationTrialSetupPresent = False
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
 
-        ' The window is closed after hiding, and the start form is shown and re-enabled
-        ' afterwards.
+        ' The start form is shown before this window closes, so that (with the shutdown style
+        ' AfterAllFormsClose) the program goes on with it, and is re-enabled afterwards.
         Hide()
+        MainStartup.Show()
 
         Close()
-        MainStartup.Show()
         MainStartup.EnableStartingForm()
     End Sub
 
@@ -768,8 +768,8 @@ Partial Public Class AMDepthDiscriminationTrial
         EarTextBox.Text = MainStartup.Ear
         SignalFrequencyTextBox.Text = Convert.ToDouble(MainStartup.SignalFrequency)
         SignalLevelTextBox.Text = Convert.ToDouble(MainStartup.SignalLevel)
-        SignalDurationTextBox.Text = Convert.ToDouble(MainStartup.SignalDuration)
-        ISITextBox.Text = Convert.ToDouble(MainStartup.isi)
+        SignalDurationTextBox.Text = Convert.ToDouble(MainStartup.SignalDuration_MS)
+        ISITextBox.Text = Convert.ToDouble(MainStartup.isi_MS)
         AMModulationRateTextBox.Text = Convert.ToDouble(MainStartup.AMModulationRate)
         BaseLineAMDepthTextBox.Text = Convert.ToDouble(MainStartup.BaseLineAMModulationDepth)
         MaxAMDepthTextBox.Text = Convert.ToDouble(MainStartup.MaxLineAMModulationDepth)

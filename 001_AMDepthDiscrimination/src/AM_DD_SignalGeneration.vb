@@ -1,3 +1,5 @@
+''' Own copy of 013_ModulationIdentification's AM_DD_SignalGeneration (the AM depth stimuli), holding only
+''' the members this program calls, with its Imports pointed at this program's MainStartup.
 Imports System.IO
 Imports System.math
 Imports System.Media
@@ -254,38 +256,7 @@ Public Class AM_DD_SignalGeneration
         Return ChosenSignal
     End Function
 
-    Public Sub SignalGeneration_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-    End Sub
-
-    ''' <summary>
-    ''' Produces one unmodulated interval at SignalFrequency with the same ramp and level roving as
-    ''' the modulated tones; index 0 stays 0.
-    ''' </summary>
-    Public Function CalculatePureTone() As Double()
-        Dim DalroLix As New DalroLix
-
-        Dim SingleSignal() As Double
-        Dim waartosc() As Double
-        Dim i As Integer
-        Dim FunctionDuration As Integer = SignalDuration * SamplingRate
-        ReDim SingleSignal(FunctionDuration)
-        ReDim waartosc(FunctionDuration)
-
-        Dim TransitionLength As Double
-        TransitionLength = RiseFallTime / 1000
-
-        For i = 1 To FunctionDuration
-            SingleSignal(i) = 0.99 * Sin(2 * PI * SignalFrequency * i / SamplingRate)
-        Next i
-
-        SingleSignal = My.Forms.DalroLix.Hanning(SamplingRate, SingleSignal, Int(TransitionLength * 2 * SamplingRate))
-
-        Dim LROoving As Double = (Rnd() * 2 - 1) * SignalLevelRoving
-        DalroLix.Normalize_RMS(SingleSignal, UZeroDigital * 10 ^ ((LROoving + MainStartup.SignalLevel) / 20))
-
-        Return SingleSignal
-    End Function
 
     ''' <summary>
     ''' Returns one interval: a carrier at SignalFrequency scaled by 1 + AM_Depth × modulator, then
@@ -327,44 +298,7 @@ Public Class AM_DD_SignalGeneration
         Return SingleSignal
     End Function
 
-    Private Sub SaveSignalFile(ByVal Signal)
-        Dim nazwa As String = "#.wav"
-        ' "#.wav" is relative, so setting the current directory first puts the file in
-        ' ApplicationRootDirectory. The same signal goes to both channels.
-        Directory.SetCurrentDirectory(ApplicationRootDirectory)
-        NoiseGeneration.SaveSignalToWaveFile(Signal, Signal, nazwa, SamplingRate, "B")
-        Directory.SetCurrentDirectory(ApplicationRootDirectory)
-    End Sub
 
-    ''' <summary>
-    ''' Applies sinusoidal AM to white noise. An AM_Depth up to 1 keeps the envelope non-negative,
-    ''' spanning 0 to 2 at depth 1. Mod_Phase is the modulator's starting phase in radians.
-    ''' </summary>
-    Public Function AM_DD_BroadBandNoiseAM(ByVal AM_Depth As Double, ByVal Mod_Phase As Double) As Double()
-
-        Dim NoiseGeneration As New NoiseGeneration()
-        Dim SingleSignal() As Double
-        Dim AM_Waveform() As Double
-        Dim i As Integer
-        Dim TransitionLength As Double = RiseFallTime / 1000
-        Dim FunctionDuration As Integer = SignalDuration * SamplingRate
-        ReDim SingleSignal(FunctionDuration)
-        ReDim AM_Waveform(FunctionDuration)
-
-        SingleSignal = NoiseGeneration.GenerateWhiteNoise(SamplingRate, FunctionDuration)
-
-        For i = 1 To AM_Waveform.Length - 1
-            AM_Waveform(i) = 1 + AM_Depth * Sin(2 * PI * AMModulationRate * i / SamplingRate + Mod_Phase)
-            SingleSignal(i) = SingleSignal(i) * AM_Waveform(i)
-        Next i
-
-        SingleSignal = DalroLix.Hanning(SamplingRate, SingleSignal, Int(TransitionLength * 2 * SamplingRate))
-
-        Dim LROoving As Double = 2 * (Rnd() - 0.5) * SignalLevelRoving
-        DalroLix.Normalize_RMS(SingleSignal, UZeroDigital * 10 ^ ((LROoving + MainStartup.SignalLevel) / 20))
-
-        Return SingleSignal
-    End Function
 
     Public Function AM_DD_MakeNoiseBandSignal(ByVal AM_Depth As Double, ByVal Mod_Phase As Double) As Double()
         Dim NoiseGeneration As New NoiseGeneration()
@@ -392,132 +326,6 @@ Public Class AM_DD_SignalGeneration
         Return SingleSignal
     End Function
 
-    ''' <summary>
-    ''' Interval order and depth choice follow AM_DD_MakeSignal, but here SignalPair carries the
-    ''' noise, ChosenSignal is silence, and SignalPair is returned. Outside "2 AFC" this returns a
-    ''' two-element zero array and saves nothing.
-    ''' </summary>
-    Public Function AM_DD_MakeBroadBandStimuli(ByVal XXX)
-        Dim NoiseGeneration As New NoiseGeneration()
-        Dim SignalPair(1) As Double
-        Dim ChosenSignal(1) As Double
-        Dim i As Integer
-        Dim starting_phase1 As Double
-        Dim SingleSignal() As Double
-        If Method = "2 AFC" Then
-            ReDim SignalPair(Int((2 * SignalDuration + isi) * SamplingRate))
-            ReDim ChosenSignal(Int((2 * SignalDuration + isi) * SamplingRate))
-            Dim ISIBegin As Integer = Int((SignalDuration + isi) * SamplingRate)
-            ReDim SingleSignal(Int(SignalDuration * SamplingRate))
-
-            If ModulatorStartingPhases = 0 Then 'all modulators in the same stimulus begin in phase 0
-                starting_phase1 = 0
-            End If
-            ' Setting 1 draws one phase in [0, π) shared by both intervals. Setting 2 redraws the
-            ' phase in [0, 2π) before each interval, and any other value keeps phase 0.
-            If ModulatorStartingPhases = 1 Then
-                starting_phase1 = PI * Rnd()
-            End If
-            If MainStartup.InitialPairs > 0 Then
-                If XXX = 2 Then
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(BaseLineAMModulationDepth, starting_phase1)
-                    For i = 1 To SingleSignal.Length - 1
-                        SignalPair(i) = SingleSignal(i)
-                        ChosenSignal(i) = 0
-                    Next i
-
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(MaxLineAMModulationDepth, starting_phase1)
-                    For i = ISIBegin + 1 To SignalPair.Length - 1
-                        SignalPair(i) = SingleSignal(i - ISIBegin - 1)
-                        ChosenSignal(i) = 0
-                    Next i
-                Else
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(MaxLineAMModulationDepth, starting_phase1)
-                    For i = 1 To SingleSignal.Length - 1
-                        SignalPair(i) = SingleSignal(i)
-                        ChosenSignal(i) = 0
-                    Next i
-
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(BaseLineAMModulationDepth, starting_phase1)
-                    For i = ISIBegin + 1 To SignalPair.Length - 1
-                        SignalPair(i) = SingleSignal(i - ISIBegin - 1)
-                        ChosenSignal(i) = 0
-                    Next i
-                End If
-            Else
-                If XXX = 2 Then
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(BaseLineAMModulationDepth, starting_phase1)
-                    For i = 1 To SingleSignal.Length - 1
-                        SignalPair(i) = SingleSignal(i)
-                        ChosenSignal(i) = 0
-                    Next i
-
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(TestowaModulacja, starting_phase1)
-                    For i = ISIBegin + 1 To SignalPair.Length - 1
-                        SignalPair(i) = SingleSignal(i - ISIBegin - 1)
-                        ChosenSignal(i) = 0
-                    Next i
-                Else
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(TestowaModulacja, starting_phase1)
-                    For i = 1 To SingleSignal.Length - 1
-                        SignalPair(i) = SingleSignal(i)
-                        ChosenSignal(i) = 0
-                    Next i
-
-                    If ModulatorStartingPhases = 2 Then
-                        starting_phase1 = 2 * PI * Rnd()
-                    End If
-                    SingleSignal = AM_DD_BroadBandNoiseAM(BaseLineAMModulationDepth, starting_phase1)
-                    For i = ISIBegin + 1 To SignalPair.Length - 1
-                        SignalPair(i) = SingleSignal(i - ISIBegin - 1)
-                        ChosenSignal(i) = 0
-                    Next i
-                End If
-            End If
-
-            ' For "L" the noise is the first channel argument, and for "R" it is the second.
-            If SoundCardResolution = 16 Then
-                If MainStartup.Ear = "L" Or MainStartup.Ear = "l" Then
-                    NoiseGeneration.SaveSignalToWaveFile(SignalPair, ChosenSignal, "#.wav", SamplingRate, "B")
-                End If
-                If MainStartup.Ear = "R" Or MainStartup.Ear = "r" Then
-                    NoiseGeneration.SaveSignalToWaveFile(ChosenSignal, SignalPair, "#.wav", SamplingRate, "B")
-                End If
-            End If
-
-            If SoundCardResolution = 24 Then
-                If MainStartup.Ear = "L" Or MainStartup.Ear = "l" Then
-                    NoiseGeneration.SaveSignalTo24BIT_WaveFile(SignalPair, ChosenSignal, "#.wav", SamplingRate)
-                End If
-                If MainStartup.Ear = "R" Or MainStartup.Ear = "r" Then
-                    NoiseGeneration.SaveSignalTo24BIT_WaveFile(ChosenSignal, SignalPair, "#.wav", SamplingRate)
-                End If
-            End If
-
-        End If
-        Return SignalPair
-    End Function
 
     ''' <summary>
     ''' Same structure as AM_DD_MakeBroadBandStimuli, using band-limited noise from

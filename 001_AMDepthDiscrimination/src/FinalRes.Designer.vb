@@ -230,7 +230,7 @@ Partial Class FinalRes
         Me.Name = "FinalRes"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "FM deviation discrimination: Final result"
+        Me.Text = "AM depth discrimination: Final result"
         Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()

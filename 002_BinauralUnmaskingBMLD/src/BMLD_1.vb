@@ -238,6 +238,7 @@ Public Class BMLD_1
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
         ' This runs before the calibration files are converted to numbers below.
         DalroLix.DecimalPointShapeChange()
@@ -400,6 +401,7 @@ Public Class BMLD_1
 
         Dim delimiter As Char = " "
         Dim substrings() As String = OperatingSystemFullName.Split(delimiter)
+        If OperatingSystemFullName = "Unix" Then substrings = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         Dim Ai As Integer
         Dim junk As String = ""
         ' The third space-separated word of the OS name is used, for example "10" from "Microsoft
@@ -448,6 +450,7 @@ Public Class BMLD_1
                 OSName = "WINDOWS 11"  ' Kodowanie
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
 
         ' An unmatched word leaves OSName empty and ends up here.
         If Not (OSName = "WIN-VISTA" Or OSName = "WIN7" Or OSName = "WINXP" Or OSName = "WIN2000" Or OSName = "WIN8.1" Or OSName = "WINDOWS 8" Or OSName = "WINDOWS 10" Or OSName = "WINDOWS 11") Then

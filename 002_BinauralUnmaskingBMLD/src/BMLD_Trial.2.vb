@@ -34,10 +34,31 @@ Partial Public Class BMLD_Trial
 #Region "BMLD Trial GUI Events"
 
     ''' <summary>
+    ''' Runs BMLD_1's start-up sequence once (a second run would nest the program folder) and sets the
+    ''' setup's defaults, as the Trial forms of the MASKING and CMR programs do.
+    ''' </summary>
+    Private Sub BMLD_Trial_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If BMLD_1.ApplicationRootDirectory = "" Then BMLD_1.POCZ_BMLD()
+        BMLD_1.TrialSetupPresent = True
+        LeftEarCFTextBox.Text = BMLD_1.LeftEarCF.ToString
+        LeftEarSignalBandwidthTextBox.Text = BMLD_1.LeftEarSignalBandwidth.ToString
+        StartingNoisebanLevelLETextBox.Text = BMLD_1.StartingNoisebanLevelLE.ToString
+        ToneOrNoisebandAsSignalComboBox.SelectedIndex = BMLD_1.ToneOrNoisebandInitialIndex
+        MaskingTypeComboBox.SelectedIndex = 0
+        LeftEarNoiseLevelTypeComboBox.SelectedIndex = 0
+        MaskerTypeComboBox.SelectedIndex = BMLD_1.MaskerType
+        SignalTypeComboBox.SelectedIndex = BMLD_1.SignalType
+        ProbeTypeComboBox.SelectedIndex = BMLD_1.ProbeType
+        MethodComboBox.SelectedIndex = 0
+        DecisionComboBox.SelectedIndex = 0
+        NoOfTurnpointsComboBox.SelectedIndex = 2
+    End Sub
+
+    ''' <summary>
     ''' This handler only acts when the level type is total level (index 0). Masker types 0 to 2
     ''' mirror the entry to both ears, while type 3 treats the ears differently.
     ''' </summary>
-    Private Sub LeftEarNoiseLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarNoiseLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarNoiseLevelTextBox.MouseLeave
         Dim TempLE As Double
         Dim TempTL As Double
         Dim TempNoiseLimiterMinForHP As Double       'Used tp enter condition for highpassnoise
@@ -138,10 +159,10 @@ Partial Public Class BMLD_Trial
         LeftEarNoiseLevelTextBox.BackColor = System.Drawing.SystemColors.Control
     End Sub
 
-    Private Sub LeftEarPSDTextBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub LeftEarPSDTextBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LeftEarPSDTextBox.MouseClick
 
     End Sub
-    Private Sub LeftEarPSDTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarPSDTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarPSDTextBox.MouseHover
 
         ' Editability is switched on hover. In spectrum-level mode the spectrum box becomes
         ' editable and the total-level box read-only; otherwise it is the other way round.
@@ -171,7 +192,7 @@ Partial Public Class BMLD_Trial
     ''' This handler only acts in spectrum-level mode. It branches on BMLD_1.MaskerType, not on the
     ''' combo box index, so the two must agree for the right branch to run.
     ''' </summary>
-    Private Sub LeftEarPSDTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarPSDTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarPSDTextBox.MouseLeave
 
         Dim TempPSD As Double       '  Used to write the given value temporarily for SL table in the function - LeftEarPSDTextBox_MouseLeave ,for PSD
         Dim TempTLNB As Double      '  Used to write the given value for total noise levels from SL issist at a given frequency for noiseband maskers
@@ -290,7 +311,7 @@ Partial Public Class BMLD_Trial
         LeftEarPSDTextBox.BackColor = System.Drawing.SystemColors.Control
     End Sub
 
-    Private Sub LeftEarPSDTextBox_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub LeftEarPSDTextBox_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LeftEarPSDTextBox.MouseDoubleClick
 
     End Sub
 
@@ -298,7 +319,7 @@ Partial Public Class BMLD_Trial
     ''' Accepted signal durations run from 1 ms up to the masker duration for simultaneous masking,
     ''' and from 1 ms to 100 ms for forward and backward masking. Both bounds are inclusive.
     ''' </summary>
-    Private Sub SignalDurationTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalDurationTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseLeave
         '---------------
         'This subroutine is the signal duration
         'This takes the user input for signal duration
@@ -439,7 +460,7 @@ Partial Public Class BMLD_Trial
     ''' Accepted masker durations run from 1 ms to 5000 ms, both bounds included. Anything else,
     ''' including non-numeric text, clears the box and leaves BMLD_1.BMLDMaskerDuration unchanged.
     ''' </summary>
-    Private Sub MaskerDurationTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskerDurationTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskerDurationTextBox.MouseLeave
 
         'This procedure allows the user to set the masker duration for the masking types
         'The masker duration should not be shorter than 1 ms and longer than 5000 ms
@@ -467,7 +488,7 @@ Partial Public Class BMLD_Trial
     ''' Accepted rise/decay times run from 1 ms to 50 ms, both bounds included. A rejected value is
     ''' not stored.
     ''' </summary>
-    Private Sub RampTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RampTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RampTextBox.MouseLeave
         Dim temprise As Double
         Try
             temprise = Convert.ToDouble(DalroLix.CheckForComas(RampTextBox.Text))
@@ -486,12 +507,12 @@ Partial Public Class BMLD_Trial
 
     End Sub
 
-    Private Sub RampTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RampTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RampTextBox.MouseHover
         RampTextBox.BackColor = System.Drawing.SystemColors.Window
         HelpLabel.Text = "Enter the rise/decay time of the signal and the masker in ms."
     End Sub
 
-    Private Sub SignalDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseHover
 
         SignalDurationTextBox.BackColor = System.Drawing.SystemColors.Window
 
@@ -516,7 +537,7 @@ Partial Public Class BMLD_Trial
 
     End Sub
 
-    Private Sub MaskerDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskerDurationTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskerDurationTextBox.MouseHover
         MaskerDurationTextBox.BackColor = System.Drawing.SystemColors.Window
         HelpLabel.Text = "This defines the duration of a single masker" & _
                          Chr(13) & _
@@ -527,7 +548,7 @@ Partial Public Class BMLD_Trial
                          "and longer than a few milliseconds."
     End Sub
 
-    Private Sub ISITextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ISITextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BMLDisiTextBox.MouseHover
         HelpLabel.Text = "This determines the duration of the interval between" & _
                          Chr(13) & _
                          "the two or three masker bursts presented on each trial."
@@ -538,7 +559,7 @@ Partial Public Class BMLD_Trial
     ''' Accepted inter-stimulus intervals run from 1 ms to 2000 ms, both bounds included. A rejected
     ''' value is not stored.
     ''' </summary>
-    Private Sub ISITextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ISITextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BMLDisiTextBox.MouseLeave
         Dim TempISI As Double
 
         Try
@@ -565,7 +586,7 @@ Partial Public Class BMLD_Trial
     ''' The main form is shown again and its BMLD menu re-enabled, so another trial window can be
     ''' opened from it.
     ''' </summary>
-    Private Sub BackButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BackButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackButton.Click
         Me.Close()
         BMLD_1.Show()
         BMLD_1.BMLDMenuItem.Enabled = True    'To enable BMLD menu
@@ -576,7 +597,7 @@ Partial Public Class BMLD_Trial
     ''' mixers are set, signal levels are seeded, and only then is a response box opened. If
     ''' validation fails, nothing else happens and this form stays as it is.
     ''' </summary>
-    Private Sub BMLDStartButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BMLDStartButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BMLDStartButton.Click
 
         Dim ConditionMet As Boolean
         Dim BMLDResponseBoxForm As ResponseBox
@@ -586,7 +607,7 @@ Partial Public Class BMLD_Trial
 
         ' The headphone correction comes from the current signal frequency. It is taken before
         ' validation, so it reflects whatever frequency is set at the moment of the click.
-        BMLD_1.HeadphonesLevelCorrection = ExtraFunctions.HeadPhoneToneCorrection(BMLD_1.SignalFrequency)
+        BMLD_1.HeadphonesLevelCorrection = ExtraFunctions.HeadPhoneToneCorrection(BMLD_1.LeftEarSignalFrequency)
         DalroLix.pause(1000)
 
 

@@ -8,7 +8,7 @@ Partial Public Class BMLD_Trial
 
 #Region "Subrutines and functions"
 
-    Private Sub SaveInDtataButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SaveInDtataButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveInDtataButton.Click
 
         BMLDSaveInputData()
 
@@ -53,8 +53,9 @@ Partial Public Class BMLD_Trial
             BMLD_1.Voltage = Convert.ToDouble(BMLD_1.Voltage)
             BMLD_1.MeasuredVoltage = Convert.ToDouble(BMLD_1.MeasuredVoltage)
             BMLD_1.SamplingRate = Convert.ToDouble(BMLD_1.SamplingRate)
+            BMLD_1.Subject = SubjectTextBox.Text
             BMLD_1.LeftEarSignalFrequency = Convert.ToDouble(LeftEarSignalFrequencyTextBox.Text)
-            BMLD_1.LeftEarSignalLevel = Convert.ToDouble(LeftEarSignalLevelTextBox.Text)
+            BMLD_1.LeftEarInitialSignalLevel = Convert.ToDouble(LeftEarSignalLevelTextBox.Text)
             BMLD_1.LeftEarSignalPhase = Convert.ToDouble(LeftEarSignalPhaseTextBox.Text)
             BMLD_1.LeftEarNBCentreFrequency = Convert.ToDouble(LeftEarNBCentreFrequencyTextBox.Text)
             BMLD_1.LeftEarNBBandwidth = Convert.ToDouble(LeftEarNBBandwidthTextBox.Text)
@@ -62,7 +63,7 @@ Partial Public Class BMLD_Trial
             BMLD_1.LeftEarNoiseLevel = Convert.ToDouble(LeftEarNoiseLevelTextBox.Text)
             BMLD_1.LeftEarPSDofNoise = Convert.ToDouble(LeftEarPSDTextBox.Text)
             BMLD_1.RightEarSignalFrequency = Convert.ToDouble(RightEarSignalFrequencyTextBox.Text)
-            BMLD_1.RightEarSignalLevel = Convert.ToDouble(RightEarSignalLevelTextBox.Text)
+            BMLD_1.RightEarInitialSignalLevel = Convert.ToDouble(RightEarSignalLevelTextBox.Text)
             BMLD_1.RightEarSignalPhase = Convert.ToDouble(RightEarSignalPhaseTextBox.Text)
             BMLD_1.RightEarNBCentreFrequency = Convert.ToDouble(RightEarNBCentreFrequencyTextBox.Text)
             BMLD_1.RightEarNBBandwidth = Convert.ToDouble(RightEarNBBandwidthTextBox.Text)
@@ -93,7 +94,7 @@ Partial Public Class BMLD_Trial
             ' The sampling rate must be exactly 48000. Every other value here is only required to
             ' be non-zero, and the signal duration must be positive.
             If BMLD_1.HeadphonesEmits = 0 Or BMLD_1.Voltage = 0 Or BMLD_1.SamplingRate <> 48000 Or BMLD_1.MeasuredVoltage = 0 Or
-                       BMLD_1.Subject = "" Or BMLD_1.LeftEarSignalFrequency = 0 Or BMLD_1.LeftEarSignalLevel = 0 Or BMLD_1.BMLDSignalDuration <= 0 Or
+                       BMLD_1.Subject = "" Or BMLD_1.LeftEarSignalFrequency = 0 Or BMLD_1.LeftEarInitialSignalLevel = 0 Or BMLD_1.BMLDSignalDuration <= 0 Or
                        BMLD_1.BMLDisi = 0 Then
                 Convert.ToDouble("")
             End If
@@ -235,7 +236,7 @@ Partial Public Class BMLD_Trial
     ''' Reads a .in file chosen by the user into BMLD_1 and the form. Values are taken by position,
     ''' so the file must have the same layout that BMLDSaveInputData writes.
     ''' </summary>
-    Private Sub LoadInDataButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoadInDataButton.Click
         Dim i, j As Integer
         Dim stemp As String
         Dim file As OpenFileDialog
@@ -399,7 +400,7 @@ Partial Public Class BMLD_Trial
     ''' Maps the combo index to a turnpoint count. With no selection (index -1), the previous count
     ''' is kept.
     ''' </summary>
-    Private Sub NoOfTurnpointsComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.SelectedIndexChanged
 
         If NoOfTurnpointsComboBox.SelectedIndex = 0 Then BMLD_1.TotalNofTurnpoints = 8
         If NoOfTurnpointsComboBox.SelectedIndex = 1 Then BMLD_1.TotalNofTurnpoints = 10

@@ -154,7 +154,7 @@ Partial Public Class BMLD_Trial
     ''' Each hover handler highlights its box or sets HelpLabel, and the matching MouseLeave clears
     ''' the label and restores the Control colour.
     ''' </summary>
-    Private Sub RightEarSignalFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalFrequencyTextBox.MouseHover
         ' Signal indexes 0 to 3 get the text saying the right-ear frequency follows the left ear,
         ' and any other index asks for entry. The box stays editable with a white background in
         ' both cases, and leaving it restores the Control colour.
@@ -173,7 +173,7 @@ Partial Public Class BMLD_Trial
     ''' <summary>
     ''' Leaving the box is the only point where the typed value is checked and copied into BMLD_1.
     ''' </summary>
-    Private Sub RightEarSignalFrequencyTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalFrequencyTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalFrequencyTextBox.MouseLeave
         Dim RightEarSignalFrequency As Double
         HelpLabel.Text = ""
         Try
@@ -208,7 +208,7 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "RightEarSignalLevelTextBox "
-    Private Sub RightEarSignalLevelTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalLevelTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalLevelTextBox.MouseHover
         RightEarSignalLevelTextBox.BackColor = System.Drawing.SystemColors.Window
         If SignalTypeComboBox.SelectedIndex = 0 Or SignalTypeComboBox.SelectedIndex = 1 Or SignalTypeComboBox.SelectedIndex = 2 Or SignalTypeComboBox.SelectedIndex = 3 Then
             RightEarSignalLevelTextBox.BackColor = System.Drawing.SystemColors.Window
@@ -222,7 +222,7 @@ Partial Public Class BMLD_Trial
             RightEarSignalLevelTextBox.BackColor = System.Drawing.SystemColors.Window
         End If
     End Sub
-    Private Sub RightEarSignalLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalLevelTextBox.MouseLeave
         Dim RightEarSignalLevel As Double
         HelpLabel.Text = ""
         Try
@@ -232,8 +232,8 @@ Partial Public Class BMLD_Trial
                 RightEarSignalLevelTextBox.Text = ""
                 MsgBox("Number from a range of (" + BMLD_1.MinLevelForSine.ToString + " : " + BMLD_1.MaxLevelForSine.ToString + ") expected!!", , BMLD_1.Msg)
             Else
-                ' Under signal type 4 the entry becomes the initial right-ear level. Under all
-                ' other types it goes to RightEarSignalLevel.
+                ' The entry becomes the initial right-ear level; under signal type 4 the left ear
+                ' is also set to its conditioning values.
                 If BMLD_1.SignalType = 4 Then 'conditioning
                     BMLD_1.LeftEarSignalFrequency = 500
                     LeftEarSignalFrequencyTextBox.Text = BMLD_1.LeftEarSignalFrequency.ToString
@@ -244,8 +244,8 @@ Partial Public Class BMLD_Trial
                     BMLD_1.RightEarInitialSignalLevel = RightEarSignalLevel
                     RightEarSignalLevelTextBox.Text = BMLD_1.RightEarInitialSignalLevel.ToString
                 Else
-                    BMLD_1.RightEarSignalLevel = RightEarSignalLevel
-                    RightEarSignalLevelTextBox.Text = BMLD_1.RightEarSignalLevel.ToString
+                    BMLD_1.RightEarInitialSignalLevel = RightEarSignalLevel
+                    RightEarSignalLevelTextBox.Text = BMLD_1.RightEarInitialSignalLevel.ToString
                 End If
             End If
         Catch
@@ -258,7 +258,7 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "RightEarSignalPhaseTextBox "
-    Private Sub RightEarSignalPhaseTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalPhaseTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalPhaseTextBox.MouseHover
         RightEarSignalPhaseTextBox.BackColor = System.Drawing.SystemColors.Window
         ' Index 2 is left out here, unlike the frequency and level fields, so it gets the
         ' free-entry help text.
@@ -276,7 +276,7 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "LeftEarNoiseLevelTypeComboBox"
-    Private Sub LeftEarNoiseLevelTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarNoiseLevelTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarNoiseLevelTypeComboBox.MouseHover
         LeftEarNoiseLevelTypeComboBox.BackColor = System.Drawing.SystemColors.Window
         HelpLabel.Text = "The noise level can be specified in two ways: as the Total" & vbNewLine & _
         "level in dB SPL or as the spectrum level (level in a 1-Hz-wide" & vbNewLine & _
@@ -286,13 +286,13 @@ Partial Public Class BMLD_Trial
         "for the alternative method will automatically be displayed." & vbNewLine & _
         "The same method will automatically be used for the right ear."
     End Sub
-    Private Sub LeftEarNoiseLevelTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarNoiseLevelTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarNoiseLevelTypeComboBox.MouseLeave
         LeftEarNoiseLevelTypeComboBox.BackColor = System.Drawing.SystemColors.Control
     End Sub
 #End Region
 
 #Region "RightEarNBCentreFrequencyTextBox"
-    Private Sub RightEarNBCentreFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNBCentreFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNBCentreFrequencyTextBox.MouseHover
         ' Below masker index 4 the box is only highlighted, and no help text is set.
         If MaskerTypeComboBox.SelectedIndex < 4 Then
             RightEarNBCentreFrequencyTextBox.BackColor = System.Drawing.SystemColors.Window
@@ -304,7 +304,7 @@ Partial Public Class BMLD_Trial
             "the right ear, in Hz."
         End If
     End Sub
-    Private Sub RightEarNBCentreFrequencyTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNBCentreFrequencyTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNBCentreFrequencyTextBox.MouseLeave
         Dim RightEarNBCentreFrequency As Double
         HelpLabel.Text = ""
         ' The value is only parsed and stored for masker index 4. For other maskers, leaving the
@@ -333,7 +333,7 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "RightEarNBBandwidthTextBox"
-    Private Sub RightEarNBBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNBBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNBBandwidthTextBox.MouseHover
         ' Help text is set only for masker index 4, but the highlight is applied for every masker.
         If MaskerTypeComboBox.SelectedIndex = 4 Then
             RightEarNBBandwidthTextBox.BackColor = System.Drawing.SystemColors.Window
@@ -344,7 +344,7 @@ Partial Public Class BMLD_Trial
         End If
     End Sub
 
-    Private Sub RightEarNBBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNBBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNBBandwidthTextBox.MouseLeave
         Dim RightEarNBBandwidth As Double
         HelpLabel.Text = ""
         If MaskerTypeComboBox.SelectedIndex = 4 Then
@@ -399,19 +399,19 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "RightEarNoiseLevelTypeComboBox"
-    Private Sub RightEarNoiseLevelTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNoiseLevelTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNoiseLevelTypeComboBox.MouseHover
         HelpLabel.Text = "The way of 'Noise level specification' in the right ear is set " & vbNewLine & _
         "automatically based on this parameter chosen" & vbNewLine & _
         "in the left ear. This field is Read Only." & vbNewLine & _
         "in No, Npi, Nu and NmL cases."
     End Sub
-    Private Sub RightEarNoiseLevelTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNoiseLevelTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNoiseLevelTypeComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 #End Region
 
 #Region "RightEarNoiseLevelTextBox"
-    Private Sub RightEarNoiseLevelTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNoiseLevelTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNoiseLevelTextBox.MouseHover
         RightEarNoiseLevelTextBox.BackColor = System.Drawing.SystemColors.Window
         If RightEarNoiseLevelTypeComboBox.SelectedIndex = 0 Then
             If MaskerTypeComboBox.SelectedIndex = 4 Then
@@ -426,7 +426,7 @@ Partial Public Class BMLD_Trial
     ''' Leaving the box validates the total noise level and stores it. It then keeps the displayed
     ''' spectrum level consistent with it.
     ''' </summary>
-    Private Sub RightEarNoiseLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNoiseLevelTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarNoiseLevelTextBox.MouseLeave
         Dim RightEarNoiseLevel As Double
         HelpLabel.Text = ""
         ' Parsing happens only when total level (index 0) is the chosen method. Otherwise the
@@ -466,7 +466,7 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "RightEarPSDTextBox"
-    Private Sub RightEarPSDTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarPSDTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarPSDTextBox.MouseHover
 
         If MaskerTypeComboBox.SelectedIndex = 4 Then
             If RightEarNoiseLevelTypeComboBox.SelectedIndex = 1 Then
@@ -491,7 +491,7 @@ Partial Public Class BMLD_Trial
     ''' Leaving the box validates the spectrum level, then derives and shows the matching total
     ''' level.
     ''' </summary>
-    Private Sub RightEarPSDTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarPSDTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarPSDTextBox.MouseLeave
         Dim RightEarNoiseLevelInNBForRightEar, PSDofNoise, MaxLevelPSD, MinLevelPSD As Double
         HelpLabel.Text = ""
         ' For masker type 3 nothing is parsed or stored, and only the box colour is restored.
@@ -536,21 +536,21 @@ Partial Public Class BMLD_Trial
 #End Region
 
 #Region "Setting of experimental parameters "
-    Private Sub MethodComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MethodComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MethodComboBox.MouseHover
         HelpLabel.Text = "Choose the measurement method from:" & vbNewLine & _
         "(1) Two-alternative forced-choice (2AFC)" & vbNewLine & _
         "(2) Three-alternative forced-choice (3AFC)"
     End Sub
-    Private Sub MethodComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MethodComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MethodComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub DecisionComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecisionComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecisionComboBox.MouseHover
         HelpLabel.Text = "Choose the decision rule from" & vbNewLine & _
         "(1) Two-down one-up (2d1u)" & vbNewLine & _
         "(2) Three-down one-up (3d1u)"
     End Sub
-    Private Sub DecisionComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecisionComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecisionComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
@@ -558,45 +558,45 @@ Partial Public Class BMLD_Trial
     ''' The help text states that runs of 8, 10 and 12 turnpoints average the last 6, 8 and 8
     ''' turnpoints. These are the same three counts the marker layout handles.
     ''' </summary>
-    Private Sub NoOfTurnpointsComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.MouseHover
         HelpLabel.Text = "Choose the number of turnpoints needed for termination" & vbNewLine & _
         "of a run. For 8, 10 or 12 turnpoints, the final threshold " & vbNewLine & _
         "is based on the mean level at the last 6, 8 or 8 turnpoints" & vbNewLine & _
         "respectively."
     End Sub
-    Private Sub NoOfTurnpointsComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 #End Region
 
 #Region "Buttons "
-    Private Sub BackButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BackButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackButton.MouseHover
         HelpLabel.Text = "The end of current experimental session."
     End Sub
-    Private Sub BackButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BackButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub LoadInDataButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoadInDataButton.MouseHover
         HelpLabel.Text = "Press this button to load previously used" & vbNewLine & _
         "input data. An example of the input data " & vbNewLine & _
         "can be found in the BMLDExample.in file."
     End Sub
-    Private Sub LoadInDataButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoadInDataButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub SaveInDtataButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveInDtataButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveInDtataButton.MouseHover
         HelpLabel.Text = "Press this button to save input data." & vbNewLine & _
         "Note that all fields must be correctly filled in." & vbNewLine & _
         "Name of the file will automatically be composed" & vbNewLine & _
         "based on the subject name."
     End Sub
-    Private Sub SaveInDtataButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveInDtataButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveInDtataButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub BMLDStartButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BMLDStartButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BMLDStartButton.MouseHover
         HelpLabel.Text = "Press this button to start main experiment." & vbNewLine & _
         "There will be a brief pause while the stimuli are created."
     End Sub

@@ -4,7 +4,7 @@ Imports Binaural_Unmasking_BMLD.BMLD_1
 Partial Public Class BMLD_Trial
     Inherits System.Windows.Forms.Form
 
-    Private Sub SignalTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalTypeComboBox.SelectedIndexChanged
         'This procedure determines the changes regarding the signal parameters
         'depending which kind of signal is selected by the user.
 
@@ -202,7 +202,7 @@ Partial Public Class BMLD_Trial
     ''' The phase is accepted only when it lies between 0 and 360 inclusive. An out-of-range value
     ''' blanks the box and keeps the previously stored phase.
     ''' </summary>
-    Private Sub RightEarSignalPhaseTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalPhaseTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalPhaseTextBox.MouseLeave
         'check for proper value for the Phase of the Right Ear Signal
         Dim RightEarSignalPh As Double
         HelpLabel.Text = ""
@@ -228,7 +228,7 @@ Partial Public Class BMLD_Trial
 
     End Sub
 
-    Private Sub MaskerTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MaskerTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MaskerTypeComboBox.SelectedIndexChanged
         'This procedure determines the right-ear masker 
         'parameters (centre frequency, bandwidth, level, and type of level measurement,
         ' PSD of the masker) if 
@@ -375,7 +375,7 @@ Partial Public Class BMLD_Trial
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub RightEarNoiseLevelTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RightEarNoiseLevelTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightEarNoiseLevelTypeComboBox.SelectedIndexChanged
         ' In both level modes the left-ear level and PSD boxes stay read-only. Only the matching
         ' right-ear box is opened for editing.
         If RightEarNoiseLevelTypeComboBox.SelectedIndex = 0 Then 'Index 0 corresponds to the LEVEL measurement of NL
@@ -395,7 +395,7 @@ Partial Public Class BMLD_Trial
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub MaskingTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MaskingTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MaskingTypeComboBox.SelectedIndexChanged
         'This procedure determines the value for the variable MaskingType, depending on the
         ' type of masking selected by the user.
         If MaskingTypeComboBox.SelectedIndex = 0 Then SignalDelayAheadMaskerLabel.Text = "Signal delay:" 'simultaneaous masking
@@ -407,7 +407,7 @@ Partial Public Class BMLD_Trial
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub SignalDelayAheadMaskerTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalDelayAheadMaskerTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalDelayAheadMaskerTextBox.MouseHover
         ' The Window back colour marks the box as active while hovering, and MouseLeave restores
         ' Control.
         SignalDelayAheadMaskerTextBox.BackColor = System.Drawing.SystemColors.Window
@@ -427,7 +427,7 @@ Partial Public Class BMLD_Trial
     ''' signal of 300 allow a delay from 0 to 200. The same bound is used whichever masking type is
     ''' selected.
     ''' </summary>
-    Private Sub SignalDelayAheadMaskerTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalDelayAheadMaskerTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalDelayAheadMaskerTextBox.MouseLeave
         ' this procedure check for proper value of the time interval between MaskerOnset and signal Presentation 
         Dim StartTime As Double = 0
         Dim EndTime As Double = 0
@@ -476,17 +476,17 @@ Partial Public Class BMLD_Trial
         SignalDelayAheadMaskerTextBox.BackColor = System.Drawing.SystemColors.Control
     End Sub
 
-    Private Sub MaskingTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskingTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskingTypeComboBox.MouseHover
         HelpLabel.Text = "SIMULTANEOUS - stands for simultaneous masking," & vbNewLine & _
         "FORWARD   - for forward masking," & vbNewLine & _
         "BACKWARD  - for backward masking."
     End Sub
 
-    Private Sub MaskingTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskingTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskingTypeComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub SignalTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalTypeComboBox.MouseHover
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 0 Then
             HelpLabel.Text = "So (signal the same at the two ears) " & vbNewLine & _
                 "Spi (phase difference of 180 degs between ears)" & vbNewLine & _
@@ -502,11 +502,11 @@ Partial Public Class BMLD_Trial
         End If
     End Sub
 
-    Private Sub SignalTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SignalTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalTypeComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub MaskerTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskerTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskerTypeComboBox.MouseHover
         HelpLabel.Text = "No (masker the same at the two ears)" & vbNewLine & _
         "Npi (phase difference of 180 degs between ears, i.e. the noise" & vbNewLine & _
         "waveform is inverted at one ear relative to that in the other ear)" & vbNewLine & _
@@ -515,7 +515,7 @@ Partial Public Class BMLD_Trial
         "NmR (noise monaural, presented to the right ear only)"
     End Sub
 
-    Private Sub MaskerTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MaskerTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskerTypeComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 End Class

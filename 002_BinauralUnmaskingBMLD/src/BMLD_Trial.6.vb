@@ -11,7 +11,7 @@ Partial Public Class BMLD_Trial
     ''' when the new index differs from BMLD_1.ToneOrNoisebandInitialIndex, so picking the same
     ''' entry again leaves the layout and the item list alone.
     ''' </summary>
-    Private Sub ToneOrNoisebandAsSignalComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToneOrNoisebandAsSignalComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToneOrNoisebandAsSignalComboBox.SelectedIndexChanged
         Console.WriteLine(ToneOrNoisebandAsSignalComboBox.SelectedIndex)
         'Check if the user changes the option between Noiseband and Tone Signal
         If BMLD_1.ToneOrNoisebandInitialIndex <> ToneOrNoisebandAsSignalComboBox.SelectedIndex Then
@@ -119,7 +119,7 @@ Partial Public Class BMLD_Trial
     ''' Hover help for the left centre frequency. For probe types 0-4 the left value drives both
     ''' ears. For probe type 5 the box is shown greyed as read only.
     ''' </summary>
-    Private Sub LeftEarCFTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarCFTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarCFTextBox.MouseHover
         ' Window colour marks the field being pointed at; the leave handler sets it back to
         ' Control.
         Me.LeftEarCFTextBox.BackColor = SystemColors.Window
@@ -149,7 +149,7 @@ Partial Public Class BMLD_Trial
     ''' noise band signal. The accepted range is 0 to SamplingRate / 2 - 1; with 44100 Hz the upper
     ''' bound is 22049 Hz.
     ''' </summary>
-    Private Sub LeftEarCFTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarCFTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarCFTextBox.MouseLeave
         HelpLabel.Text = ""
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -213,7 +213,7 @@ Partial Public Class BMLD_Trial
     ''' Same range rule and masker split as the left-ear handler, but the typed right-ear value is
     ''' the source.
     ''' </summary>
-    Private Sub RightEarCFTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarCFTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarCFTextBox.MouseLeave
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If SignalTypeComboBox.SelectedIndex = 0 Or _
                SignalTypeComboBox.SelectedIndex = 1 Or _
@@ -262,7 +262,7 @@ Partial Public Class BMLD_Trial
     ''' For probe types 0-4 the right centre frequency mirrors the left and is locked. Any other
     ''' probe type makes it editable.
     ''' </summary>
-    Private Sub RightEarCFTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarCFTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarCFTextBox.MouseHover
         Me.RightEarCFTextBox.BackColor = SystemColors.Window
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -290,7 +290,7 @@ Partial Public Class BMLD_Trial
     ''' Hover help for the left bandwidth. It is editable only for probe types 0-4, where it is
     ''' copied to the right ear.
     ''' </summary>
-    Private Sub LeftEarSignalBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarSignalBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarSignalBandwidthTextBox.MouseHover
         Me.LeftEarSignalBandwidthTextBox.BackColor = SystemColors.Window
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
 
@@ -317,7 +317,7 @@ Partial Public Class BMLD_Trial
     ''' and a centre of 1000 Hz, a band of 500 gives edges 750 and 1250 and is kept. A band of 2000
     ''' gives a low edge of 0 and is rejected.
     ''' </summary>
-    Private Sub LeftEarSignalBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LeftEarSignalBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarSignalBandwidthTextBox.MouseLeave
 
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -377,7 +377,7 @@ Partial Public Class BMLD_Trial
     ''' Hover help for the right bandwidth. It is editable only outside probe types 0-4, where the
     ''' left value is ignored.
     ''' </summary>
-    Private Sub RightEarSignalBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalBandwidthTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalBandwidthTextBox.MouseHover
         Me.RightEarSignalBandwidthTextBox.BackColor = SystemColors.Window
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -400,7 +400,7 @@ Partial Public Class BMLD_Trial
     ''' For probe type 5 only, applies the same band-edge rule as the left box, measured around
     ''' RightEarNBCentreFrequency. The accepted value goes to both ears and both boxes.
     ''' </summary>
-    Private Sub RightEarSignalBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RightEarSignalBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarSignalBandwidthTextBox.MouseLeave
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 5 Then
                 Try
@@ -457,7 +457,7 @@ Partial Public Class BMLD_Trial
     ''' the left ear and pins the right ear at the minimum. Type 5 pins the left ear at the minimum
     ''' and locks it.
     ''' </summary>
-    Private Sub StartingNoisebanLevelLETextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartingNoisebanLevelLETextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartingNoisebanLevelLETextBox.MouseLeave
         Me.HelpLabel.Text = ""
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             Try
@@ -537,7 +537,7 @@ Partial Public Class BMLD_Trial
     ''' <summary>
     ''' Hover help for the left starting level. It is editable only for probe types 0-4.
     ''' </summary>
-    Private Sub StartingNoisebanLevelLETextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartingNoisebanLevelLETextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartingNoisebanLevelLETextBox.MouseHover
         Me.StartingNoisebanLevelLETextBox.BackColor = SystemColors.Window
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -562,7 +562,7 @@ Partial Public Class BMLD_Trial
     ''' Hover help for the right starting level. It is locked for probe types 0-4, where it follows
     ''' the left box.
     ''' </summary>
-    Private Sub StartingNoisebanLevelRETextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartingNoisebanLevelRETextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartingNoisebanLevelRETextBox.MouseHover
         Me.StartingNoisebanLevelRETextBox.BackColor = SystemColors.Window
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 0 Or _
@@ -585,7 +585,7 @@ Partial Public Class BMLD_Trial
     ''' For probe type 5 the typed right level is range-checked and stored. The left ear is pinned
     ''' at MinLevelForNoise and locked.
     ''' </summary>
-    Private Sub StartingNoisebanLevelRETextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartingNoisebanLevelRETextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartingNoisebanLevelRETextBox.MouseLeave
         Me.HelpLabel.Text = ""
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
             If ProbeTypeComboBox.SelectedIndex = 5 Then

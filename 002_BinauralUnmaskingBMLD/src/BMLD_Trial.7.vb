@@ -4,7 +4,7 @@ Partial Public Class BMLD_Trial
     'This sub enables:
     'reading different experiment paradigms (passed by the ComboBox)
     'these data should be inserted when the Experiment TAB is selected
-    Private Sub ProbeTypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProbeTypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProbeTypeComboBox.SelectedIndexChanged
 
         ' Indices 0 to 3 are the two-ear paradigms; each copies the left-ear frequency, bandwidth
         ' and level to the right ear and locks the right-ear boxes, so the right ear can only
@@ -88,14 +88,14 @@ Partial Public Class BMLD_Trial
 
     End Sub
 
-    Private Sub MicroSecondsTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MicroSecondsTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MicroSecondsTextBox.MouseHover
         Dim MyForeColor As Color : MicroSecondsTextBox.BackColor = System.Drawing.SystemColors.Window
         HelpLabel.Text = "Time shift between noisebands" & ControlChars.Cr _
         & "to be detected, (MICROSECONDS)"
 
     End Sub
 
-    Private Sub MicroSecondsTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MicroSecondsTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MicroSecondsTextBox.MouseLeave
 
         Dim MicroSec As Double
         Try
@@ -119,7 +119,7 @@ Partial Public Class BMLD_Trial
 
     End Sub
 
-    Private Sub ProbeTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProbeTypeComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProbeTypeComboBox.MouseHover
 
         HelpLabel.Text = "Diotic (noise the same at the two ears)" & ControlChars.Cr _
         & "Time shifted (noise delayed in right ear relative to left ear)" & ControlChars.Cr _
@@ -129,31 +129,31 @@ Partial Public Class BMLD_Trial
         & "Right ear (noise in right ear only) "
     End Sub
 
-    Private Sub ProbeTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProbeTypeComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProbeTypeComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
 
-    Private Sub ToneOrNoisebandAsSignalComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToneOrNoisebandAsSignalComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToneOrNoisebandAsSignalComboBox.MouseHover
 
         HelpLabel.Text = "TONE - stands for a sinusoidal signal," & ControlChars.Cr _
             & "NOISE - stands for a noiseband."
     End Sub
 
-    Private Sub ToneOrNoisebandAsSignalComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToneOrNoisebandAsSignalComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToneOrNoisebandAsSignalComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
 
-    Private Sub MethodComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MethodComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MethodComboBox.SelectedIndexChanged
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub DecisionComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecisionComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecisionComboBox.SelectedIndexChanged
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub BMLDisiLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BMLDisiLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMLDisiLabel.Click
 
     End Sub
 End Class

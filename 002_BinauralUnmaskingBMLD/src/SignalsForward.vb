@@ -204,21 +204,16 @@ Public Class SignalsForward
         Else '-----------------------------------------------------------XXXXXX=2
           For k = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal2AFCStart + k - 1) = LeftEarNoiseProbeForwardAmplitude(k)
-            ' In interval 2 the right ear is shifted earlier by the delay, so Signal2AFCStart must
-            ' be larger than RightEarSignalDelay.
-            RightEarSignal(Signal2AFCStart + k - 1 - RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(k)
+            ' In interval 2 the right ear lands RightEarSignalDelay samples later too.
+            RightEarSignal(Signal2AFCStart + k - 1 + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(k)
           Next
 
         End If
 
-        ' Only types 0 to 2 are copied. For types 3 and 4, NOISE_SIGNAL_FORWARD keeps the zeros
-        ' from the ReDim above, and the saved buffers hold zeros.
-        If SignalType = 0 Or SignalType = 1 Or SignalType = 2 Then
-          For k = 1 To LeftEarProbeSignal.Length - 1
-            NOISE_SIGNAL_FORWARD(1, k) = LeftEarProbeSignal(k)
-            NOISE_SIGNAL_FORWARD(2, k) = RightEarSignal(k)
-          Next
-        End If
+        For k = 1 To LeftEarProbeSignal.Length - 1
+          NOISE_SIGNAL_FORWARD(1, k) = LeftEarProbeSignal(k)
+          NOISE_SIGNAL_FORWARD(2, k) = RightEarSignal(k)
+        Next
 
         Dim SIGNALS_Left(Int(2 * RightEarSignalDelay + (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
         Dim SIGNALS_Right(Int(2 * RightEarSignalDelay + (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
@@ -393,24 +388,20 @@ Public Class SignalsForward
         If XXXXXX = 2 Then
           For kk = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal2AFCStart + kk - 1) = LeftEarNoiseProbeForwardAmplitude(kk)
-            ' Here interval 2 shifts the right ear later, while interval 3 below shifts it
-            ' earlier.
             RightEarSignal(Signal2AFCStart + kk - 1 + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
           Next
         End If
         If XXXXXX = 3 Then
           For kk = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 2
             LeftEarProbeSignal(SignalT3afcStart + kk - 1) = LeftEarNoiseProbeForwardAmplitude(kk)
-            RightEarSignal(SignalT3afcStart + kk - 1 - RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
+            RightEarSignal(SignalT3afcStart + kk - 1 + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
           Next
         End If
 
-        If SignalType = 0 Or SignalType = 1 Or SignalType = 2 Then
-          For kk = 1 To LeftEarProbeSignal.Length - 1
-            NOISE_SIGNAL_FORWARD(1, kk) = LeftEarProbeSignal(kk)
-            NOISE_SIGNAL_FORWARD(2, kk) = RightEarSignal(kk)
-          Next
-        End If
+        For kk = 1 To LeftEarProbeSignal.Length - 1
+          NOISE_SIGNAL_FORWARD(1, kk) = LeftEarProbeSignal(kk)
+          NOISE_SIGNAL_FORWARD(2, kk) = RightEarSignal(kk)
+        Next
 
 
         Dim SIGNALS_Left(Int(3 * RightEarSignalDelay + (3 * BMLDMaskerDuration + 3 * SignalDelayAheadMasker + 3 * BMLDSignalDuration + 2 * BMLDisi) / 1000 * SamplingRate)) As Double
@@ -686,14 +677,10 @@ Public Class SignalsForward
 
       End If
 
-      ' NOISE is filled here only for type 0. The file below is written from MaskerSignal and
-      ' MaskerSignalRight for every type.
-      If MaskerType = 0 Then
-        For kk = 1 To MaskerSignal.Length - 1
-          NOISE(1, kk) = MaskerSignal(kk)
-          NOISE(2, kk) = MaskerSignalRight(kk)
-        Next
-      End If
+      For kk = 1 To MaskerSignal.Length - 1
+        NOISE(1, kk) = MaskerSignal(kk)
+        NOISE(2, kk) = MaskerSignalRight(kk)
+      Next
 
       If SoundCardResolution = 16 Then
         NoiseGen.SaveSignalToWaveFile(MaskerSignal, MaskerSignalRight, "N#.wav", SamplingRate, Chr(66))

@@ -244,9 +244,9 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            ' 3 AFC always uses the starting noiseband levels, whatever InitialPairs holds.
-            DalroLix.NormalizeLevelToExpectedValue(SIGNAL_LE, BMLD_1.HeadphonesLevelCorrection + BMLD_1.StartingNoisebanLevelLE)
-            DalroLix.NormalizeLevelToExpectedValue(SIGNAL_RE, BMLD_1.HeadphonesLevelCorrection + BMLD_1.StartingNoisebanLevelRE)
+            ' 3 AFC uses the per-ear signal levels, which Start seeds with the starting noiseband levels.
+            DalroLix.NormalizeLevelToExpectedValue(SIGNAL_LE, BMLD_1.HeadphonesLevelCorrection + BMLD_1.LeftEarSignalLevel)
+            DalroLix.NormalizeLevelToExpectedValue(SIGNAL_RE, BMLD_1.HeadphonesLevelCorrection + BMLD_1.RightEarSignalLevel)
 
             ' The value 1, 2 or 3 picks the interval that carries the signal; interval k starts at
             ' (k - 1) x SignalDurationPoints. Other values leave the buffer silent.
@@ -973,9 +973,9 @@ Public Class SignalsGeneration
                         NB_noise_RE2(I) = maskerstart_LE(I)
                     End If
                 Next
-                ' Only the left token is redrawn for the second interval. With MaskerType 2, the
-                ' right ear repeats its first-interval noise.
+                ' Both tokens are redrawn for the second interval.
                 maskerstart_LE = NarrowBandNoiseBMLD()
+                maskerstart_RE = NarrowBandNoiseBMLD()
                 For I = SignalDurationPoints + 1 To NB_noise_LE2.Length - 1
                     NB_noise_LE2(I) = maskerstart_LE(I - SignalDurationPoints - 1)
                     If BMLD_1.MaskerType = 2 Then
@@ -1100,14 +1100,23 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            ' Only MaskerType 0 fills BMLD_1.NOISE here. The file below is written from the
-            ' buffers whatever the type.
-            If BMLD_1.MaskerType = 0 Then
-                For I = 1 To NB_noise_LE2.Length - 1
-                    BMLD_1.NOISE(1, I) = NB_noise_LE2(I)
-                    BMLD_1.NOISE(2, I) = NB_noise_RE2(I)
+            ' The masker types map as in 2 AFC: 1 inverts the right ear, 2 gives the right ear its
+            ' own noise, 3 plays the left ear only and 4 the right ear only.
+            If BMLD_1.MaskerType = 2 Then
+                INCre_RE = NarrowBandNoiseBMLD()
+                For I = 1 To INCre_RE.Length - 2
+                    NB_noise_RE2(I) = INCre_RE(I)
+                    NB_noise_RE2(SignalDurationPoints + I) = INCre_RE(I)
+                    NB_noise_RE2(2 * SignalDurationPoints + I) = INCre_RE(I)
                 Next
             End If
+            For I = 1 To NB_noise_LE2.Length - 1
+                If BMLD_1.MaskerType = 1 Then NB_noise_RE2(I) = -1 * NB_noise_RE2(I)
+                If BMLD_1.MaskerType = 3 Then NB_noise_RE2(I) = 0
+                If BMLD_1.MaskerType = 4 Then NB_noise_LE2(I) = 0
+                BMLD_1.NOISE(1, I) = NB_noise_LE2(I)
+                BMLD_1.NOISE(2, I) = NB_noise_RE2(I)
+            Next
             If BMLD_1.SoundCardResolution = 16 Then
                 NoiseGeneration.SaveSignalToWaveFile(NB_noise_LE2, NB_noise_RE2, "N#.wav", BMLD_1.SamplingRate, "B")
             End If

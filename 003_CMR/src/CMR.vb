@@ -181,6 +181,7 @@ Public Class CMR
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
         ' CDbl below parses with the current culture, so the decimal separator has to be set
         ' before the calibration files are read.
         DalroLix.DecimalPointShapeChange() 'change decimal point to dot in regional options
@@ -307,6 +308,7 @@ Public Class CMR
         Dim counter As Integer
         Dim SplitChar As Char = " "
         OpSysSplit = OperatingSystemFullName.Split(SplitChar)
+        If OperatingSystemFullName = "Unix" Then OpSysSplit = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         Dim TruncatedWord As String = ""
         ' This relies on OSFullName having at least three space-separated words, e.g. "Microsoft
         ' Windows 10 Pro" gives "10". Fewer words throw IndexOutOfRangeException.
@@ -344,6 +346,7 @@ Public Class CMR
                 OSName = "WINDOWS 11"
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' An unmatched word leaves OSName at its empty default, which ends the application here.
         If Not (OSName = "WIN-VISTA" Or OSName = "WIN7" Or OSName = "WINXP" Or OSName = "WIN2000" Or OSName = "WIN8.1" Or OSName = "WINDOWS 8" _
                 Or OSName = "WINDOWS 10" Or OSName = "WINDOWS 11") Then

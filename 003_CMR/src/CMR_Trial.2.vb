@@ -226,7 +226,7 @@ Partial Public Class CMR_Trial
                 Dim Temp As Double = Convert.ToDouble("")
             End If
             If MethodComboBox.SelectedIndex = 1 And MaskingTimingComboBox.SelectedIndex = 1 Then
-                MethodComboBox.SelectedIndex = 0 : CMR.Method = "3 AFC" : MsgBox("For Forward masking the 2 AFC procedure is avaliable only.")
+                MethodComboBox.SelectedIndex = 0 : CMR.Method = "2 AFC" : MsgBox("For Forward masking the 2 AFC procedure is avaliable only.")
             End If
 
             If MaskingTimingComboBox.SelectedIndex = 1 Then

@@ -438,6 +438,7 @@ Partial Public Class CMR_Trial
                     NBNL = Math.Round(NL + 10 * Math.Log10(CMR.NBBandwidth), 1) 'dB SPL
 
                     MaxNL = Math.Round(CMR.MaxLevelForNoise - 10 * Math.Log10(CMR.NBBandwidth), 1)
+                    MinNL = Math.Round(CMR.MinLevelForSine_TRUE - 10 * Math.Log10(CMR.NBBandwidth), 1)
                     If NL > MaxNL Or NL < MinNL Then
                         PSDTextBox.Text = ""
                         MsgBox("Number less than " & MaxNL.ToString & " expected!!", , CMR.Msg)
@@ -482,8 +483,8 @@ Partial Public Class CMR_Trial
     ''' Closes this form and returns to CMR, enabling its BMLD menu item again.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Close()
         CMR.Show()
+        Close()
         CMR.BMLDMenuItem.Enabled = True
     End Sub
 

@@ -193,7 +193,7 @@ Public Class LNN
         Dim TWOPI, ENV(), BandOfNoise(BandOfNoiseNPTS), BandOfNoise_xF_BAND_REAL_REG(), BandOfNoise_xF_BAND_IMAG_REG() As Double
         Dim LowCutOffFreqNoise, HighCutOffFreqNoise As Double
         Dim jLowCut, jHighCut As Integer
-        nn = 2 ^ Math.Ceiling(Log2(BandOfNoiseNPTS))
+        nn = 2 ^ Math.Ceiling(Log2(BandOfNoiseNPTS + 5000))
         BandOfNoiseNPTS_zp = nn ' Total Number of Samples Zero Pad
         Dim FrequencyPoints As Integer = BandOfNoiseNPTS_zp / 2
         Dim BandOfNoise_xT(BandOfNoiseNPTS_zp), BandOfNoise_xF_Phase(BandOfNoiseNPTS_zp), BandOfNoise_xF_REAL(BandOfNoiseNPTS_zp), BandOfNoise_xF_IMAG(BandOfNoiseNPTS_zp), BandOfNoise_xF_RAND_PHASERET_REAL(BandOfNoiseNPTS_zp), BandOfNoise_xF_RAND_PHASERET_IMAG(BandOfNoiseNPTS_zp), BandOfNoise_xT_RAND_PHASERET(BandOfNoiseNPTS_zp), data(2 * BandOfNoiseNPTS_zp), data2(2 * BandOfNoiseNPTS_zp), BandOfNoise_xF_BAND_REAL(BandOfNoiseNPTS_zp), BandOfNoise_xF_BAND_IMAG(BandOfNoiseNPTS_zp), H(BandOfNoiseNPTS_zp), BandOfNoise_xT_Final(2 * BandOfNoiseNPTS_zp) As Double
@@ -293,7 +293,7 @@ Public Class LNN
                 BandOfNoise_xF_REAL(i) = BandOfNoise_xF_REAL(i) / yyy
             Next
         Next
-        ' This requires BandOfNoiseNPTS + 5000 <= the padded length. For example, 53000 <= 65536.
+        ' The padded length holds BandOfNoiseNPTS + 5000 samples. For example, 53000 <= 65536.
         For i = 5000 + 1 To BandOfNoiseNPTS + 5000
             BandOfNoise(i - 5000) = BandOfNoise_xF_REAL(i)
         Next

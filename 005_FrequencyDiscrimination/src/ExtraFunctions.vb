@@ -1,8 +1,9 @@
 Imports System.IO
 
 ''' <summary>
-''' Own copy of 014_Psychoacoustics' ExtraFunctions, holding only the members this program calls,
-''' with PSYCHOACOUSTICS_Main pointed at MainStartup.
+''' Own copy of 014_Psychoacoustics' ExtraFunctions, holding only the members this program calls.
+''' The launcher's folder (PSYCHOACOUSTICS_Main.ApplicationRootDirectory, where Settings leaves the
+''' headphone files) is this program's MainStartup.TempDirectory.
 ''' </summary>
 Public Class ExtraFunctions
     Inherits System.Windows.Forms.Form
@@ -28,7 +29,7 @@ Public Class ExtraFunctions
     End Function
 
     Public Function HeadPhoneToneCorrection(ByVal FREQ As Double) As Double
-        Dim Tab() As Double = LoadBinWhole(MainStartup.ApplicationRootDirectory & "\HeadPhonesFreqChar.bin")
+        Dim Tab() As Double = LoadBinWhole(MainStartup.TempDirectory & "\HeadPhonesFreqChar.bin")
         Dim i As Integer
         Dim j As Integer
         ' A file of 20 doubles gives Tab length 21 and 10 frequency/level pairs in Fre(1..10) and

@@ -84,8 +84,6 @@ Partial Public Class FrequencyDiscriminationTrial
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
 
         Me.Hide()
-        ' MainStartup takes over as the main form, so closing this one does not end the program.
-        My.Application.MainForm = MainStartup
         ' Close raises FormClosed, which clears this setup's flag and calls EnableStartingForm as
         ' well.
         Me.Close()

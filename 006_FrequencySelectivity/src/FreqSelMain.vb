@@ -410,7 +410,6 @@ Public Class FreqSelMain
             ' floors to 92, giving 0.7071 × 10^(-4.6) ≈ 1.776e-5.
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-(MaxLevelForSine / 20))
             '
-            MaxLevelForSine = Math.Round([myClass].LevelCalc(MeasuredVoltage), 0)
             '
         Else
             Application.Exit()

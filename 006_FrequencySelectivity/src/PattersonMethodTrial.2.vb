@@ -30,6 +30,7 @@ Partial Public Class PattersonMethodTrial
             ' This raises the combo's SelectedIndexChanged, and the combo must already hold at
             ' least one item or the assignment throws.
             NoiseLevelSpecificationComboBox.SelectedIndex = 0
+            NoOfTurnpointsComboBox.SelectedIndex = 0
         Else
             MsgBox("Run PSYCHOACOUSTICS first")
             ' Without the parent suite the whole application exits, not just this form.

@@ -494,6 +494,7 @@ Partial Public Class PattersonMethodTrial
     ''' converted.
     ''' </summary>
     Sub NoiseLevelSpecificationComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles NoiseLevelSpecificationComboBox.SelectedIndexChanged
+        FreqSelMain.NoiseLevelSpecificationIndex = NoiseLevelSpecificationComboBox.SelectedIndex
 
         ' Without a bandwidth a spectrum level cannot be derived, so the level box is cleared.
         If NoiseLevelSpecificationComboBox.SelectedIndex = 1 And LowerBandwidthTextBox.Text = "" Then

@@ -671,13 +671,13 @@ Public Class ResponseBox
     End Sub
 
     ''' <summary>
-    ''' Mean and spread of the turnpoints after the first 2 (for 8 turnpoints) or the first 4
-    ''' (otherwise). The spread divides by n, not n − 1. With Button1's 8 values, 42, 46, 44, 48, 47
+    ''' Mean and spread of the turnpoints after the first 2 (for 8 or 10 turnpoints) or the first 4
+    ''' (for 12). The spread divides by n, not n − 1. With Button1's 8 values, 42, 46, 44, 48, 47
     ''' and 48 are used: mean 275/6 = 45.83, squared deviations sum to 28.83, SD √(28.83/6) = 2.19.
     ''' </summary>
     Public Function FinalCalculation(ByVal Turnpoints As Double()) As Double()
         Dim NumberOfOmitted As Integer
-        If FreqSelMain.TotalNofTurnpoints = 8 Then
+        If FreqSelMain.TotalNofTurnpoints = 8 Or FreqSelMain.TotalNofTurnpoints = 10 Then
             NumberOfOmitted = 2
         Else
             NumberOfOmitted = 4

@@ -106,7 +106,7 @@ Partial Public Class IntensityDiscriminationTrial
     ''' as CR, LF or tab, ends a word, and runs of them give no empty words. So a tab inside a value
     ''' splits it in two and shifts later fields.
     ''' </summary>
-    Private Sub LoadInDataButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadInDataButton.Click
         ' The file dialog can change the working directory, so it is reset here and again after
         ' loading.
         System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
@@ -153,8 +153,8 @@ Partial Public Class IntensityDiscriminationTrial
         ' The file stores roving in percent. The fraction is derived here, e.g. 10 gives 0.1.
         MainStartup.FrequencyRoving = MainStartup.FrequencyRoving_PERCENT / 100
 
-        MainStartup.SignalDuration = MyWord(10)
-        MainStartup.isi = MyWord(11)
+        MainStartup.SignalDuration_MS = MyWord(10) : MainStartup.SignalDuration = MainStartup.SignalDuration_MS / 1000
+        MainStartup.isi_MS = MyWord(11) : MainStartup.isi = MainStartup.isi_MS / 1000
         MainStartup.SignalLevelRoving = MyWord(12)
         MainStartup.InitialLevelDifference = MyWord(13)
 
@@ -189,8 +189,8 @@ Partial Public Class IntensityDiscriminationTrial
             SignalLevelTextBox.Text = Convert.ToDouble(MainStartup.SignalLevel)
             NumberOfComponentsTextBox.Text = Convert.ToDouble(MainStartup.NumberOFCOmponents)
             FrequencyRovingTextBox.Text = Convert.ToDouble(MainStartup.FrequencyRoving_PERCENT)
-            SignalDurationTextBox.Text = Convert.ToDouble(MainStartup.SignalDuration)
-            ISITextBox.Text = Convert.ToDouble(MainStartup.isi)
+            SignalDurationTextBox.Text = Convert.ToDouble(MainStartup.SignalDuration_MS)
+            ISITextBox.Text = Convert.ToDouble(MainStartup.isi_MS)
             SignalLevelRovingTextBox.Text = Convert.ToDouble(MainStartup.SignalLevelRoving)
             InitialLevelDifferenceTextBox.Text = Convert.ToDouble(MainStartup.InitialLevelDifference)
             RiseDecayTimeTextBox.Text = Convert.ToDouble(MainStartup.RiseDecayTime)
@@ -319,7 +319,7 @@ Partial Public Class IntensityDiscriminationTrial
     ''' Validates, saves the settings, prepares the mixer for the detected Windows version and opens
     ''' the response window for the chosen method.
     ''' </summary>
-    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
 
         If (IntensityDiscriminationInputDataValidation() = False) Then
             Exit Sub
@@ -406,14 +406,14 @@ Partial Public Class IntensityDiscriminationTrial
     ''' Each field is writable only while the pointer is over it. Leaving the field makes it
     ''' read-only again and, for numeric fields, validates it.
     ''' </summary>
-    Private Sub SignalFrequencyTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalFrequencyTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalFrequencyTextBox.MouseHover
         SignalFrequencyTextBox.ReadOnly = False
         HelpLabel.Text = "Enter the desired signal frequency in Hz." & vbNewLine & _
                         "The allowed range is 20 Hz to 20 kHz."
 
     End Sub
 
-    Private Sub SignalFrequencyTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalFrequencyTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalFrequencyTextBox.MouseLeave
         SignalFrequencyTextBox.ReadOnly = True
         HelpLabel.Text = ""
 
@@ -433,7 +433,7 @@ Partial Public Class IntensityDiscriminationTrial
         End Try
     End Sub
 
-    Private Sub SubjectTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SubjectTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SubjectTextBox.MouseHover
         SubjectTextBox.ReadOnly = False
         HelpLabel.Text = "Enter subject name or  his/her initials." & vbNewLine & _
                         "Based on the subject's name/initials, input " & vbNewLine & _
@@ -441,19 +441,19 @@ Partial Public Class IntensityDiscriminationTrial
                         "Therefore do not use symbols like \? /.,<> etc."
     End Sub
 
-    Private Sub SubjectTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SubjectTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SubjectTextBox.MouseLeave
         HelpLabel.Text = ""
         SubjectTextBox.ReadOnly = True
     End Sub
 
-    Private Sub SignalDurationTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalDurationTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseHover
         HelpLabel.Text = "Enter the overall duration of the signal in milliseconds," & vbNewLine & _
                          "including rise/decay ramps."
         SignalDurationTextBox.ReadOnly = False
         ISITextBox.ReadOnly = True
     End Sub
 
-    Private Sub StimulusDurationTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StimulusDurationTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseLeave
         Dim SetDur As Double
         Try
             SetDur = Convert.ToDouble(DalroLix.CheckForComas(SignalDurationTextBox.Text))
@@ -475,12 +475,12 @@ Partial Public Class IntensityDiscriminationTrial
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub ISITextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ISITextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ISITextBox.MouseHover
         HelpLabel.Text = "Enter the interval between signal pulses in milliseconds."
         ISITextBox.ReadOnly = False
     End Sub
 
-    Private Sub ISITextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ISITextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ISITextBox.MouseLeave
         HelpLabel.Text = ""
         ISITextBox.ReadOnly = True
         Dim SetISI As Double
@@ -504,12 +504,12 @@ Partial Public Class IntensityDiscriminationTrial
     Private Sub SignalLevelTextBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
     End Sub
 
-    Private Sub SignalLevelTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalLevelTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalLevelTextBox.MouseHover
         HelpLabel.Text = "Enter the signal level in dB SPL"
         SignalLevelTextBox.ReadOnly = False
     End Sub
 
-    Private Sub SignalLevelTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalLevelTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalLevelTextBox.MouseLeave
         HelpLabel.Text = ""
         SignalLevelTextBox.ReadOnly = True
 
@@ -541,22 +541,22 @@ Partial Public Class IntensityDiscriminationTrial
         End If
     End Sub
 
-    Private Sub EarTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EarTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EarTextBox.MouseLeave
         EarTextBox.ReadOnly = True
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub EarTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EarTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EarTextBox.MouseHover
         EarTextBox.ReadOnly = False
         HelpLabel.Text = "Enter  R  or  L  for right and left ear respectively"
     End Sub
 
-    Private Sub NumberOfCOmponentsTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumberOfCOmponentsTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfComponentsTextBox.MouseHover
         HelpLabel.Text = "Enter the number of components."
         NumberOfComponentsTextBox.ReadOnly = False
     End Sub
 
-    Private Sub NumberOfCOmponentsTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumberOfCOmponentsTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfComponentsTextBox.MouseLeave
         HelpLabel.Text = ""
         NumberOfComponentsTextBox.ReadOnly = True
 
@@ -587,33 +587,33 @@ Partial Public Class IntensityDiscriminationTrial
     End Sub
 
 
-    Private Sub LoadInDataButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadInDataButton.MouseHover
         HelpLabel.Text = "Press this button to load previously used" & vbNewLine & _
                         "input data. An example of the input data " & vbNewLine & _
                         "can be found in example files."
     End Sub
 
-    Private Sub LoadInDataButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadInDataButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadInDataButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub SaveInDtataButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveInDtataButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveInDtataButton.MouseHover
         HelpLabel.Text = "Press this button to save input data." & vbNewLine & _
                         "Note that all fields must be correctly filled in." & vbNewLine & _
                         "Name of the file will be automatically composed" & vbNewLine & _
                         "based on the subject name and current date."
     End Sub
 
-    Private Sub SaveInDtataButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveInDtataButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveInDtataButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
-    Private Sub StartButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartButton_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.MouseHover
         HelpLabel.Text = "Press this button to start main experiment." & vbNewLine & _
                         "There will be a brief pause while the stimuli are created."
     End Sub
 
-    Private Sub StartButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartButton_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 

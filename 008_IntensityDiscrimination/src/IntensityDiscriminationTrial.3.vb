@@ -1,7 +1,7 @@
 Partial Public Class IntensityDiscriminationTrial
     Inherits System.Windows.Forms.Form
 
-    Private Sub ExperimentTypeTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExperimentTypeTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseLeave
         Try
             Dim ExType As String = ExperimentTypeTextBox.Text
             Dim Wrong As Boolean = (ExType <> "SS") And (ExType <> "ss") And (ExType <> "HC") And (ExType <> "hc") And (ExType <> "hC") And (ExType <> "Hc") And (ExType <> "sS") And (ExType <> "Ss") And (ExType <> "BN") And (ExType <> "bn") And (ExType <> "bN") And (ExType <> "Bn") And (ExType <> "nB") And (ExType <> "Nb") And (ExType <> "nb".ToUpper)
@@ -50,14 +50,14 @@ Partial Public Class IntensityDiscriminationTrial
         ExperimentTypeTextBox.ReadOnly = True
     End Sub
 
-    Private Sub ExperimentTypeTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExperimentTypeTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseHover
         HelpLabel.Text = "SS, HC, BN and NB are available. SS stands for" & Chr(13) & Chr(10) & "a Single Sinusoid while HC for Harmonic Complex." & Chr(13) & Chr(10) & "BN stands for Broadband Noise while NB for" & Chr(13) & Chr(10) & " a Narrow Band of noise."
         ' Editing is enabled only while hovering. The leave handler validates the entry and locks
         ' the box again.
         ExperimentTypeTextBox.ReadOnly = False
     End Sub
 
-    Private Sub SignalLevelRovingTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalLevelRovingTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalLevelRovingTextBox.MouseLeave
         HelpLabel.Text = "" : SignalLevelRovingTextBox.ReadOnly = True
         Try
             Dim SignardToRove As Double = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelRovingTextBox.Text))
@@ -77,19 +77,19 @@ Partial Public Class IntensityDiscriminationTrial
         End Try
     End Sub
 
-    Private Sub SignalLevelRovingTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SignalLevelRovingTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalLevelRovingTextBox.MouseHover
         HelpLabel.Text = "Enter the range over which the overall level" & Chr(13) & Chr(10) & "is to be varied from one trial to the next." : SignalLevelRovingTextBox.ReadOnly = False
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         DalroLix.CheckForComas("999,222")
     End Sub
 
-    Private Sub FrequencyRovingTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrequencyRovingTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrequencyRovingTextBox.MouseHover
         HelpLabel.Text = "Enter the range over which the frequency is to be" & Chr(13) & Chr(10) & "randomly varied (roved) from one stimulus to the next." : FrequencyRovingTextBox.ReadOnly = False
     End Sub
 
-    Private Sub FrequencyRovingTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrequencyRovingTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrequencyRovingTextBox.MouseLeave
         HelpLabel.Text = "" : FrequencyRovingTextBox.ReadOnly = True
         Try
             Dim FreqToRove As Double = Convert.ToDouble(DalroLix.CheckForComas(FrequencyRovingTextBox.Text))
@@ -109,7 +109,7 @@ Partial Public Class IntensityDiscriminationTrial
         End Try
     End Sub
 
-    Private Sub NBCentreFrequencyTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NBCentreFrequencyTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NBCentreFrequencyTextBox.MouseLeave
         NBCentreFrequencyTextBox.ReadOnly = True : HelpLabel.Text = ""
         Try
             Dim NBCentreFreq As Double = Convert.ToDouble(DalroLix.CheckForComas(NBCentreFrequencyTextBox.Text))
@@ -127,10 +127,10 @@ Partial Public Class IntensityDiscriminationTrial
         End Try
     End Sub
 
-    Private Sub NBCentreFrequencyTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NBCentreFrequencyTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NBCentreFrequencyTextBox.MouseHover
         HelpLabel.Text = "Enter centre frequency of the noiseband," : NBCentreFrequencyTextBox.ReadOnly = False
     End Sub
-    Private Sub BandwidthTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BandwidthTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NBBandwidthTextBox.MouseLeave
         NBBandwidthTextBox.ReadOnly = True : HelpLabel.Text = ""
         Try
             Dim NBBW As Double = Convert.ToDouble(DalroLix.CheckForComas(NBBandwidthTextBox.Text))
@@ -146,14 +146,14 @@ Partial Public Class IntensityDiscriminationTrial
             NBBandwidthTextBox.Text = ""
         End Try
     End Sub
-    Private Sub NBBandwidthTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NBBandwidthTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NBBandwidthTextBox.MouseHover
         HelpLabel.Text = "Enter bandwidth of the noiseband in Hertz," : NBBandwidthTextBox.ReadOnly = False
     End Sub
-    Private Sub InitialLevelDifferenceTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InitialLevelDifferenceTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InitialLevelDifferenceTextBox.MouseHover
         HelpLabel.Text = "Enter the starting level difference in dB," & Chr(13) & Chr(10) & "(a positive number < 20)." : InitialLevelDifferenceTextBox.ReadOnly = False
     End Sub
 
-    Private Sub InitialLevelDifferenceTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InitialLevelDifferenceTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InitialLevelDifferenceTextBox.MouseLeave
         InitialLevelDifferenceTextBox.ReadOnly = True : HelpLabel.Text = ""
         ' With no type chosen, the entry is neither checked nor stored, and the box keeps whatever
         ' was typed.
@@ -191,7 +191,7 @@ Partial Public Class IntensityDiscriminationTrial
         MainStartup.EnableStartingForm()
     End Sub
 
-    Private Sub QuitBackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub QuitBackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitBackButton.Click
         ' All setup flags are cleared, not just this form's flag, so the starting form treats
         ' every setup screen as closed.
         MainStartup.ModulationTrialSetupPresent = False

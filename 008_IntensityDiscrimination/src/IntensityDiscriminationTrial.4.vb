@@ -8,7 +8,7 @@ Partial Public Class IntensityDiscriminationTrial
     ''' ExperimentType takes the combo text before any check, so text matching none of the four
     ''' types is still stored while the screen stays as it was.
     ''' </summary>
-    Private Sub ExperimentTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExperimentTypeComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeComboBox.SelectedIndexChanged
 
         'change the screen according to the experiment options
         MainStartup.ExperimentType = ExperimentTypeComboBox.Text
@@ -113,25 +113,25 @@ Partial Public Class IntensityDiscriminationTrial
         End If
     End Sub
 
-    Private Sub ExperimentTypeComboBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExperimentTypeComboBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeComboBox.MouseHover
         HelpLabel.Text = "SS and NB are available. SS stands for a Single Sinusoid" & ControlChars.CrLf & "while NB stands for a NoiseBand."
 
     End Sub
 
 
-    Private Sub ExperimentTypeComboBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExperimentTypeComboBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeComboBox.MouseLeave
 
         HelpLabel.Text = ""
     End Sub
 
 
-    Private Sub NoOfTurnpointsComboBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.MouseHover
         HelpLabel.Text = "Choose the number of turnpoints needed for termination" & ControlChars.CrLf & "of a run. For 8, 10 or 12 turnpoints, the final threshold " & ControlChars.CrLf & "is based on the mean level at the last 4, 8 or 8 turnpoints" & ControlChars.CrLf & "respectively."
         HelpLabel.ForeColor = System.Drawing.SystemColors.ControlText
 
     End Sub
 
-    Private Sub NoOfTurnpointsComboBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
@@ -139,7 +139,7 @@ Partial Public Class IntensityDiscriminationTrial
     ''' Only indexes 0 to 2 are mapped. Any other index, such as -1 with nothing selected, keeps the
     ''' previous TotalNofTurnpoints.
     ''' </summary>
-    Private Sub NoOfTurnpointsComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NoOfTurnpointsComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoOfTurnpointsComboBox.SelectedIndexChanged
         If NoOfTurnpointsComboBox.SelectedIndex = 0 Then
             MainStartup.TotalNofTurnpoints = 8
         End If
@@ -151,27 +151,27 @@ Partial Public Class IntensityDiscriminationTrial
         End If
     End Sub
 
-    Private Sub MethodComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MethodComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MethodComboBox.MouseHover
         HelpLabel.Text = "Choose the measurement method from:" & ControlChars.CrLf & "(1) Two-alternative forced-choice (2AFC)" & ControlChars.CrLf & "(2) Three-alternative forced-choice (3AFC)"
     End Sub
 
 
-    Private Sub MethodComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MethodComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MethodComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
 
-    Private Sub DecisionComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecisionComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecisionComboBox.MouseHover
         HelpLabel.Text = "Choose the decision rule from" & ControlChars.CrLf & "(1) Two-down one-up (2d1u)" & ControlChars.CrLf & "(2) Three-down one-up (3d1u)"
     End Sub
 
 
-    Private Sub DecisionComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecisionComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecisionComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
 
 
-    Private Sub RiseDecayTimeTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RiseDecayTimeTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RiseDecayTimeTextBox.MouseLeave
         Try
             Dim b As Double = Convert.ToDouble(DalroLix.CheckForComas(RiseDecayTimeTextBox.Text))
             ' Both bounds are inclusive, so 0 and 50 are accepted.
@@ -194,7 +194,7 @@ Partial Public Class IntensityDiscriminationTrial
     End Sub
 
 
-    Private Sub RiseDecayTimeTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RiseDecayTimeTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RiseDecayTimeTextBox.MouseHover
         HelpLabel.Text = "Enter the signal rise/decay time in milliseconds." & ControlChars.CrLf & "It should be between 0 and 50 ms."
         RiseDecayTimeTextBox.ReadOnly = False
     End Sub

@@ -159,7 +159,7 @@ Public Class SignalGenerationIntensityDiscrimination
         ' CurrentLevelDifference of 2 dB, the louder tone is set to 61 dB and the softer one to 59
         ' dB, so the two differ by exactly the tracked amount.
         LEVCORR = MainStartup.CurrentLevelDifference * 0.5
-        Intensity_Discrimination.DalroLix.NormalizeLevelToExpectedValue(Z, MainStartup.SignalLevel + LEVCORR)
+        Intensity_Discrimination.DalroLix.NormalizeLevelToExpectedValue(Z, Level + LEVCORR)
         Return Z
     End Function
 
@@ -185,7 +185,7 @@ Public Class SignalGenerationIntensityDiscrimination
         Z = Intensity_Discrimination.DalroLix.Hanning(MainStartup.SamplingRate, Z, Int(MainStartup.RiseDecayTime / 1000 * 2 * MainStartup.SamplingRate))
         Dim LEVCORR As Double
         LEVCORR = MainStartup.CurrentLevelDifference * 0.5
-        Intensity_Discrimination.DalroLix.NormalizeLevelToExpectedValue(Z, MainStartup.SignalLevel - LEVCORR)
+        Intensity_Discrimination.DalroLix.NormalizeLevelToExpectedValue(Z, Level - LEVCORR)
         Return Z
     End Function
 

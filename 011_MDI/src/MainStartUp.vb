@@ -12,7 +12,7 @@ Public Class MainStartup
     Public Ear As String = "L"
     Public Shared ApplicationRootDirectory As String
     Public SignalLevel As Double = 60
-    Public InitialDeviation As Double
+    Public Shared InitialDeviation As Double
     Public Threshold As Double
     Public ThresholdWasRun As Boolean = False
     Public FMModulationRate As Double = 2
@@ -33,7 +33,7 @@ Public Class MainStartup
     Public Subject As String
     Public MeasuredVoltage As Double
     Public SignalFileName As String
-    Public Shared TotalNofTurnpoints As Integer
+    Public Shared TotalNofTurnpoints As Integer = 8
     Public ThresholdMeasurementPresent As Boolean = False
     Public SettingsPresent As Boolean = False
     Public PreveiewPresent As Boolean = True
@@ -55,8 +55,8 @@ Public Class MainStartup
     Public NumberOfCOrrectAnswers As Integer
     Public SmallStep As Double = 1.25
     Public BigStep As Double = 1.5
-    Public TurnpointNumber As Integer
-    Public Deviation As Double
+    Public Shared TurnpointNumber As Integer
+    Public Shared Deviation As Double
     Public Shared Res() As Double
     Public Nazwa As String
 
@@ -273,6 +273,7 @@ Public Class MainStartup
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
         DalroLix.DecimalPointShapeChange()
         ' Must run before SoundCardFinding, whose multi-device branches depend on OSName.
         OperatingSystemDetection()
@@ -424,6 +425,7 @@ Public Class MainStartup
 
         Dim Delimiter As Char = " "
         Dim words() = OperatingSystemFullName.Split(Delimiter)
+        If OperatingSystemFullName = "Unix" Then words = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         Dim I As Integer
         Dim str As String = ""
         Dim dupa As String = words(2)
@@ -466,6 +468,7 @@ Public Class MainStartup
 
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
+        If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' OSName keeps its previous value when no case matched, so an unlisted system ends up
         ' here. Close and Exit do not leave this method early, and the caller continues.
         If Not OSName = "WIN-VISTA" And Not OSName = "WIN7" And Not OSName = "WINXP" And Not OSName = "WIN2000" And Not OSName = "WINDOWS 8" And Not OSName = "WIN8.1" And Not OSName = "WINDOWS 10" And Not OSName = "WINDOWS 11" Then
@@ -644,8 +647,9 @@ Public Class MainStartup
     ''' ModulationTrialSetupPresent makes the hover help ask the user to close the open trial form.
     ''' </summary>
     Public Sub ModulationTrialLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModulationTrialLabel.Click
-        Dim ModTrial As New ModulationTrial
-        ModTrial.Show()
+        ' The default instance, which the other forms address; its Load runs POCZ again from the start folder.
+        Directory.SetCurrentDirectory(Path.GetDirectoryName(ApplicationRootDirectory))
+        ModulationTrial.Show()
 
         Me.Hide()
         InputFileID = "#000001"

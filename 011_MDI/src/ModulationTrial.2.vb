@@ -157,7 +157,7 @@ Partial Public Class ModulationTrial
       ' Zero calibration values or an empty subject, ear or type fail here. The sampling rate must
       ' be exactly 48000.
       If ((MainStartup.HeadphonesEmits = 0.0) Or (MainStartup.Voltage = 0.0) Or (MainStartup.SamplingRate <> 48000) Or (MainStartup.MeasuredVoltage = 0.0) Or (MainStartup.ExperimentType = "") Or (MainStartup.Subject = "") _
-       Or (MainStartup.Ear = "") Or (MainStartup.SignalFrequency() = 0.0) Or (MainStartup.SignalLevel() = 0.0) Or (MainStartup.FMModulationRate < 0.0) Or (MainStartup.InitialDeviation < 0.0) Or (MainStartup.SignalDuration <= 0.0) Or _
+       Or (MainStartup.Ear = "") Or (MainStartup.SignalFrequency = 0.0) Or (MainStartup.SignalLevel = 0.0) Or (MainStartup.FMModulationRate < 0.0) Or (MainStartup.InitialDeviation < 0.0) Or (MainStartup.SignalDuration <= 0.0) Or _
        (MainStartup.isi = 0.0) Or (MainStartup.AMModulationRate < 0) Or (MainStartup.AMModulationDepth < 0) Or (MainStartup.AMFMPhaseShift < 0)) Then _
        Convert.ToDouble("")
       ' The signal type must be exactly "T" or "N", in upper case.
@@ -168,7 +168,7 @@ Partial Public Class ModulationTrial
         ' bandwidth spans 900 to 1100 Hz.
         If (MainStartup.NBBandwidth < 0.0) Or _
           (MainStartup.NBBandwidth > ((MainStartup.SamplingRate / 2.0) - 1.0)) Or _
-          (((MainStartup.SignalFrequency() + (0.5 * MainStartup.NBBandwidth)) > ((MainStartup.SamplingRate / 2.0) - 1.0)) Or ((MainStartup.SignalFrequency() - (0.5 * MainStartup.NBBandwidth)) <= 0.0)) _
+          (((MainStartup.SignalFrequency + (0.5 * MainStartup.NBBandwidth)) > ((MainStartup.SamplingRate / 2.0) - 1.0)) Or ((MainStartup.SignalFrequency - (0.5 * MainStartup.NBBandwidth)) <= 0.0)) _
                   Then Convert.ToDouble("")
       End If
       ' These exact strings are required, including the space in "2 AFC" and "3 AFC".

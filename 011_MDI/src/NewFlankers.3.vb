@@ -1,3 +1,4 @@
+Imports MDI.MainStartup
 Partial Public Class NewFlankers
     Inherits System.Windows.Forms.Form
 

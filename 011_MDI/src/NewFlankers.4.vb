@@ -1,5 +1,6 @@
 Option Strict Off
 Option Explicit On
+Imports MDI.MainStartup
 Partial Public Class NewFlankers
     Inherits System.Windows.Forms.Form
 

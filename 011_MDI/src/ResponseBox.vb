@@ -17,9 +17,9 @@ Public Class ResponseBox
         Dim ISItime As Integer
         Dim LocalNumberOfPairs As Integer
 
-        ' Button1 is shown when olek is True. It fills Turnpoints with random values and runs the
+        ' Button1 is shown when calrelin is True. It fills Turnpoints with random values and runs the
         ' end-of-test steps without any trials.
-        If ModulationTrial.olek = True Then
+        If ModulationTrial.calrelin = True Then
             Button1.Visible = True
         Else
             Button1.Visible = False
@@ -997,11 +997,12 @@ Public Class ResponseBox
             array(j2 + 3) = "Flanker Frequency (Hz)         " & array(j2 + 3)
             array(j2 + 4) = "Flanker Bandwidth (Hz)         " & array(j2 + 4)
             array(j2 + 5) = "Flanker Level (dB)             " & array(j2 + 5)
-            array(j2 + 6) = "Flanker Modulation Rate (Hz)   " & array(j2 + 7)
-            array(j2 + 7) = "Flanker AM Depth               " & array(j2 + 8)
-            array(j2 + 8) = "Flanker AM Deviation (Hz)      " & array(j2 + 9)
-            array(j2 + 9) = "AM-FM Phase Shift (degs)       " & array(j2 + 10)
-            array(j2 + 10) = "################################################################################### End"
+            array(j2 + 6) = "Flanker Modulation Type        " & array(j2 + 6)
+            array(j2 + 7) = "Flanker Modulation Rate (Hz)   " & array(j2 + 7)
+            array(j2 + 8) = "Flanker AM Depth               " & array(j2 + 8)
+            array(j2 + 9) = "Flanker FM Deviation (Hz)      " & array(j2 + 9)
+            array(j2 + 10) = "AM-FM Phase Shift (degs)       " & array(j2 + 10)
+            array(j2 + 11) = "################################################################################### End"
         End If
 
         ' Nazwa is a bare file name, so the file lands in the subject folder that is current here.

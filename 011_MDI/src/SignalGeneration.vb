@@ -617,7 +617,6 @@ Public Class SignalGeneration
             DurationInSamples = Int((MainStartup.SignalDuration + MainStartup.isi) * MainStartup.SamplingRate)
             ReDim SIG_D2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
-            XXX = 1
             If XXX = 1 Then
 
                 SIG_D2 = NarrowBandNoiseAM(MainStartup.AMModulationRate, MainStartup.AMDepthCurrent)
@@ -819,8 +818,8 @@ Public Class SignalGeneration
             For j = 1 To MainStartup.NumberOfFlankers
                 If NewFlankers.FlankerType(j) = "T" Then
 
-                    If NewFlankers.FlankerType(j) = "AM" Then NewFlankers.FlankerFMDeviation(j) = 0
-                    If NewFlankers.FlankerType(j) = "FM" Then NewFlankers.FlankerAMDepth(j) = 0
+                    If NewFlankers.FlankerModulationType(j) = "AM" Then NewFlankers.FlankerFMDeviation(j) = 0
+                    If NewFlankers.FlankerModulationType(j) = "FM" Then NewFlankers.FlankerAMDepth(j) = 0
                     ' This writes the shared MainStartup.HeadphonesLevelCorrection. After the loop
                     ' it holds the value for the last tonal flanker, and any later reader sees
                     ' that value.

@@ -45,6 +45,8 @@ Partial Public Class ModulationTrial
                 ' gives 0.5.
                 .SignalDuration = Convert.ToDouble(SignalDurationTextBox.Text) / 1000.0#
                 .isi = Convert.ToDouble(ISITextBox.Text) / 1000.0#
+                .SignalDuration_MS = Convert.ToDouble(SignalDurationTextBox.Text)
+                .isi_MS = Convert.ToDouble(ISITextBox.Text)
                 .SignalLevel = Convert.ToDouble(SignalLevelTextBox.Text)
                 .AMModulationDepth = Convert.ToDouble(MainStartup.AMModulationDepth)
                 .AMModulationRate = Convert.ToDouble(MainStartup.AMModulationRate)

@@ -198,9 +198,9 @@ Handles QuitBackButton.Click
         MainStartup.FrequencyDiscriminationTrialSetupPresent = False
         MainStartup.FMDepthDiscriminationTrialSetupPresent = True
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
+        MainStartup.Show()
         Me.Hide()
         Me.Close()
-        MainStartup.Show()
         MainStartup.EnableStartingForm()
     End Sub
 

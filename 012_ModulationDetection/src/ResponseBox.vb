@@ -17,7 +17,7 @@ Public Class ResponseBox
 
         Dim Numberofpairs As Integer = MainStartup.NumberOfPairs
         Me.Text = "Response Box : " & MainStartup.Method & " and " & MainStartup.Procedure & " procedure"
-        If ModulationTrial.calrelin = True Then
+        If ModulationTrial.olek = True Then
             Button1.Visible = True
 
         Else
@@ -1285,9 +1285,9 @@ Public Class ResponseBox
         MainStartup.Nazwa = MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Files.Length + 1) + ".out"
         s = " using " & MainStartup.Method & " and " & MainStartup.Procedure & "  decision rule."
         If MainStartup.ExperimentType = "FM_DL" Then
-            Wyniki_do_pliku(0) = "Modulation Detection software by TRW and DLN run at " & Date.Now
-        Else
             Wyniki_do_pliku(0) = "Difference limens for frequency modulation software by TRW and DLN run at " & Date.Now
+        Else
+            Wyniki_do_pliku(0) = "Modulation Detection software by TRW and DLN run at " & Date.Now
         End If
 
         If MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "FM_DL" Then
@@ -1338,8 +1338,8 @@ Public Class ResponseBox
 
 
             Wyniki_do_pliku(8) = "Signal level ........................ = " & MainStartup.SignalLevel & " dB SPL"
-            Wyniki_do_pliku(9) = "Stimulus duration ................... = " & MainStartup.SignalDuration & " ms"
-            Wyniki_do_pliku(10) = "Inter-stimuli interval .............. = " & MainStartup.isi & " ms"
+            Wyniki_do_pliku(9) = "Stimulus duration ................... = " & MainStartup.SignalDuration_MS & " ms"
+            Wyniki_do_pliku(10) = "Inter-stimuli interval .............. = " & MainStartup.isi_MS & " ms"
             Wyniki_do_pliku(11) = "Amplitude modulation rate ........... = " & MainStartup.AMModulationRate & " Hz"
             Wyniki_do_pliku(12) = "Signal rise/decay time .............. = " & MainStartup.RiseDecayTime & " ms"
             Wyniki_do_pliku(13) = "Starting amplitude modulation depth . = " & MainStartup.AMModulationDepth
@@ -1352,8 +1352,8 @@ Public Class ResponseBox
 
 
             Wyniki_do_pliku(6) = "Signal level ........................ = " & MainStartup.SignalLevel & " dB SPL"
-            Wyniki_do_pliku(7) = "Stimulus duration ................... = " & MainStartup.SignalDuration & " ms"
-            Wyniki_do_pliku(8) = "Inter-stimuli interval .............. = " & MainStartup.isi & " ms"
+            Wyniki_do_pliku(7) = "Stimulus duration ................... = " & MainStartup.SignalDuration_MS & " ms"
+            Wyniki_do_pliku(8) = "Inter-stimuli interval .............. = " & MainStartup.isi_MS & " ms"
             Wyniki_do_pliku(9) = "Amplitude modulation rate ........... = " & MainStartup.AMModulationRate & " Hz"
             Wyniki_do_pliku(10) = "Starting amplitude modulation depth . = " & MainStartup.AMModulationDepth
 
@@ -1368,8 +1368,8 @@ Public Class ResponseBox
 
             Wyniki_do_pliku(6) = "Signal frequency .................... = " & MainStartup.SignalFrequency & " Hz"
             Wyniki_do_pliku(7) = "Signal level ........................ = " & MainStartup.SignalLevel & " dB SPL"
-            Wyniki_do_pliku(8) = "Stimulus duration ................... = " & MainStartup.SignalDuration & " ms"
-            Wyniki_do_pliku(9) = "Inter-stimuli interval .............. = " & MainStartup.isi & " ms"
+            Wyniki_do_pliku(8) = "Stimulus duration ................... = " & MainStartup.SignalDuration_MS & " ms"
+            Wyniki_do_pliku(9) = "Inter-stimuli interval .............. = " & MainStartup.isi_MS & " ms"
             Wyniki_do_pliku(10) = "Frequency modulation rate ........... = " & MainStartup.FMModulationRate & " Hz"
             Wyniki_do_pliku(11) = "Starting deviation .................. = " & MainStartup.InitialDeviation & " Hz"
             Wyniki_do_pliku(12) = "Signal rise/decay time .............. = " & MainStartup.RiseDecayTime & " ms"
@@ -1382,8 +1382,8 @@ Public Class ResponseBox
 
             Wyniki_do_pliku(6) = "Signal frequency .................... = " & MainStartup.SignalFrequency & " Hz"
             Wyniki_do_pliku(7) = "Signal level ........................ = " & MainStartup.SignalLevel & " dB SPL"
-            Wyniki_do_pliku(8) = "Stimulus duration ................... = " & MainStartup.SignalDuration & " ms"
-            Wyniki_do_pliku(9) = "Inter-stimuli interval .............. = " & MainStartup.isi & " ms"
+            Wyniki_do_pliku(8) = "Stimulus duration ................... = " & MainStartup.SignalDuration_MS & " ms"
+            Wyniki_do_pliku(9) = "Inter-stimuli interval .............. = " & MainStartup.isi_MS & " ms"
             Wyniki_do_pliku(10) = "Frequency modulation rate ........... = " & MainStartup.FMModulationRate & " Hz"
             Wyniki_do_pliku(11) = "Base frequency deviation ............ = " & MainStartup.BaseFrequencyDeviation & " Hz"
 

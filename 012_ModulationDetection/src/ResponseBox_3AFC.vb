@@ -11,7 +11,7 @@ Imports Modulation_Detection.MainStartup
 ''' <summary>
 ''' Three-interval forced-choice response window. Each trial plays one buffer holding three
 ''' intervals, lights them in turn, then waits for a click or a NumPad1 to NumPad3 answer. Answers
-''' update Deviation for FM, or AMDepthCurrent otherwise, through a one-up, two- or three-down
+''' update Deviation for FM, DifferenceDeviation for FM_DL, or AMDepthCurrent otherwise, through a one-up, two- or three-down
 ''' staircase, and store reversal levels in Turnpoints.
 ''' </summary>
 Public Class ResponseBox_3AFC
@@ -42,7 +42,7 @@ Public Class ResponseBox_3AFC
 
       Me.Text = "Response Box : " & MainStartup.Method & " and " & MainStartup.Procedure & " procedure"
 
-      If ModulationTrial.calrelin = True Then
+      If ModulationTrial.olek = True Then
          Button1.Visible = True
       Else
          Button1.Visible = False
@@ -585,6 +585,8 @@ Public Class ResponseBox_3AFC
                   If MainStartup.ExperimentType = "FM" Then
                      Turnpoints(TurnpointNumber) = Deviation
                      Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(Math.Round(Turnpoints(TurnpointNumber), 2)) & "  Hz")
+                  ElseIf MainStartup.ExperimentType = "FM_DL" Then
+                     Turnpoints(TurnpointNumber) = DifferenceDeviation
                   Else
                      Turnpoints(TurnpointNumber) = AMDepthCurrent
                      ' AM depth is stored as a fraction and logged times 100 as a percent, e.g.
@@ -595,6 +597,8 @@ Public Class ResponseBox_3AFC
                   MainStartup.NumberOfCOrrectAnswers = 0
                   If MainStartup.ExperimentType = "FM" Then
                      Deviation = Deviation / StepSizeFactor
+                  ElseIf MainStartup.ExperimentType = "FM_DL" Then
+                     DifferenceDeviation = DifferenceDeviation / StepSizeFactor
                   Else
                      AMDepthCurrent = AMDepthCurrent / StepSizeFactor
                      Console.WriteLine("1.MainStartup.AMDepthCurrent = " & MainStartup.AMDepthCurrent)
@@ -603,6 +607,8 @@ Public Class ResponseBox_3AFC
                Else
                   If MainStartup.ExperimentType = "FM" Then
                      Deviation = Deviation / StepSizeFactor
+                  ElseIf MainStartup.ExperimentType = "FM_DL" Then
+                     DifferenceDeviation = DifferenceDeviation / StepSizeFactor
                   Else
                      AMDepthCurrent = AMDepthCurrent / StepSizeFactor
                      Console.WriteLine("1.MainStartup.AMDepthCurrent = " & MainStartup.AMDepthCurrent)
@@ -635,6 +641,8 @@ Public Class ResponseBox_3AFC
                   If MainStartup.ExperimentType = "FM" Then
                      Turnpoints(TurnpointNumber) = Deviation
                      Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(Math.Round(Turnpoints(TurnpointNumber), 2)) & "  Hz")
+                  ElseIf MainStartup.ExperimentType = "FM_DL" Then
+                     Turnpoints(TurnpointNumber) = DifferenceDeviation
                   Else
                      Turnpoints(TurnpointNumber) = AMDepthCurrent
                      Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(Math.Round(Turnpoints(TurnpointNumber) * 100, 2)) & "  %")
@@ -650,6 +658,8 @@ Public Class ResponseBox_3AFC
                      If MainStartup.ExperimentType = "FM" Then
                         Turnpoints(TurnpointNumber) = Deviation
                         Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(Math.Round(Turnpoints(TurnpointNumber), 2)) & "  Hz")
+                     ElseIf MainStartup.ExperimentType = "FM_DL" Then
+                        Turnpoints(TurnpointNumber) = DifferenceDeviation
                      Else
                         Turnpoints(TurnpointNumber) = AMDepthCurrent
                         Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(Math.Round(Turnpoints(TurnpointNumber) * 100, 2)) & "  %")
@@ -671,6 +681,8 @@ Public Class ResponseBox_3AFC
 
             If MainStartup.ExperimentType = "FM" Then
                Deviation = Deviation * StepSizeFactor
+            ElseIf MainStartup.ExperimentType = "FM_DL" Then
+               DifferenceDeviation = DifferenceDeviation * StepSizeFactor
             Else
                Console.WriteLine("2.MainStartup.AMDepthCurrent = " & MainStartup.AMDepthCurrent)
                AMDepthCurrent = AMDepthCurrent * StepSizeFactor

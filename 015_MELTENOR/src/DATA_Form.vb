@@ -100,7 +100,7 @@ Public Class DATA_Form
                     Catch
                         ' Rejected entries become 0.
                         .CurrentCell.Value = 0
-                        MELTENOR.Pl(n + 1) = .CurrentCell.Value
+                        MELTENOR.Pl(.CurrentCell.RowIndex + 1) = .CurrentCell.Value
                     End Try
                 End If
                 If .CurrentCell.ColumnIndex = 1 Then
@@ -115,7 +115,7 @@ Public Class DATA_Form
 
                     Catch
                         .CurrentCell.Value = 0
-                        MELTENOR.Pu(n + 1) = .CurrentCell.Value
+                        MELTENOR.Pu(.CurrentCell.RowIndex + 1) = .CurrentCell.Value
                     End Try
                 End If
                 If .CurrentCell.ColumnIndex = 2 Then
@@ -130,7 +130,7 @@ Public Class DATA_Form
 
                     Catch
                         .CurrentCell.Value = 0
-                        MELTENOR.Threshold(n + 1) = .CurrentCell.Value
+                        MELTENOR.Threshold(.CurrentCell.RowIndex + 1) = .CurrentCell.Value
                     End Try
                 End If
 

@@ -322,6 +322,7 @@ Partial Public Class DalroLix
         ' The third word of the full name decides the version, so "Microsoft Windows 10 Pro" gives
         ' "10". A name with fewer than three words throws IndexOutOfRangeException.
         Dim OSN_SPLIT() As String = MELTENOR.OperatingSystemFullName.Split(" "c)
+        If MELTENOR.OperatingSystemFullName = "Unix" Then OSN_SPLIT = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         Dim OSN_VER As String = ""
         Dim XXX As String = OSN_SPLIT(2)
         ' Words longer than five characters are cut to their first five before matching.
@@ -357,6 +358,7 @@ Partial Public Class DalroLix
                 MELTENOR.OSName = "WINDOWS 11"
                 MELTENOR.SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\" & "sndvol.exe"
         End Select
+        If MELTENOR.OperatingSystemFullName = "Unix" Then MELTENOR.SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' A name that matched no Case above shows the message, then closes the form and the
         ' application.
         If MELTENOR.OSName <> "WIN-VISTA" And MELTENOR.OSName <> "WIN7" And MELTENOR.OSName <> "WINXP" And MELTENOR.OSName <> "WIN2000" And MELTENOR.OSName <> "WIN8.1" And MELTENOR.OSName <> "WINDOWS 8" And MELTENOR.OSName <> "WINDOWS 10" And MELTENOR.OSName <> "WINDOWS 11" Then

@@ -71,6 +71,27 @@ Public Class MELTENOR
     Public Shared sclX, sclY As Single
     Public Shared True_ResX, True_ResY As Single
 
+    ''' <summary>
+    ''' Sets sclX and sclY, the ratio of the desktop's true resolution to the screen bounds that
+    ''' Windows reports when it scales the display.
+    ''' </summary>
+    Public Shared Sub MyResolution()
+        Dim screenGraphics As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+        hdc = screenGraphics.GetHdc()
+        Try
+            True_ResX = GetDeviceCaps(hdc, DESKTOPHORZRES)
+            True_ResY = GetDeviceCaps(hdc, DESKTOPVERTRES)
+            sclX = Math.Round(True_ResX / Screen.PrimaryScreen.Bounds.Width, 2)
+            sclY = Math.Round(True_ResY / Screen.PrimaryScreen.Bounds.Height, 2)
+        Catch ex As Exception ' gdi32 is not there under Mono: the screen is taken as unscaled
+            sclX = 1
+            sclY = 1
+        Finally
+            screenGraphics.ReleaseHdc(hdc)
+            screenGraphics.Dispose()
+        End Try
+    End Sub
+
 
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     ''''''''''''''''''''''''''''''''''''''''''
@@ -166,6 +187,7 @@ Public Class MELTENOR
             End If
 
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
         DalroLix.DecimalPointShapeChange()
         DalroLix.OperatingSystemDetection()
@@ -771,7 +793,7 @@ Public Class MELTENOR
             '''
             CentreFrequency = Convert.ToDouble(CentreFrequencyTextBox.Text)
             RelativeBandwidth = Convert.ToDouble(RelativeBandwidthTextBox.Text)
-            If Not (CorrectionTypeComboBox.SelectedText <> "elc" And CorrectionTypeComboBox.SelectedText <> "none") Then Convert.ToDouble("")
+            If CorrectionTypeComboBox.SelectedItem <> "elc" And CorrectionTypeComboBox.SelectedItem <> "none" Then Convert.ToDouble("")
             InitialPValues = Convert.ToDouble(InitialPValuesTextBox.Text)
             DynamicRange = Convert.ToDouble(DynamicRangeTextBox.Text)
 
@@ -831,17 +853,18 @@ Public Class MELTENOR
         IP = 0
         Dim lty As Integer
         Dim line(200) As String
-        ' The executable, ##.in and ##.out are relative names in ApplicationRootDirectory. ##.in
+        ' ##.in and ##.out are relative names in ApplicationRootDirectory, the executable there is
+        ' named by its full path. ##.in
         ' is the copy that SaveInputData last wrote, so running this without a fresh save fits the
         ' previous data.
-        LInPut = "ROEX3_CALRELIN.exe -i " & InTextFile & " -o " & OutTextFile
+        LInPut = Chr(34) & ApplicationRootDirectory & "\ROEX3_CALRELIN.exe" & Chr(34) & " -i " & InTextFile & " -o " & OutTextFile
 
         '''''' Creating of  .bat  file for manual testing of .exe program
 
         File.WriteAllText("##.bat", LInPut) 'bat file containing direct commend to run .exe file
         ''''''''''''''''''''''
 
-        IP = Shell("##.bat", AppWinStyle.MinimizedFocus, False) '' This doesn't work properly due to differences in execution time. cmd also has to run and is visible for user.
+        IP = Shell(LInPut, AppWinStyle.MinimizedFocus, False) '' The program is started directly (by its full path), without cmd; WaitForProcessEnd waits for it.
 
         ExtraFunctionsROEX.WaitForProcessEnd(IP)
         '''''''''''''''''''''''''''''''' Reading of output file
@@ -1144,8 +1167,8 @@ Public Class MELTENOR
         ' no file is deleted or destroyed (removed) its content will be safe
 
         Directory.SetCurrentDirectory(ApplicationRootDirectory)
-        If Not Directory.Exists("Input_data") Then Directory.CreateDirectory("Input_data")
-        Directory.SetCurrentDirectory("Input_data")
+        If Not Directory.Exists("Input_Data") Then Directory.CreateDirectory("Input_Data")
+        Directory.SetCurrentDirectory("Input_Data")
 
         If Not Directory.Exists("AFExample") Then Directory.CreateDirectory("AFExample")
         Directory.SetCurrentDirectory("AFExample")

@@ -9,7 +9,7 @@ Partial Public Class Trial
     ''' Loads an extra-signal .in file into AddSigs and the text boxes, showing only the fields the
     ''' named signal type uses.
     ''' </summary>
-    Private Sub AWLoadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AWLoadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AWLoadButton.Click
         ' Puts the working directory back at the application root, since the save handlers and the
         ' file dialogs can move it.
         System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
@@ -206,7 +206,7 @@ Partial Public Class Trial
     ''' The hint is chosen from the check state at hover time, so it describes what the next click
     ''' will do.
     ''' </summary>
-    Private Sub WicherCheckBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WicherCheckBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles WicherCheckBox.MouseHover
         If WicherCheckBox.Checked = False Then
             HelpLabel.Text = "Check the box on the left hand side to apply " & vbCrLf & _
                         "additional signal to the opposite ear."
@@ -216,14 +216,14 @@ Partial Public Class Trial
                        " in the opposite ear"
         End If
     End Sub
-    Private Sub WicherCheckBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WicherCheckBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles WicherCheckBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
-    Private Sub AWLoadButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AWLoadButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AWLoadButton.MouseHover
         HelpLabel.Text = "Press this button to load parameters of the" & vbCrLf & _
                     "additional signal  stored on a hard drive."
     End Sub
-    Private Sub AWLoadButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AWLoadButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AWLoadButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
     Private Sub AWSaveButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -231,18 +231,18 @@ Partial Public Class Trial
     Private Sub AWSaveButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         HelpLabel.Text = ""
     End Sub
-    Private Sub WicherComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WicherComboBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles WicherComboBox.MouseHover
         HelpLabel.Text = "This is a selector of an additional signal" & vbCrLf & _
                         "in the opposite ear."
     End Sub
-    Private Sub WicherComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WicherComboBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles WicherComboBox.MouseLeave
         HelpLabel.Text = ""
     End Sub
     ''' <summary>
     ''' Writes the main test settings in a fixed 23-line layout: header, hardware, subject and
     ''' signal, noise, one optional noise section and an end marker.
     ''' </summary>
-    Private Sub SaveAsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsButton.Click
         Dim SaveOf As New SaveFileDialog
         SaveOf.Filter = "Input Files|*.in"
         SaveOf.InitialDirectory = SWPTC_MAIN.ApplicationRootDirectory & "\in_data"
@@ -301,10 +301,11 @@ Partial Public Class Trial
     ''' Writes the extra-signal parameters as a header, the signal name and the values of the
     ''' visible boxes, one per line, in the order the load handler reads them back.
     ''' </summary>
-    Private Sub AWSaveAsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AWSaveAsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AWSaveAsButton.Click
         Dim SaveOf As New SaveFileDialog
-        ' Relative to the current working directory, which at this point need not be the
-        ' application root.
+        ' Relative to the application root, so that a save left unfinished (refused, cancelled or
+        ' "Any other") does not make the next one nest AW_in_data in AW_in_data.
+        System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
         If Not System.IO.Directory.Exists("AW_in_data") Then
             System.IO.Directory.CreateDirectory("AW_in_data")
         End If
@@ -460,20 +461,20 @@ Partial Public Class Trial
             Case "Any other"
         End Select
     End Sub
-    Private Sub SaveAsButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsButton.MouseHover
         HelpLabel.Text = "Press this button to save input data. Note that all" & vbCrLf & _
                          "fields must be correctly filed in. Initial name of the" & vbCrLf & _
                          "file will be  composed automatically based on the" & vbCrLf & _
                          "subject name. However it may be changed."
     End Sub
-    Private Sub SaveAsButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
-    Private Sub AWSaveAsButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AWSaveAsButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AWSaveAsButton.MouseHover
         HelpLabel.Text = "Press this button to save parameters of the" & vbCrLf & _
                            "additional signal on a hard drive."
     End Sub
-    Private Sub AWSaveAsButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AWSaveAsButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AWSaveAsButton.MouseLeave
         HelpLabel.Text = ""
     End Sub
 #End Region
@@ -483,7 +484,7 @@ Partial Public Class Trial
     ''' hides its group and unchecks its box, which raises that box's CheckedChanged if it was
     ''' checked. Turning TEN off does not bring low-pass back.
     ''' </summary>
-    Private Sub TENSPLNoiseCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TENSPLNoiseCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TENSPLNoiseCheckBox.CheckedChanged
         If TENSPLNoiseCheckBox.Checked = True Then
             SWPTC_MAIN.TENSPLNoisePresent = True
             TENSPLNoiseParametersGroupBox.Visible = True

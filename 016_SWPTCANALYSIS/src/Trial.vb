@@ -31,6 +31,27 @@ Partial Public Class Trial
 #Region "Low-noise-noise panel events handlers"
 
     ''' <summary>
+    ''' Low-pass noise and TEN (SPL) noise exclude each other, as in
+    ''' TENSPLNoiseCheckBox_CheckedChanged: turning low-pass noise on turns TEN off.
+    ''' </summary>
+    Private Sub LowPassNoisePresentCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LowPassNoisePresentCheckBox.CheckedChanged
+        If LowPassNoisePresentCheckBox.Checked = True Then
+            SWPTC_MAIN.LowPassNoisePresent = True
+            GroupBox2.Visible = True
+            SWPTC_MAIN.TENSPLNoisePresent = False
+            TENSPLNoiseParametersGroupBox.Visible = False
+            TENSPLNoiseCheckBox.Checked = False
+        Else
+            SWPTC_MAIN.LowPassNoisePresent = False
+            GroupBox2.Visible = False
+        End If
+    End Sub
+    Private Sub LBNCutOffFrequencyTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LBNCutOffFrequencyTextBox.MouseHover
+        HelpLabel.Text = "Enter the cutoff frequency (Hz) of the lowpass noise."
+        Me.LBNCutOffFrequencyTextBox.ReadOnly = False
+    End Sub
+
+    ''' <summary>
     ''' Editing follows the pointer, not keyboard focus. Hovering makes a box writable, and leaving
     ''' makes it read-only again and checks whatever it holds. An entry takes effect only once the
     ''' pointer has left the box.
@@ -430,5 +451,98 @@ Partial Public Class Trial
             Case Is = "Any other"
         End Select
     End Sub
+    Private Sub AddSigsTextBox4_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddSigsTextBox4.MouseLeave
+        HelpLabel.Text = ""
+        Select Case SWPTC_MAIN.SelectiononOfAdditionalSignals
+            Case Is = "AM Band of Noise"
+                If DalroLix.NumericTextBoxChecking(0, 1000, sender) <> "" Then
+                    AddSigs.AMRateOfAddedNoise = Convert.ToDouble(Me.AddSigsTextBox4.Text)
+                End If
+            Case Is = "AM Tone"
+                If DalroLix.NumericTextBoxChecking(0, 1, sender) <> "" Then
+                    AddSigs.AMDepthOfAddedTone = Convert.ToDouble(Me.AddSigsTextBox4.Text)
+                End If
+            Case Is = "FM Tone"
+                If DalroLix.NumericTextBoxChecking(0, SWPTC_MAIN.SamplingRate / 2 - 1, sender) <> "" Then
+                    AddSigs.FrequencyDeviationOfAddedTone = Convert.ToDouble(Me.AddSigsTextBox4.Text)
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The fifth box is used only by the AM band of noise, for its AM depth.
+    ''' </summary>
+    Private Sub AddsigsTextBox5_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddsigsTextBox5.MouseHover
+        If SWPTC_MAIN.SelectiononOfAdditionalSignals = "AM Band of Noise" Then
+            With AddsigsTextBox5
+                .ReadOnly = False
+                .Select()
+                HelpLabel.Text = "Enter the AM depth of the AM band"
+            End With
+        End If
+    End Sub
+    Private Sub AddsigsTextBox5_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddsigsTextBox5.MouseLeave
+        HelpLabel.Text = ""
+        If SWPTC_MAIN.SelectiononOfAdditionalSignals = "AM Band of Noise" Then
+            If DalroLix.NumericTextBoxChecking(0, 1, sender) <> "" Then
+                AddSigs.AMDepthOfAddedNoise = Convert.ToDouble(Me.AddsigsTextBox5.Text)
+            End If
+        End If
+    End Sub
+#End Region
+#Region "Validation"
+
+    ''' <summary>
+    ''' Checks the settings SaveAsButton writes: a subject usable as a file name, the ear, the signal
+    ''' and the swept noise within the sampling rate's and the calibration's limits, and the values of
+    ''' the chosen extra noise. The first fault is shown and False returned.
+    ''' </summary>
+    Public Function InputDataValidation() As Boolean
+        Dim Fault As String = ""
+        Dim Nyquist As Double = SWPTC_MAIN.SamplingRate / 2
+        If SWPTC_MAIN.Subject = "" Or SWPTC_MAIN.Subject.IndexOfAny(System.IO.Path.GetInvalidFileNameChars()) >= 0 Then
+            Fault = "subject name"
+        ElseIf UCase(SWPTC_MAIN.Ear) <> "R" And UCase(SWPTC_MAIN.Ear) <> "L" Then
+            Fault = "ear (R or L)"
+        ElseIf SWPTC_MAIN.SignalFrequency <= 0 Or SWPTC_MAIN.SignalFrequency >= Nyquist Then
+            Fault = "signal frequency"
+        ElseIf SWPTC_MAIN.SignalDuration <= 0 Or SWPTC_MAIN.isi <= 0 Then
+            Fault = "signal duration and inter-stimulus interval"
+        ElseIf SWPTC_MAIN.SignalLevel < SWPTC_MAIN.MinLevelForSine Or SWPTC_MAIN.SignalLevel > SWPTC_MAIN.MaxLevelForSine Then
+            Fault = "signal level"
+        ElseIf SWPTC_MAIN.LFrequency <= 0 Or SWPTC_MAIN.LFrequency >= SWPTC_MAIN.HFrequency Or SWPTC_MAIN.HFrequency >= Nyquist Then
+            Fault = "lowest and highest centre frequency of the noise"
+        ElseIf SWPTC_MAIN.Bandwidth <= 0 Or SWPTC_MAIN.NoiseDuration <= 0 Or SWPTC_MAIN.NoiseRate <= 0 Then
+            Fault = "bandwidth, duration and rate of the noise"
+        ElseIf SWPTC_MAIN.InitialNoiseLevel > SWPTC_MAIN.MaxLevelForNoise Then
+            Fault = "initial level of the noise"
+        ElseIf SWPTC_MAIN.LowPassNoisePresent And (LBNCutOffFrequencyTextBox.Text = "" Or LBNTotalLevelTextBox.Text = "") Then
+            Fault = "cutoff frequency and level of the lowpass noise"
+        ElseIf SWPTC_MAIN.TENSPLNoisePresent And TENLevelTextBox.Text = "" Then
+            Fault = "level of the TEN (SPL) noise"
+        End If
+        If Fault = "" Then Return True
+        MsgBox("Check the " & Fault & ".", MsgBoxStyle.OkOnly, "SWPTC warning message")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Checks that every box shown for the chosen additional signal holds a number, and for a band
+    ''' of noise that the lower cutoff lies below the higher one.
+    ''' </summary>
+    Public Function AWInputDataValidation() As Boolean
+        For Each Box As TextBox In {AddSigSTextBox1, AddSigsTextBox2, AddsigsTextBox3, AddSigsTextBox4, AddsigsTextBox5, AddsigsTextBox6, AddSigsTextBox7}
+            If Box.Visible And Not IsNumeric(Box.Text) Then
+                MsgBox("Fill in every field of the " & SWPTC_MAIN.SelectiononOfAdditionalSignals & " first.", MsgBoxStyle.OkOnly, "SWPTC warning message")
+                Return False
+            End If
+        Next
+        If (SWPTC_MAIN.SelectiononOfAdditionalSignals = "Band of Noise" Or SWPTC_MAIN.SelectiononOfAdditionalSignals = "AM Band of Noise") _
+            And AddSigs.LowCutoffFrequencyOfBandOfNoise >= AddSigs.HighCutoffFrequencyOfBandOfNoise Then
+            MsgBox("The lower cutoff frequency must lie below the higher one.", MsgBoxStyle.OkOnly, "SWPTC warning message")
+            Return False
+        End If
+        Return True
+    End Function
 #End Region
 End Class

@@ -8,9 +8,9 @@ Public Class Masking
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         TFS1.SettingsToolStripMenuItem1.Enabled = True
-        TFS1.ABSTHToolStripMenuItem1.Enabled = True
-        TFS1.HelpToolStripMenuItem.Enabled = True
-        TFS1.MaskingToolStripMenuItem1.Enabled = True
+        TFS1.ABSTHToolStripMenuItem2.Enabled = True
+        TFS1.HelpToolStripMenuItem4.Enabled = True
+        TFS1.MaskingToolStripMenuItem2.Enabled = True
         TFS1.Visible = True
         ' Hidden, not closed, so the form keeps its entries.
         Me.Visible = False

@@ -244,6 +244,10 @@ Partial Public Class TFS1
                 ' The HDC has to be released before the Graphics object is disposed in the Finally
                 ' block.
                 screenGraphics.ReleaseHdc(hdc)
+            Catch ex As Exception ' gdi32 is not there under Mono: the screen is taken as unscaled
+                screenGraphics.ReleaseHdc(hdc)
+                sclX = 1
+                sclY = 1
             Finally
                 If Not screenGraphics Is Nothing Then screenGraphics.Dispose()
             End Try
@@ -262,6 +266,13 @@ Partial Public Class TFS1
             Application.Exit()
         End If
 
+    End Sub
+    ''' <summary>
+    ''' The true screen resolution, from the scale factors Form1_Load found.
+    ''' </summary>
+    Sub MyResolution()
+        True_ResX = sclX * Screen.PrimaryScreen.Bounds.Width
+        True_ResY = sclY * Screen.PrimaryScreen.Bounds.Height
     End Sub
     Private Sub QuitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitButton.Click
         'End of the program, go back to main menu

@@ -196,8 +196,8 @@ Partial Public Class TFS1
                 START()
             Else
                 ' Outside practice, the test starts only if the save handler has set
-                ' InitialChoice.DataHasBeenSaved.
-                If InitialChoice.DataHasBeenSaved Then START()
+                ' InitialChoice.DataHasBeenSaved, or the run's block comes from a loaded multi-run file.
+                If InitialChoice.DataHasBeenSaved Or MultiRunExperiment Then START()
             End If
 
         Catch ex As Exception

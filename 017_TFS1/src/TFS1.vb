@@ -15,10 +15,6 @@ Partial Public Class TFS1
     Public Const DESKTOPHORZRES As Integer = 118
     Declare Function GetDeviceCaps Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal nIndex As Integer) As Integer
     Declare Function SetDeviceCaps Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal nIndex As Integer) As Integer
-    ''' <summary>
-    ''' Carriage return followed by line feed, the Windows line break.
-    ''' </summary>
-    Private Const CR As String = vbCr & vbLf
     Public LengthOfTheSignal As Integer
     'properties and subroutines
     Public Shared LowestComponentInPassband As Double

@@ -164,10 +164,10 @@ Public Class TFS1FinalRes
         ' Built from the same serial number as FILE_NAME, so the plot image and the .out file
         ' share a base name.
         JPEG_Name = Convert.ToString(System.IO.Directory.GetCurrentDirectory) + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".jpg"
-        JPEG_Name_INFO = "...\TFS1\output_data\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".jpg"
+        JPEG_Name_INFO = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".jpg"
         TextBox1.ReadOnly = False
         TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
-        TFS1.TFS1_Type1_nazwa = InitialChoice.ApplicationRootDirectory + "\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
+        TFS1.TFS1_Type1_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
         TextBox1.ReadOnly = True
 
         ' making the contents of output data file
@@ -192,10 +192,6 @@ Public Class TFS1FinalRes
             Line(4) = "Fundamental frequency ............... = not used"
             Line(5) = "Carrier frequency ................... = " & InitialChoice.CarrierFrequencyOfAM & " Hz"
             Line(6) = "Number of components within passband  = not used"
-        Else
-            Line(4) = "Fundamental frequency ............... = " + TFS1.FundamentalFrequency + " Hz"
-            Line(5) = "Freq. of lowest component in passband = " & TFS1.LowestComponentInPassband & " Hz"
-            Line(6) = "Number of components within passband  = " + Convert.ToString(TFS1.NoOfComponentsWithinPassband)
         End If
         Line(7) = "Signal level ........................ = " + TFS1.SignalLevel + " dB SPL"
         Line(8) = "Stimulus duration ................... = " & TFS1.sig_dur_TFS1_MS & " ms"
@@ -358,7 +354,7 @@ Public Class TFS1FinalRes
         'each time when results are saved in the same folder the serial number for a given date is one unit greater than
         'the number of all files with the same date that are in the folder.
         FILE_NAME = TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
-        TFS1.TFS1_Type2_nazwa = InitialChoice.ApplicationRootDirectory + "\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
+        TFS1.TFS1_Type2_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
         TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
         ' making the contents of output data file
 
@@ -494,8 +490,8 @@ Public Class TFS1FinalRes
         ' Visible = False set above.
         TFS1.BreakButton.Visible = True
         TFS1.BreakButton.Enabled = True
-        TFS1.ABSTHToolStripMenuItem3.Enabled = True
-        TFS1.MaskingToolStripMenuItem3.Enabled = True
+        TFS1.ABSTHToolStripMenuItem2.Enabled = True
+        TFS1.MaskingToolStripMenuItem2.Enabled = True
         TFS1.SettingsToolStripMenuItem3.Enabled = True
         ResponseBox.GreenSliderOff()
         TFS1.OverTextBox.Visible = False

@@ -61,8 +61,8 @@ Public Class TFS1Plot
 
         ResponseBox.GreenSliderOff()
 
-        TFS1.ABSTHToolStripMenuItem3.Enabled = True
-        TFS1.MaskingToolStripMenuItem3.Enabled = True
+        TFS1.ABSTHToolStripMenuItem2.Enabled = True
+        TFS1.MaskingToolStripMenuItem2.Enabled = True
         TFS1.SettingsToolStripMenuItem3.Enabled = True
 
 
@@ -273,7 +273,7 @@ Public Class TFS1Plot
         ' CopyFromScreen takes whatever pixels are on screen at the form's place, so the form must
         ' be showing and not covered. TopMost on the form keeps it in front.
         g2.CopyFromScreen(CInt(Me.Location.X * TFS1.sclX), CInt(Me.Location.Y * TFS1.sclY), 0, 0, bmp.Size, CopyPixelOperation.SourceCopy)
-        bmp.Save(TFS1FinalRes.JPEG_Name, System.Drawing.Imaging.ImageFormat.Jpeg)
+        bmp.Save(TFS1FinalRes.JPEG_Name.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg) ' GDI+ under Mono takes no "\" in a path
 
     End Sub
     ''' <summary>

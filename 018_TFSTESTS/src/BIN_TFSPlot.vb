@@ -255,7 +255,7 @@ Public Class BIN_TFSPlot
         ' CopyFromScreen takes whatever pixels are on screen at the form's place, so the form must
         ' be showing and not covered. TopMost on the form keeps it in front.
         g2.CopyFromScreen(CInt(Me.Location.X * BIN_MAIN.sclX), CInt(Me.Location.Y * BIN_MAIN.sclY), 0, 0, bmp.Size, CopyPixelOperation.SourceCopy)
-        bmp.Save(BIN_TFSFinalRes.JPEG_Name, System.Drawing.Imaging.ImageFormat.Jpeg)
+        bmp.Save(BIN_TFSFinalRes.JPEG_Name.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg) ' GDI+ under Mono takes no "\" in a path
 
     End Sub
     ''' <summary>

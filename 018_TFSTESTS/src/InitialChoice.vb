@@ -245,6 +245,16 @@ Public Class InitialChoice
     Public Sub InitialChoice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
+    ' BIN_MAIN hides itself and shows this form when the mixer set-up fails: back to the test, or quit.
+    Private Sub TFS_LFButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TFS_LFButton.Click
+        Me.Hide()
+        BIN_MAIN.Show()
+    End Sub
+
+    Private Sub QuitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitButton.Click
+        Application.Exit()
+    End Sub
+
 #Region "MIXER SECTION"
     ''' <summary>
     ''' This returns True only when VOL_SLIDERS.TXT exists and a mixer is present. The first two

@@ -1,0 +1,238 @@
+Imports Microsoft.DirectX.DirectSound
+Imports System.Runtime.InteropServices
+Imports System.Runtime
+Imports System.IO
+''' <summary>
+''' 016's copy of 014_Psychoacoustics' Calibration window, pointed at SWPTC_MAIN: plays the 1 kHz
+''' tone, takes the measured voltage, saves the mixer volumes and calib.txt, and sets the level
+''' limits held in SWPTC_MAIN.
+''' </summary>
+Public Class Calibration
+    '----------------------------------------------------
+    Const TwoPi As Double = 3.14159265358979 * 2
+    Public SoundDevice As Device
+    Public SignalBuffer As SecondaryBuffer
+    Public MixerProcess As New Process
+    Public InitiaLWaveVolume As Integer
+    Public InitiaLWaveVolumeHasChanged As Boolean = False
+
+    Public Sub Calibration_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory() + "\calib.txt") = True Then
+            Dim VOLStr As String
+            VOLStr = System.IO.File.ReadAllText(System.IO.Directory.GetCurrentDirectory() + "\calib.txt")
+            ' calib.txt must hold one number in the current culture's format; CDbl throws
+            ' otherwise and Load has no handler.
+            SWPTC_MAIN.MeasuredVoltage = CDbl(VOLStr)
+            MeasuredVoltageTextBox.Text = System.Convert.ToString(SWPTC_MAIN.MeasuredVoltage)
+        End If
+        ' Editing is unlocked only while the mouse hovers over the box; the value reaches
+        ' MeasuredVoltage on MouseLeave.
+        MeasuredVoltageTextBox.ReadOnly = True
+    End Sub
+    Private Sub VASTARTButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VASTARTButton.Click
+        '-------------------------------------------------------
+
+        System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
+        ' Int(10 * SamplingRate) is the upper bound, so the array holds one extra element; the
+        ' loop fills indices 1 to N and index 0 stays 0. At 44100 Hz that is 441001 samples, 10 s
+        ' plus one.
+        Dim VAOutputSignal(Int(10 * SWPTC_MAIN.SamplingRate)) As Double
+        Const Fc As Double = 1000
+        ' The sampling rate is rounded to a whole number before the phase step is computed.
+        Dim RespSampl As Integer = System.Convert.ToDouble(SWPTC_MAIN.SamplingRate)
+        For j As Integer = 1 To Int(10 * SWPTC_MAIN.SamplingRate)
+            ' Amplitude 1 is full scale; at 48000 Hz one cycle spans 48 samples.
+            VAOutputSignal(j) = Math.Sin(TwoPi * Fc * j / RespSampl)
+        Next j
+        ' The last argument is 0.04 s in samples, 1764 at 44100 Hz.
+        DalroLix.Hanning(SWPTC_MAIN.SamplingRate, VAOutputSignal, Int(0.04 * SWPTC_MAIN.SamplingRate))
+        System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
+        If SWPTC_MAIN.SoundCardResolution = 16 Then
+            NoiseGeneration.SaveSignalToWaveFile(VAOutputSignal, VAOutputSignal, SWPTC_MAIN.ApplicationRootDirectory & _
+                                                        "\Calibration_Tone_16B.wav", SWPTC_MAIN.SamplingRate, "B")
+        End If
+        If SWPTC_MAIN.SoundCardResolution = 24 Then
+            DalroLix.SaveSignalTo24BIT_WaveFile(VAOutputSignal, VAOutputSignal, System.IO.Directory.GetCurrentDirectory + "\Calibration_Tone_24B.wav", SWPTC_MAIN.SamplingRate)
+        End If
+        ' The wave files below are opened through GetCurrentDirectory, so it must equal
+        ' ApplicationRootDirectory, where the 16-bit file was written.
+        System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
+        SoundDevice = New Device
+        SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
+        Dim TheBufferDescription As BufferDescription
+        TheBufferDescription = New BufferDescription
+        TheBufferDescription.ControlVolume = True
+        TheBufferDescription.ControlPositionNotify = True
+        TheBufferDescription.CanGetCurrentPosition = True
+        ' StickyFocus keeps the tone audible when the form loses focus.
+        TheBufferDescription.StickyFocus = True
+        ' Disabled while the loop below runs so a second click cannot start a nested playback
+        ' through DoEvents.
+        VASTARTButton.Enabled = False
+        ' Any resolution other than 16 opens the 24-bit file, which is only written when the
+        ' resolution is 24.
+        If SWPTC_MAIN.SoundCardResolution = 16 Then
+            SignalBuffer = New SecondaryBuffer(System.IO.Directory.GetCurrentDirectory() + "\Calibration_Tone_16B.wav", TheBufferDescription, SoundDevice)
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Play(0, BufferPlayFlags.Default)
+        Else
+            SignalBuffer = New SecondaryBuffer(System.IO.Directory.GetCurrentDirectory() + "\Calibration_Tone_24B.wav", TheBufferDescription, SoundDevice)
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Play(0, BufferPlayFlags.Default)
+        End If
+        ' DoEvents keeps STOP and Continue responsive during the tone; the loop ends when playback
+        ' finishes or either of them calls Stop.
+        While SignalBuffer.Status.Playing = True
+            Application.DoEvents()
+        End While
+        VASTARTButton.Enabled = True
+    End Sub
+    Private Sub VASTOPButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VASTOPButton.Click
+        'Stops signal playback for VA session.
+        '----------------------------------------------------------------------------------------
+        If Not (SignalBuffer Is Nothing) Then
+            If SignalBuffer.Status.Playing = True Then
+                SignalBuffer.Stop()
+                VASTARTButton.Enabled = True
+            End If
+        End If
+    End Sub
+    Public Sub ContinueButton_Click(sender As System.Object, e As System.EventArgs) Handles ContinueButton.Click
+        Dim MsgStr As String = ""
+        Dim VolumeOfMaster As Integer
+        Dim VolumeONWave As Integer
+        If Not (SignalBuffer Is Nothing) Then
+            If SignalBuffer.Status.Playing = True Then
+                SignalBuffer.Stop()
+                VASTARTButton.Enabled = True
+            End If
+        End If
+
+        ' Process.HasExited throws if SWPTC_MAIN.MixerProcess was never started.
+        If SWPTC_MAIN.MixerProcess.HasExited = False Then SWPTC_MAIN.MixerProcess.Kill()
+        If SWPTC_MAIN.MixerPresent = True Then
+            'IS MIXER PRESENT: 
+            VolumeOfMaster = MixerControl.GetOutVolume(SWPTC_MAIN.MixerNumber, &H4)   'IF MIXER PRESENT
+            VolumeONWave = MixerControl.GetOutVolume(SWPTC_MAIN.MixerNumber, &H1008)
+            If System.Convert.ToString(VolumeONWave) <> System.Convert.ToString(InitiaLWaveVolume) Then
+                InitiaLWaveVolumeHasChanged = True
+            Else
+                InitiaLWaveVolumeHasChanged = False
+            End If
+        End If
+        'Save sound card name
+        ExtraFunctions.SaveSoundCardName()
+
+        ' Element 2 stays Nothing, so WriteAllLines writes an empty third line.
+        Dim Vol_Slider_Values(2) As String 'contains values to be saved in file
+        ' When MixerPresent is False both volumes stay 0, and zeros are saved.
+        Vol_Slider_Values(0) = CStr(VolumeOfMaster)  'MASTER VOLUME
+        Vol_Slider_Values(1) = CStr(VolumeONWave)    'WAVE VOLUME
+
+        Dim CalibFilePath As String = SWPTC_MAIN.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+        If System.IO.File.Exists(CalibFilePath) = True Then
+            'ANSWER YES / NO
+            Dim AnswYsNo As MsgBoxResult = MsgBox("You are about to change previously stored settings." + vbCrLf + _
+                                                  "Do you really want to overwrite your settings?", MsgBoxStyle.YesNo, "Psychoacoustics")
+
+            ' Answering No leaves both saved files unchanged; only the message differs.
+            If AnswYsNo = MsgBoxResult.Yes Then
+                If (SWPTC_MAIN.OSName = "WIN7") Or (SWPTC_MAIN.OSName = "WIN8.1") _
+                    Or (SWPTC_MAIN.OSName = "WINDOWS 8") Or (SWPTC_MAIN.OSName = "WINDOWS 10") _
+                    Or (SWPTC_MAIN.OSName = "WINDOWS 11") Then
+                    CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\Win7MixerVolume.txt"
+                    Win7Mixer.SavePresentMixerVolume()
+                    CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+                    System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
+                Else
+                    CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+                    System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
+                End If
+                MsgStr = "New positions of Master Volume control" + vbCr + _
+                       "and Wave Volume control have been saved." + vbCr + _
+                       "These will be used for signal generation."
+            Else
+                MsgStr = "Positions of Master Volume control and " + vbCr + _
+                         "Wave Volume control were previously saved." + vbCr + _
+                         "These will be used for signal generation."
+            End If
+        Else
+            MsgStr = "Current positions of Master Volume control" + vbCrLf + _
+                     "and Wave Volume control will be saved." + vbCrLf + _
+                     "They will be used for signal generation."
+            If (SWPTC_MAIN.OSName = "WIN7") Or (SWPTC_MAIN.OSName = "WIN8.1") _
+                    Or (SWPTC_MAIN.OSName = "WINDOWS 8") Or (SWPTC_MAIN.OSName = "WINDOWS 10") _
+                    Or (SWPTC_MAIN.OSName = "WINDOWS 11") Then
+                CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\Win7MixerVolume.txt"
+                Win7Mixer.SavePresentMixerVolume()
+                CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+                System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
+            Else
+                CalibFilePath = SWPTC_MAIN.ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+                System.IO.File.WriteAllLines(CalibFilePath, Vol_Slider_Values)
+            End If
+        End If
+        My.Computer.Audio.Stop()
+        '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
+        'In calib.txt saving the input from calibration for future checking of entered numbers 
+        'against voltage printed on calibration card.
+        Dim TDString(1) As String
+        'CALSULATIONS OF FULE SCALE SINEWAVE:
+        Dim DalroLixC As New DalroLix
+        DalroLixC.CalcUZero()
+        ' The implicit Double to String conversion uses the current culture, the same one CDbl
+        ' uses in Calibration_Load to read it back.
+        TDString(0) = SWPTC_MAIN.MeasuredVoltage
+        System.IO.File.WriteAllLines(SWPTC_MAIN.ApplicationRootDirectory & "\calib.txt", TDString)
+
+        SWPTC_MAIN.MaxLevelForSine = Math.Round(SWPTC_MAIN.LevelCalc(SWPTC_MAIN.MeasuredVoltage), 0)
+        SWPTC_MAIN.MaxLevelForSine = Math.Round(DalroLixC.LevelCalc(SWPTC_MAIN.MeasuredVoltage), 0)
+        If SWPTC_MAIN.SoundCardResolution = 24 Then
+            ' Ranges below the maximum: 24-bit 100 dB usable and 138 dB true, 16-bit 90 and 96 dB.
+            ' With MaxLevelForSine 110 a 16-bit card gives 20 and 14 dB SPL.
+            SWPTC_MAIN.MinLevelForSine = SWPTC_MAIN.MaxLevelForSine - 100.0R
+            SWPTC_MAIN.MinLevelForSine_TRUE = SWPTC_MAIN.MaxLevelForSine - 138.0R
+        Else
+            SWPTC_MAIN.MinLevelForSine = SWPTC_MAIN.MaxLevelForSine - 90.0R
+            SWPTC_MAIN.MinLevelForSine_TRUE = SWPTC_MAIN.MaxLevelForSine - 96.0R
+        End If
+        ' Full-scale sine RMS lowered by MaxLevelForSine dB. With MaxLevelForSine 100 this is
+        ' OneOverSqrtTwo * 0.00001.
+        SWPTC_MAIN.UZeroDigital = SWPTC_MAIN.OneOverSqrtTwo * (10 ^ (-SWPTC_MAIN.MaxLevelForSine / 20))
+        '----------------------------------------------------
+        SWPTC_MAIN.MaxLevelForNoise = Math.Floor(DalroLixC.LevelCalc(SWPTC_MAIN.MeasuredVoltage) - 12.0)
+        ' Only a result that formats as "Infinity" closes the program; -Infinity or NaN goes on to
+        ' the summary.
+        If System.Convert.ToString(Math.Round(SWPTC_MAIN.MaxLevelForSine, 0)) <> "Infinity" Then
+            MsgBox("Maximum level for a sinewave = " + System.Convert.ToString(Math.Round(SWPTC_MAIN.MaxLevelForSine, 0)) + " dB SPL" + _
+                   vbCr + "Maximum level for noiseband  = " + System.Convert.ToString(Math.Round(SWPTC_MAIN.MaxLevelForNoise, 0)) + " dB SPL" + _
+                   vbCr + vbCr + "Minimum level for a sinewave  = " + System.Convert.ToString(Math.Round(SWPTC_MAIN.MinLevelForSine, 0)) + " dB SPL" + vbCr + vbCr + vbCr + vbLf + MsgStr, MsgBoxStyle.OkOnly, "Psychoacoustics")
+            SWPTC_MAIN.SettingsPresent = False
+            Me.Hide()
+            SWPTC_MAIN.EnableStartingForm()
+            SWPTC_MAIN.BringToFront()
+            SWPTC_MAIN.ExtraLabel.Visible = False
+            SWPTC_MAIN.Checking = True
+            SWPTC_MAIN.Text = "PSYCHOACOUSTICS (" + SWPTC_MAIN.HeadphonesName + ")"
+        Else
+            MsgBox("Your calibration ended with INFINITE levels. Check the numbers you" + vbCr + _
+                   "have entered in Calibration and Settings windows and then try again." + vbCr + vbCr + _
+                   "Application will be closed now.")
+            Application.Exit()
+        End If
+    End Sub
+    Private Sub MeasuredVoltageTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasuredVoltageTextBox.MouseHover
+        MeasuredVoltageTextBox.ReadOnly = False
+    End Sub
+    Private Sub MeasuredVoltageTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasuredVoltageTextBox.MouseLeave
+        MeasuredVoltageTextBox.ReadOnly = True
+        Try
+            SWPTC_MAIN.MeasuredVoltage = System.Convert.ToDouble(MeasuredVoltageTextBox.Text)
+            If SWPTC_MAIN.MeasuredVoltage < 0.0 Then
+                MeasuredVoltageTextBox.Text = ""
+                MsgBox("Number >0 expected!", MsgBoxStyle.OkOnly, "Psychoacoustics warning message")
+            End If
+        Catch ex As Exception
+            ' On a parse failure the box is cleared but MeasuredVoltage keeps its previous value.
+            MeasuredVoltageTextBox.Text = ""
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,149 @@
+Imports System.IO
+Imports AM_Depth_Discrimination
+
+Namespace AMDepthDiscriminationTests
+
+    ''' <summary>Drives 001's setup form as the program joins it: the default instance (the start form), its
+    ''' boxes and buttons, the response box and the results window, with a calibrated temporary
+    ''' PSYCHOACOUSTICS folder.</summary>
+    Public Class AMDepthDiscriminationTests
+
+        Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "amdd_tests")
+        Private Shared ReadOnly AppRoot As String = Path.Combine(Root, "AMDepthDiscrimination")
+
+        ''' <summary>A fresh launcher folder (TempDirectory) with the files Settings and Calibration leave:
+        ''' 1 V gives 100 dB SPL, so MaxLevelForSine is 100 dB.</summary>
+        Private Shared Function Setup() As AMDepthDiscriminationTrial
+            If Directory.Exists(Root) Then Directory.Delete(Root, True)
+            WriteCalibration(Root, 1.0, 1.0, 100)
+            File.Copy(Path.Combine(Suite, "numlock.exe"), Path.Combine(Root, "numlock.exe"))
+            Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", Root)
+            Environment.SetEnvironmentVariable("DSOUND_SPEED", "50")
+            Directory.SetCurrentDirectory(Root)
+            AMDepthDiscriminationTrial.olek = True
+            Dim form = Global.AM_Depth_Discrimination.My.MyProject.Forms.AMDepthDiscriminationTrial
+            form.Show()
+            Return form
+        End Function
+
+        Private Shared Function Main() As MainStartup
+            Return Global.AM_Depth_Discrimination.My.MyProject.Forms.MainStartup
+        End Function
+
+        Private Shared Sub Fill(form As AMDepthDiscriminationTrial, subject As String)
+            form.SubjectTextBox.Text = subject
+            form.EarTextBox.Text = "L"
+            Enter(form.ExperimentTypeTextBox, "SIN")
+            Enter(form.SignalFrequencyTextBox, "1000")
+            Enter(form.SignalLevelTextBox, "70")
+            Enter(form.AMModulationRateTextBox, "10")
+            Enter(form.AMSteadyStateDurationTextBox, "20")
+            Enter(form.BaseLineAMDepthTextBox, "0.1")
+            Enter(form.MaxAMDepthTextBox, "0.6")
+            form.AMSpacingTypeComboBox.SelectedIndex = 0
+            Enter(form.SignalDurationTextBox, "300")
+            Enter(form.RiseFallTextBox, "20")
+            Enter(form.ISITextBox, "200")
+            Enter(form.RLRTextBox, "0")
+        End Sub
+
+        <Fact>
+        Public Sub EnteredValuesAreCheckedAndGiveTheFiveDepths()
+            Run(Sub()
+                    Dim form = Setup()
+                    Assert.Equal(AppRoot, MainStartup.ApplicationRootDirectory)
+                    Assert.Equal("WINDOWS 10", MainStartup.OSName)
+                    Fill(form, "Ann")
+                    Assert.Equal("SIN", Main().ExperimentType)
+                    Assert.Equal("0.2;  0.3;  0.4;  0.5;  0.6;  ", form.RemainingAMDepthsTextBox.Text)
+                    Assert.Equal(30.0, MainStartup.TransitionDuration)
+                    Assert.Equal(20.0, MainStartup.RiseFallTime)
+                    Enter(form.SignalFrequencyTextBox, "10")
+                    Assert.Equal(1000.0, MainStartup.SignalFrequency)
+                    Enter(form.SignalLevelTextBox, "120")
+                    Assert.Equal("", form.SignalLevelTextBox.Text)
+                    Enter(form.MaxAMDepthTextBox, "0.05")
+                    Assert.Equal("", form.BaseLineAMDepthTextBox.Text & form.MaxAMDepthTextBox.Text)
+                End Sub)
+            Assert.Equal(3, Messages.Count)
+            Assert.StartsWith("Number (>=20", Messages(0))
+            Assert.StartsWith("Number from a range of (10 : 100)", Messages(1))
+            Assert.StartsWith("Base-line AM depth must be smaller", Messages(2))
+        End Sub
+
+        <Fact>
+        Public Sub SaveWritesTheInputFileAndLoadReadsItBack()
+            Dim saved As String = Path.Combine(AppRoot, "Input_Data", "Ann", "Ann.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.True(Main().DataHasBeenSaved)
+                    form.SubjectTextBox.Text = "AMDepthDiscriminationSIN"
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.False(Main().DataHasBeenSaved)
+                    Enter(form.AMModulationRateTextBox, "4")
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("Ann", form.SubjectTextBox.Text)
+                    Assert.Equal(10.0, MainStartup.AMModulationRate)
+                    Assert.Equal("300", form.SignalDurationTextBox.Text)
+                    Assert.Equal("0.2;  0.3;  0.4;  0.5;  0.6;  ", form.RemainingAMDepthsTextBox.Text)
+                    Dim wrong = File.ReadAllLines(saved)
+                    wrong(1) = "FM"
+                    File.WriteAllLines(saved, wrong)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("", form.SubjectTextBox.Text)
+                End Sub, files:={saved, saved})
+            Dim lines = File.ReadAllLines(saved)
+            Assert.Equal(28, lines.Length)
+            Assert.Equal({"Ann", "L", "1000", "70", "10", "0.1", "0.6", "300", "200"}, lines.Skip(6).Take(9).ToArray())
+            Assert.Equal(2, Messages.Count)
+            Assert.Contains("protected", Messages(0))
+            Assert.Equal("Your input file is wrong", Messages(1))
+        End Sub
+
+        <Fact>
+        Public Sub StartRunsThePsychometricFunctionAndShowsTheTable()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    form.OrderOfPresentationComboBox.SelectedIndex = 2
+                    form.StartButton.PerformClick()
+                    Assert.False(form.Enabled)
+                    Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                    For pair As Integer = 1 To 30
+                        Assert.True(WaitFor(Function() box.ResponseButton1.Enabled))
+                        If pair = 6 Then Assert.Equal(0.2, MainStartup.TestowaModulacja, 6)
+                        If Main().SignalInterval = 1 Then box.ResponseButton1.PerformClick() Else box.ResponseButton2.PerformClick()
+                    Next
+                    Dim results = Application.OpenForms.OfType(Of FinalRes)().Single()
+                    Assert.Contains("0.6" & Space(15) & "5" & Space(15) & "5", results.TextBox4.Text)
+                    Assert.True(File.Exists(Path.Combine(AppRoot, "Out_Data", "Ann", Main().Nazwa)))
+                    results.Button1.PerformClick()
+                    Assert.True(form.Enabled)
+                    Assert.Equal("300", form.SignalDurationTextBox.Text)
+                End Sub)
+            For i As Integer = 1 To 5
+                Assert.Equal(5.0, MainStartup.AMDDFinalRes(i, 2))
+                Assert.Equal(5.0, MainStartup.AMDDFinalRes(i, 3))
+            Next
+            Assert.Empty(Messages)
+        End Sub
+
+        <Fact>
+        Public Sub QuitBackShowsTheMenuWhoseLabelReopensTheSetup()
+            Run(Sub()
+                    Dim form = Setup()
+                    form.QuitBackButton.PerformClick()
+                    Assert.True(form.IsDisposed)
+                    Assert.True(Main().Visible)
+                    Assert.False(MainStartup.AMDepthDiscriminationTrialSetupPresent)
+                    Raise(Main().AMDepthDiscrminationLabel, "Click")
+                    Assert.True(Global.AM_Depth_Discrimination.My.MyProject.Forms.AMDepthDiscriminationTrial.Visible)
+                    Assert.False(Main().AMDepthDiscrminationLabel.Enabled)
+                End Sub)
+        End Sub
+
+    End Class
+
+End Namespace

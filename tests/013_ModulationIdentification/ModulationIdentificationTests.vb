@@ -1,0 +1,120 @@
+Imports System.IO
+Imports Modulation_Identification
+
+Namespace ModulationIdentificationTests
+
+    ''' <summary>The AM-versus-FM program as 014 starts it: MainStartup, whose label opens the setup's default instance.</summary>
+    Public Class ModulationIdentificationTests
+
+        Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "ModulationIdentificationTests")
+
+        ''' <summary>The start form's default instance on the test's UI thread.</summary>
+        Private Shared ReadOnly Property Main As MainStartup
+            Get
+                Return Global.Modulation_Identification.My.MyProject.Forms.MainStartup
+            End Get
+        End Property
+
+        ''' <summary>Starts MainStartup in an empty folder holding the calibration (99.6 dB at full scale) and numlock.exe,
+        ''' and clicks the label that opens the experiment.</summary>
+        Private Shared Function OpenSetup() As ModulationTypeDiscriminationTrial
+            If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+            UI.WriteCalibration(Folder, 1, 0.01, 59.6)
+            File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(Folder, "numlock.exe"))
+            Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", Folder)
+            Environment.SetEnvironmentVariable("DSOUND_SPEED", "100")
+            Directory.SetCurrentDirectory(Folder)
+            ' The launcher's command line, "on", instead of the test runner's.
+            GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .SetValue(Global.Modulation_Identification.My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)({"on"}))
+            Main.Show()
+            UI.Raise(Main.ModulationTypeDiscriminationLabel, "Click")
+            Return Global.Modulation_Identification.My.MyProject.Forms.ModulationTypeDiscriminationTrial
+        End Function
+
+        <Fact>
+        Public Sub LabelOpensSetupWhichWritesExampleAndFlooredLevels()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       Assert.True(form.Visible)
+                       Assert.False(Main.ModulationTypeDiscriminationLabel.Enabled)
+                       Assert.Equal(99, MainStartup.MaxLevelForSine)
+                       Assert.Equal("3.0", form.DPrime5Label.Text)
+                       Assert.True(File.Exists(Path.Combine(Folder, "Modulation_Identification", "Input_data", "ModulationTypeDiscriminationExample", "ModulationTypeDiscriminationExample.in")))
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub ParametersFillMainStartupAndCarrierOutsideRangeIsRefused()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       form.SubjectTextBox.Text = "NN"
+                       form.SignalDurationTextBox.Text = "500"
+                       form.ISITextBox.Text = "300"
+                       form.ModulationRateTextBox.Text = "8"
+                       form.SteadyStateDurationTextBox.Text = "25"
+                       Assert.True(form.InputDataValidation())
+                       Assert.Equal(0.5, MainStartup.SignalDuration)
+                       Assert.Equal(0.3, MainStartup.isi)
+                       Assert.Equal(37.5, MainStartup.ModDisTransitionDuration)
+                       Assert.Equal(-20, MainStartup.AMDepthsForDprime(0))
+                       Assert.Equal(20, MainStartup.FMDepthsForDprime(4))
+                       form.SignalFrequencyTextBox.Text = "30000"
+                       Assert.False(form.InputDataValidation())
+                   End Sub)
+            Assert.Single(UI.Messages)
+            Assert.Contains("Carrier frequency", UI.Messages(0))
+        End Sub
+
+        <Fact>
+        Public Sub RunScoresEachPairSavesResultsAndCloseReturnsToSetup()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       form.SubjectTextBox.Text = "NN"
+                       form.SignalDurationTextBox.Text = "200"
+                       form.ISITextBox.Text = "100"
+                       form.ModulationRateTextBox.Text = "10"
+                       form.SteadyStateDurationTextBox.Text = "25"
+                       form.StartButton.PerformClick()
+                       Dim answers As Integer = 0
+                       Do
+                           Assert.True(UI.WaitFor(Function() Application.OpenForms.OfType(Of FinalRes)().Any() OrElse
+                                                      Application.OpenForms.OfType(Of ResponseBox)().Any(Function(r) r.ResponseButton1.Enabled)))
+                           Dim box = Application.OpenForms.OfType(Of ResponseBox)().FirstOrDefault()
+                           If box Is Nothing Then Exit Do
+                           ' Always the FM interval: every scored pair is correct.
+                           If Main.SignalInterval = 1 Then box.ResponseButton1.PerformClick() Else box.ResponseButton2.PerformClick()
+                           answers += 1
+                       Loop
+                       Assert.Equal(30, answers)
+                       For i As Integer = 1 To 5
+                           Assert.Equal(5, MainStartup.FMDDFinalRes(i, 3))
+                           Assert.Equal(5, MainStartup.FMDDFinalRes(i, 4))
+                       Next
+                       Dim out = Directory.GetFiles(Path.Combine(Folder, "Modulation_Identification", "Out_Data", "NN"))
+                       Assert.Single(out)
+                       Assert.Equal(Main.Nazwa, Path.GetFileName(out(0)))
+                       Assert.EndsWith("-4              20              5          5", File.ReadAllLines(out(0)).Last())
+                       Dim res = Application.OpenForms.OfType(Of FinalRes)().First()
+                       Assert.EndsWith(Main.Nazwa, res.TextBox3.Text)
+                       res.Button1.PerformClick()
+                       Assert.True(form.Enabled)
+                       Assert.True(form.ControlButtonGroupBox.Visible)
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub AboutShowsVersionAndQuitEnds()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Main.AboutToolStripMenuItem.PerformClick()
+                       Assert.True(Global.Modulation_Identification.My.MyProject.Forms.AboutBox1.Visible)
+                       Assert.Contains("ver.", Global.Modulation_Identification.My.MyProject.Forms.AboutBox1.LabelVersion.Text)
+                       Main.QUITToolStripMenuItem.PerformClick()
+                       Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace

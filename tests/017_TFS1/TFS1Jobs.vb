@@ -1,0 +1,240 @@
+Imports System.IO
+Imports System.Reflection
+
+Namespace TFS1Tests
+
+    ''' <summary>TFS1 (017) as its start form TFS1 drives it: the jobs of issue 19, each through the program's own forms.</summary>
+    Public Class TFS1Jobs
+
+        ''' <summary>A TempDirectory as the launcher's Settings/Calibration leave it (calibration files, the mixer's saved
+        ''' sound card and volume, numlock.exe); the working folder, where TFS1 makes its own folder TFS1.</summary>
+        Private Shared Function Prepare() As String
+            Dim dir = Path.Combine(Path.GetTempPath(), "tfs1_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            UI.WriteCalibration(dir, 1.2, 1.0, 100)
+            File.WriteAllText(Path.Combine(dir, "SoundCardFilename.txt"), Microsoft.DirectX.DirectSound.DevicesCollection.DeviceDescription)
+            File.WriteAllText(Path.Combine(dir, "Win7MixerVolume.txt"), "0")
+            File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(dir, "numlock.exe"))
+            Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", dir)
+            Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
+            Global.TFS1.InitialChoice.TFS1PracticeButtonPressed = False
+            Global.TFS1.TFS1.MultiRunExperiment = False
+            Global.TFS1.TFS1.Subject = "Example"
+            Global.TFS1.TFS1.TotalNumberOfRuns = 1
+            ' numlock.exe of an earlier test may be ending: TFS1's scan of the processes reads every name
+            UI.WaitFor(Function()
+                           Try
+                               Dim names = Process.GetProcesses().Select(Function(p) p.ProcessName).ToList()
+                               Return True
+                           Catch
+                               Return False
+                           End Try
+                       End Function, 10)
+            Return dir
+        End Function
+
+        ''' <summary>Starts TFS1 as the program does (its default instance as main form) in folder dir. An exception in a
+        ''' handler (which Windows Forms would only report) fails the test; but the start is tried again when the Load's
+        ''' scan of the processes met one that ended meanwhile (Mono reads each name late; other programs run on the host).</summary>
+        Private Shared Function Start(dir As String) As Global.TFS1.TFS1
+            Directory.SetCurrentDirectory(dir)
+            Dim starting As Exception = Nothing
+            AddHandler Application.ThreadException, Sub(s, e)
+                                                        If starting IsNot Nothing Then Throw New Exception("in a handler", e.Exception)
+                                                        starting = e.Exception
+                                                    End Sub
+            For attempt = 1 To 5
+                starting = Nothing
+                Dim f = Global.TFS1.My.MyProject.Forms.TFS1
+                f.Show()
+                Application.DoEvents()
+                If starting Is Nothing Then
+                    starting = New Exception("started")
+                    Assert.Equal("WINDOWS 10", Global.TFS1.InitialChoice.OSName)
+                    Return f
+                End If
+                If Not starting.Message.Contains("has exited") Then Throw New Exception("in Load", starting)
+                f.Dispose()
+                Global.TFS1.My.MyProject.Forms.TFS1 = Nothing
+            Next
+            Throw New Exception("no start", starting)
+        End Function
+
+        ''' <summary>Types into a box the way the user does: hover (unlocks it), text, leave (validates it).</summary>
+        Private Shared Sub Enter(box As TextBox, text As String)
+            Raise(box, "OnMouseHover")
+            box.Text = text
+            Raise(box, "OnMouseLeave")
+        End Sub
+
+        Private Shared Sub Raise(c As Control, method As String)
+            GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        End Sub
+
+        Private Shared Function OpenForm(Of T As Form)() As T
+            Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+        End Function
+
+        ''' <summary>Answers each trial from ResponseBox's buttons, correct or not as answer(trial) says, until the
+        ''' results window opens; returns it.</summary>
+        Private Shared Function Answer(correct As Func(Of Integer, Boolean)) As Global.TFS1.TFS1FinalRes
+            Dim n As Integer = 0
+            Dim res As Global.TFS1.TFS1FinalRes = Nothing
+            Assert.True(UI.WaitFor(Function()
+                                       res = OpenForm(Of Global.TFS1.TFS1FinalRes)()
+                                       If res IsNot Nothing Then Return True
+                                       Dim rb = OpenForm(Of Global.TFS1.ResponseBox)()
+                                       If rb IsNot Nothing AndAlso rb.ResponseButton1.Enabled AndAlso rb.ResponseButton1.Visible Then
+                                           Dim right = correct(n)
+                                           n += 1
+                                           If (rb.SignalInterval = 1) = right Then rb.ResponseButton1.PerformClick() Else rb.ResponseButton2.PerformClick()
+                                       End If
+                                       Return False
+                                   End Function, 240), "the run did not reach its results")
+            Return res
+        End Function
+
+        <Fact>
+        Public Sub EnterParameters_RefusesF0Above1250_AndDerivesTheOthersFromAGoodOne()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.FundamentalFrequencyTextBox, "1300")
+                       Assert.Contains("Number (>25 and <1250) expected!!", UI.Messages)
+                       Assert.NotEqual("1300", Global.TFS1.TFS1.FundamentalFrequency.Trim())
+                       Enter(f.FundamentalFrequencyTextBox, "250")
+                       Assert.Equal("2250", f.LowestComponentTextBox.Text)           ' F0 * FACTOR (9)
+                       Assert.Equal(CStr(Int(2250 + (Global.TFS1.TFS1.NoOfComponentsWithinPassband - 1) / 2 * 250)), f.CentreFrequencyTextBox.Text)
+                       Assert.Equal("125", Global.TFS1.TFS1.StartingDeviation)        ' 0.5 * F0
+                       Assert.True(f.FundamentalFrequencyTextBox.ReadOnly)
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Run_ReachesEightReversals_SavesOutFile_PlotSavesJpeg()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.SubjectTextBox, "Tester")
+                       f.StartMeasurementButton.PerformClick()
+                       ' two correct pairs down, one wrong up: reversals without reaching the shift's bound
+                       Dim res = Answer(Function(i) i Mod 5 <> 4)
+                       Dim outs = Directory.GetFiles(Path.Combine(dir, "TFS1", "output_data", "Tester"), "Tester_*.out")
+                       Assert.Single(outs)
+                       Dim lines = File.ReadAllLines(outs(0))
+                       Assert.Contains(lines, Function(l) l.StartsWith("Freq. of lowest component in passband = 1800"))
+                       Assert.True(Global.TFS1.TFS1FinalRes.RES(1) > 0 AndAlso Global.TFS1.TFS1FinalRes.RES(1) <= 100, "threshold " & Global.TFS1.TFS1FinalRes.RES(1))
+                       Assert.EndsWith("output_data\Tester\" & Path.GetFileName(outs(0)), Global.TFS1.TFS1.TFS1_Type1_nazwa)
+                       ' Plot, and its JPEG under the .out's name
+                       res.PLOTButton.PerformClick()
+                       Dim plot = OpenForm(Of Global.TFS1.TFS1Plot)()
+                       Assert.NotNull(plot)
+                       Application.DoEvents()
+                       plot.SaveJPEGButton.PerformClick()
+                       Assert.True(File.Exists(Path.ChangeExtension(outs(0), ".jpg")), "no jpg")
+                       plot.BackToTFS1Button.PerformClick()
+                       Assert.True(f.Visible, "TFS1 not back")
+                       Assert.True(f.MaskingToolStripMenuItem2.Enabled, "Masking menu")
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub Practice_AllWrong_GivesFortyTrialPercentCorrectRun()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       f.PracticingButtonTFS.PerformClick()
+                       Assert.True(Global.TFS1.InitialChoice.TFS1PracticeButtonPressed)
+                       f.StartMeasurementButton.PerformClick()
+                       Dim res = Answer(Function(i) i >= 4 AndAlso i Mod 2 = 0)
+                       Dim outs = Directory.GetFiles(Path.Combine(dir, "TFS1", "output_data", "Example"), "Example_*.out")
+                       Assert.Single(outs)
+                       Dim text = File.ReadAllText(outs(0))
+                       Assert.Contains("Tone frequency ...................... = ", text)
+                       Assert.Contains("50 %", text)
+                       Global.TFS1.InitialChoice.TFS1PracticeButtonPressed = False
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SaveInput_RefusesExample_WritesSubjectFile()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       f.SaveInputDataButton.PerformClick()
+                       Assert.Contains(UI.Messages, Function(m) m.StartsWith("File Example.in is protected"))
+                       Assert.False(Global.TFS1.InitialChoice.DataHasBeenSaved)
+                       Enter(f.SubjectTextBox, "Anna")
+                       f.SaveInputDataButton.PerformClick()
+                       Assert.True(Global.TFS1.InitialChoice.DataHasBeenSaved)
+                       Dim lines = File.ReadAllLines(Path.Combine(dir, "TFS1", "Input_data", "Anna", "Anna.in"))
+                       Assert.Equal({"1", "Anna", f.FundamentalFrequencyTextBox.Text, f.LowestComponentTextBox.Text, f.SignalLevelTextBox.Text,
+                                     f.ISITextBox.Text, f.StimulusDurationTextBox.Text}, lines.Take(7).ToArray())
+                       Assert.Equal({"RANDOM", f.EarTextBox.Text, f.NoCompsWithinPassbandTextBox.Text, "End", ""}, lines.Skip(9).Take(5).ToArray())
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub LoadInput_TwoBlocks_GiveTwoRuns_EachStartTakesItsBlock()
+            Dim dir = Prepare()
+            Dim file2 = Path.Combine(dir, "two.in")
+            File.WriteAllLines(file2, {"2", "Bob", "200", "1800", "60", "50", "50", "100", "45", "RANDOM", "L", "3", "End",
+                                       "Bob", "250", "2000", "60", "400", "300", "100", "45", "COSINE", "R", "5", "End"})
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.SubjectTextBox, "Other")
+                       LoadFile(f, Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"))
+                       Assert.Empty(UI.Messages)                     ' the Example.in that POCZ writes loads
+                       Assert.Equal("Example", f.SubjectTextBox.Text)
+                       LoadFile(f, file2)
+                       Assert.True("2 runs to go" = f.RunNumberTextBox.Text, String.Join("|", UI.Messages))
+                       f.StartMeasurementButton.PerformClick()       ' run 1 of 2 starts although Save is locked
+                       Answer(Function(i) i Mod 5 <> 4).BackToTFS1Button.PerformClick()
+                       Assert.Equal("1 run to go", f.RunNumberTextBox.Text)
+                       f.StartMeasurementButton.PerformClick()       ' run 2 takes the second block
+                       Assert.Equal("2 out of 2", f.RunNumberTextBox.Text)
+                       Assert.Equal("2000", f.LowestComponentTextBox.Text)
+                       Assert.Equal(0.4, Global.TFS1.TFS1.isi, 6)
+                       Assert.Equal(0.3, Global.TFS1.TFS1.sig_dur_TFS1, 6)
+                       OpenForm(Of Global.TFS1.ResponseBox)().BreakButton.PerformClick()
+                   End Sub)
+        End Sub
+
+        ''' <summary>LoadInputDataButton with the open-file dialog answered by fileName.</summary>
+        Private Shared Sub LoadFile(f As Global.TFS1.TFS1, fileName As String)
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "DialogForm")
+                                   If d Is Nothing Then Return
+                                   t.Stop()
+                                   Dim dlg = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
+                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = fileName
+                                   CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
+                               End Sub
+            t.Start()
+            f.LoadInputDataButton.PerformClick()
+            t.Stop()
+        End Sub
+
+        <Fact>
+        Public Sub Masking_SetsContralateralNoise_AndOkGivesTheMenuBack()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       f.MaskingToolStripMenuItem2.PerformClick()
+                       Dim m = Global.TFS1.My.MyProject.Forms.Masking
+                       Assert.True(m.Visible)
+                       Assert.False(f.MaskingToolStripMenuItem2.Enabled)
+                       m.CheckBox1.Checked = True
+                       m.TextBox1.Text = "30"
+                       Assert.True(Global.TFS1.TFS1.MaskingInOtherEar)
+                       Assert.Equal(30.0, CDbl(f.PinkNoiseLevelBellow))
+                       m.Button1.PerformClick()
+                       Assert.True(f.MaskingToolStripMenuItem2.Enabled, "Masking menu")
+                       Assert.True(f.HelpToolStripMenuItem4.Enabled)
+                       m.CheckBox1.Checked = False
+                   End Sub)
+        End Sub
+
+    End Class
+
+End Namespace
