@@ -130,7 +130,7 @@ Public Class ExtraFunctions
             .Write("data".ToCharArray)
             .Write((SSSS.Length - 1) * 2)
             For numb As Integer = 0 To SSSS.Length - 2
-                .Write(CShort(Max(-32768, Min(32767, 32767 * SSSS(numb)))))
+                .Write(CShort(32767 * SSSS(numb)))
             Next
         End With
         sr.Close()

@@ -177,17 +177,17 @@ Partial Public Class FMDepthDiscriminationTrial
             Dim infor(27) As String
             Dim INFILFOLDER As Boolean
 
-            ' Settings are saved to Input_Data under a folder named after the subject.
+            ' Settings are saved to Input_data under a folder named after the subject.
             System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
 
             FILEFOLDER = System.IO.Directory.GetCurrentDirectory()
 
-            INFILFOLDER = System.IO.Directory.Exists("Input_Data")
+            INFILFOLDER = System.IO.Directory.Exists("Input_data")
             If (INFILFOLDER = False) Then
-                System.IO.Directory.CreateDirectory("Input_Data")
+                System.IO.Directory.CreateDirectory("Input_data")
             End If
 
-            System.IO.Directory.SetCurrentDirectory("Input_Data")
+            System.IO.Directory.SetCurrentDirectory("Input_data")
 
             INFILFOLDER = System.IO.Directory.Exists(MainStartup.Subject)
             If (INFILFOLDER = False) Then
@@ -440,8 +440,8 @@ Partial Public Class FMDepthDiscriminationTrial
 
                 For I = 1 To 5
                     remainingFMDevs = remainingFMDevs + Convert.ToString(System.Math.Round(MainStartup.FMDeviationsPsychometric(I), 2)) & ";  "
-                    ' The loader stores the rounded depths in AMDDFinalRes column 1.
-                    MainStartup.AMDDFinalRes(I, 1) = System.Math.Round(MainStartup.FMDeviationsPsychometric(I), 4)
+                    ' The loader stores the rounded depths in FMDDFinalRes column 1.
+                    MainStartup.FMDDFinalRes(I, 1) = System.Math.Round(MainStartup.FMDeviationsPsychometric(I), 4)
                 Next I
                 RemainingFMDeviationsTextBox.Text = remainingFMDevs
             Else

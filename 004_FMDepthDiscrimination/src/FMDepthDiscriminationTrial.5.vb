@@ -446,10 +446,11 @@ Partial Public Class FMDepthDiscriminationTrial
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
 
 
-        ' The start form is shown and re-enabled only after this form has closed.
+        ' The start form is shown before this form closes, so that (with the shutdown style
+        ' AfterAllFormsClose) the program goes on with it, and is re-enabled afterwards.
         Me.Hide()
-        Me.Close()
         MainStartup.Show()
+        Me.Close()
         MainStartup.EnableStartingForm()
 
     End Sub

@@ -144,7 +144,7 @@ Public Class FM_DD_SignalGeneration
         ReDim FM_CurrentSignal(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
         Dim TransientDuration_CoeffMod As Double
 
-        TransientDuration_CoeffMod = 0.02
+        TransientDuration_CoeffMod = MainStartup.RiseFallTime / 1000
 
         If MainStartup.ModulatorStartingPhases = 0 Then ModulatorStartPhase = 0
         ' ModulatorStartPhase is a sample offset into the modulator, below one modulation period,
@@ -168,7 +168,7 @@ Public Class FM_DD_SignalGeneration
                         FM_CurrentSignal(i) = MainStartup.FMTrapezoidalModulation(i + ModulatorStartPhase)
                     Next i
 
-                    ' The third argument is 2 * 0.02 s in samples, which is 1764 at 44100 Hz.
+                    ' The third argument is twice the rise/fall time in samples, 1764 for 20 ms at 44100 Hz.
                     FM_CurrentSignal = DalroLix.Hanning(MainStartup.SamplingRate, FM_CurrentSignal, Int((TransientDuration_CoeffMod * 2 * MainStartup.SamplingRate)))
                     ' The rove is uniform within plus or minus SignalLevelRoving / 2 dB, for
                     ' example plus or minus 3 dB for a roving of 6. The RMS target is UZeroDigital
@@ -199,7 +199,7 @@ Public Class FM_DD_SignalGeneration
 
                 Else
 
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
 
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.MaxLineFMModulationDeviation)
 
@@ -215,7 +215,7 @@ Public Class FM_DD_SignalGeneration
                         SignalLeft(i) = FM_CurrentSignal(i)
                         SignalRight(i) = 0
                     Next i
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
 
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.BaseLineFMDeviation)
 
@@ -235,7 +235,7 @@ Public Class FM_DD_SignalGeneration
             Else
                 If XXX = 2 Then
 
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.BaseLineFMDeviation)
 
                     For i = 1 To FM_CurrentSignal.Length - 1
@@ -250,7 +250,7 @@ Public Class FM_DD_SignalGeneration
                         SignalRight(i) = 0
                     Next i
 
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
 
 
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.FMTestowaModulacja)
@@ -270,7 +270,7 @@ Public Class FM_DD_SignalGeneration
                         SignalRight(i) = 0
                     Next i
                 Else
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
 
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.FMTestowaModulacja)
 
@@ -288,7 +288,7 @@ Public Class FM_DD_SignalGeneration
                         SignalRight(i) = 0
                     Next i
 
-                    If MainStartup.ModulatorStartingPhases = 2 Then PhaseRand = -(ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd())
+                    If MainStartup.ModulatorStartingPhases = 2 Then ModulatorStartPhase = MainStartup.SamplingRate * (1 / MainStartup.FMModulationRate) * Rnd()
 
                     Call CalculateTrapezoidalModulatorForFM(MainStartup.BaseLineFMDeviation)
 

@@ -365,7 +365,6 @@ Public Class MainStartup
     Public Ear As String = "L"
     Public SignalLevel As Double = 60
     Public InitialDeviation, Threshold As Double
-    Public ThresholdWasRun As Boolean = False
     Public FMModulationRate As Double = 2
 
 
@@ -373,7 +372,6 @@ Public Class MainStartup
     ''' RMS of a sine with amplitude 1.
     ''' </summary>
     Public Shared OneOverSqrtTwo As Double = 0.707106781186547
-    Public Shared CalibrationToneRMS As Double = 0.707106781186547
     Public Shared SamplingRate As Integer = 48000
     Public Shared SignalDuration_MS As Double = 1000.0
     ''' <summary>
@@ -391,16 +389,12 @@ Public Class MainStartup
     Public Shared BaseLineFMDeviation As Double
     Public Shared MaxLineFMModulationDeviation As Double
     Public Shared FMTestowaModulacja As Double
-    Public Shared ModulationRate As Double
-    Public Shared CurrentDeviation As Double
-    Public Shared CurrentAMDepth As Double
     Public Shared UZero As Double
     Public Shared UZeroDigital As Double
     Public Answer As String
     Public HeadphonesEmits, Voltage As Double
     Public Subject As String
     Public MeasuredVoltage As Double
-    Public SignalFileName As String
 
     'Turnpoints index goes from 0
     Public TotalNofTurnpoints As Integer = 12
@@ -409,42 +403,21 @@ Public Class MainStartup
     ''' constructed; changing TotalNofTurnpoints later does not resize it.
     ''' </summary>
     Public Turnpoints(TotalNofTurnpoints) As Double
-    Public ThresholdMeasurementPresent As Boolean = False
-    Public SettingsPresent As Boolean = False
-    Public PreveiewPresent As Boolean = True
 
-    ''' <summary>
-    ''' Each array has two elements, indexes 0 and 1.
-    ''' </summary>
-    Public OutDataL(1), OutDataLTPMA(1), OutDataF(1), OutDataFTPMA(1) As Double
 
     ''' <summary>
     ''' Six elements, 0 to 5. FMDDFinalRes is 6 by 5.
     ''' </summary>
     Public Shared FMDeviationsPsychometric(5) As Double
     Public Shared FMDDFinalRes(5, 4) As Double
-    Public SuccesfullyFinished As Boolean = False
     Public Msg As String = "Warning message"
-    Public Shared InputFileID As String = ""
     Public SignalInterval As Integer
     Public TrialNumber As Integer
     Public Response As Integer
     Public InitialPairs As Integer = 5
-    Public Direction As String
-    Public PreviousAnswer As String
-    Public NumberOfCOrrectAnswers As Integer
-    Public SmallStep As Double = 1.25
-    Public BigStep As Double = 1.5
-    Public TurnpointNumber As Integer
     Public Deviation As Double
-    ''' <summary>
-    ''' Nine elements, 0 to 8.
-    ''' </summary>
-    Public Res(8) As Double
-    Public Shared NumberOfDifferentAMandFMDepths As Integer = 5
     Public Shared PredefinedDPrimes(4) As String
-    Public Shared AMDepthsForDprime(4), FMDepthsForDprime(4), AMDepthsPsychometric(5), AMDDFinalRes(5, 4) As Double
-    Public Shared AMDepthCurrent As Double = 0
+    Public Shared AMDepthsPsychometric(5), AMDDFinalRes(5, 4) As Double
     Public Shared OSName As String = ""
     Public Shared OperatingSystemFullName As String = ""
     Public Shared OperatingSystemPlatform As String = ""
@@ -453,17 +426,9 @@ Public Class MainStartup
     Public Shared SoundCardSecretCode As String = ""
     Public Shared Method As String = "2 AFC"
     Public Shared Procedure As String = "2d1u"
-    Public Shared AbsThMethod As String = "2 AFC"
-    Public Shared AbsThProcedure As String = "2d1u"
-    Public Shared ThreeAFC As Boolean = False
-    Public Shared NumberOFCOmponents As Integer = 1
     Public Shared SignalLevelRoving As Double = 6.0
-    Public Shared FrequencyRoving As Double = 0.1
     Public Nazwa As String
-    Public KeyBoardActive As Boolean = False
     Public ExperimentType As String = "FM"
-    Public Shared AMModulationRate As Double
-    Public Shared AMModulationDepth As Double
     Public Shared BaseLineAMModulationDepth As Double
     Public Shared MaxLineAMModulationDepth As Double
     Public Shared AMFMPhaseShift As Double
@@ -474,7 +439,6 @@ Public Class MainStartup
     Public Shared MinLevelForSine_TRUE As Double
     Public Shared MaxLevelForNoise As Double
     Public SystemMixer As String = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol32.exe"
-    Public MixerProcess As New System.Diagnostics.Process
     Public Shared SoundCardResolution As Integer
     Public Shared ModulationTrialSetupPresent As Boolean = False
     Public Shared IntensityDiscriminationTrialSetupPresent As Boolean = False
@@ -482,21 +446,11 @@ Public Class MainStartup
     Public Shared AMDepthDiscriminationTrialSetupPresent As Boolean = False
     Public Shared FMDepthDiscriminationTrialSetupPresent As Boolean = False
     Public Shared ModulationTypeDiscriminationTrialSetupPresent As Boolean = False
-    Public Shared ComponentsPhasesIndex As Integer = 0
-    Public Shared MaskerLevelForHC As Double = 50.0
-    Public Shared HotComponentNumber As Integer = 2
-    Public Shared HarmonicDataValidationVariable As Boolean = False
-    Public Shared LevelRandomizationtypeIndex As Integer = 0
-    Public Shared FrequencyShiftDirectionIndex As Integer = 0
-    Public Shared MaskerTypeIndex As Integer = 0
-    Public Shared LevelRandomizationIndex As Integer = 0
     Public Shared SignalsOrder(1) As Integer
     Public Shared OrderOfPresentation As Integer = 0
     Public Shared NumberOfPairs As Integer = 0
     Public Shared ModulatorStartingPhases As Integer = 0
     Public Shared NumberOfPresentations As Integer
-    Public Shared AMSpacingType As String = "LIN"
-    Public Shared AMSpacingTypeIndex As Integer = 0
     Public Shared FMSpacingType As String = "LIN"
     ''' <summary>
     ''' 1001 samples, 0 to 1000.
@@ -507,32 +461,12 @@ Public Class MainStartup
     ''' 26 entries, 0 to 25.
     ''' </summary>
     Public Shared NNGG(25) As NamesAndGainsInMixer
-    Public Shared CommponentsNumbers As Double()
     Public Shared NBCentreFrequency As Double
     Public Shared NBBandwidth As Double
-    Public Shared MaxNumOfCorrectAnswers As Integer
-    Public Shared MinNumOfCorrectAnswers As Integer
-    Public Shared NumberOfIntervals As Integer
-    Public Shared NumberOfInputArguments As Integer
-    Public Shared AbsThMaxNumOfCorrectAnswers As Integer
-    Public Shared AbsThMinNumOfCorrectAnswers As Integer
-    Public Shared InitialLevelDifference As Double
-    Public Shared CurrentLevelDifference As Double
-    Public Shared InitialFrequencyDifference As Double
-    Public Shared CurrentFrequencyDifference As Double
-    Public Shared TestowaModulacja As Double
-    Public Shared SteadyStateDuration As Double
-    Public Shared TransitionDuration As Double
-    Public Shared AMTrapezoidalModulator() As Double
-    Public Shared AMSinglePeriodModulatorLength As Integer
     Public Shared FM_TrapesoidalModulator() As Double
     Public Shared FMSpacingTypeIndex As Integer
     Public Shared FMSteadyStateDuration As Double
     Public Shared FMTransitionDuration As Double
-    Public Shared FMSinglePeriodModulatorLength As Integer
-    Public Shared ModDisSteadyStateDuration As Double
-    Public Shared ModDisTransitionDuration As Double
-    Public Shared HeadphonesLevelCorrection As Double
     Public Shared CurrentNumberOfPair As Integer
     Public Shared TempDirectory As String
 

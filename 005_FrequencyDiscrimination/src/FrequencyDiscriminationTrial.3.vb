@@ -84,10 +84,11 @@ Partial Public Class FrequencyDiscriminationTrial
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
 
         Me.Hide()
+        ' Shown before this form closes, so it stays open and the program goes on with it.
+        MainStartup.Show()
         ' Close raises FormClosed, which clears this setup's flag and calls EnableStartingForm as
         ' well.
         Me.Close()
-        MainStartup.Show()
         MainStartup.EnableStartingForm()
 
     End Sub

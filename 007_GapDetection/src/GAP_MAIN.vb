@@ -217,6 +217,8 @@ Public Class GAP_MAIN
         'the calibration files and the mixer are prepared
 
         Dim Pomoc As GetMixerReady
+        ' A second start (Back, then the Gap Detection label) begins in the folder the first one began in.
+        If ApplicationRootDirectory <> "" Then Directory.SetCurrentDirectory(Path.GetDirectoryName(ApplicationRootDirectory))
         ' Overwritten below once the Gap_Detection folder is made the current directory.
         ApplicationRootDirectory = Directory.GetCurrentDirectory
 
@@ -242,6 +244,7 @@ Public Class GAP_MAIN
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
         'IMPORTANT INITIALIZATION SECTION - FOR EVERYTHING WHAT FOLLOWS
         'Determines the Operating System In Use
@@ -396,6 +399,7 @@ Public Class GAP_MAIN
         OperatingSystemVersion = My.Computer.Info.OSVersion
 
         OSFullNameParts = OperatingSystemFullName.Split(CChar(" "))
+        If OperatingSystemFullName = "Unix" Then OSFullNameParts = {"Mono", "on", "10"} ' this host (Mono) is taken as Windows 10
         OSShortName = ""
 
         ' The OS name comes from the third space-separated word, so OSFullName must have at least
@@ -441,6 +445,7 @@ Public Class GAP_MAIN
             Case "10"
                 OSName = "WINDOWS 10"
                 SystemMixer = Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
+                If OperatingSystemFullName = "Unix" Then SystemMixer = Application.StartupPath & "\sndvol.exe"
 
             Case "11"
                 OSName = "WINDOWS 11"

@@ -29,9 +29,8 @@ Partial Public Class SignalGeneration
                 ' generators also start at 1.
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i) * Gap(i)
-                    ' In 2 AFC the marker channel carries the gap envelope itself in the gapped
-                    ' interval and 0 elsewhere. In 3 AFC it stays all zeros.
-                    Signal_MARK(i) = Gap(i)
+                    ' The marker channel (the other ear) stays silent, as in 3 AFC.
+                    Signal_MARK(i) = 0
                 Next i
 
                 Signal_Temp = Me.CalculateAMSignal()
@@ -49,7 +48,7 @@ Partial Public Class SignalGeneration
                 Signal_Temp = Me.CalculateAMSignal()
                 For i = (Start_MARK + 1) To Signal_Out.Length - 1
                     Signal_Out(i) = Signal_Temp(i - Start_MARK - 1) * Gap(i - Start_MARK)
-                    Signal_MARK(i) = Gap(i - Start_MARK)
+                    Signal_MARK(i) = 0
                 Next i
             End If
 
@@ -435,10 +434,8 @@ Partial Public Class SignalGeneration
             End If
 
             If GAP_MAIN.SoundCardResolution = 24 Then
-                If GAP_MAIN.Ear = "L" Or GAP_MAIN.Ear = "l" Then
-                End If
-                If GAP_MAIN.Ear = "R" Or GAP_MAIN.Ear = "r" Then
-                End If
+                If GAP_MAIN.Ear = "L" Or GAP_MAIN.Ear = "l" Then Sig.SaveSignalTo24BIT_WaveFile(Signal_Out, Signal_Out_MARK, "N#.wav", GAP_MAIN.SamplingRate)
+                If GAP_MAIN.Ear = "R" Or GAP_MAIN.Ear = "r" Then Sig.SaveSignalTo24BIT_WaveFile(Signal_Out_MARK, Signal_Out, "N#.wav", GAP_MAIN.SamplingRate)
             End If
         End If
 

@@ -558,8 +558,8 @@ Partial Public Class Trial
     End Sub
 
     ''' <summary>
-    ''' This runs on every keystroke and on every programmatic write to the box. A partly typed
-    ''' number that is still below MinLevelForSine already brings up the message and clears the box.
+    ''' This runs on every keystroke and on every programmatic write to the box, so it refuses only a
+    ''' level above the maximum; the minimum is checked when the box is left (MouseLeave).
     ''' </summary>
     Private Sub MAINNoiseLevelTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MAINNoiseLevelTextBox.TextChanged
 
@@ -575,7 +575,7 @@ Partial Public Class Trial
             Try
 
                 TNL = Convert.ToDouble(DalroLix.CheckForComas(MAINNoiseLevelTextBox.Text))
-                If TNL > GAP_MAIN.MaxLevelForNoise Or TNL < GAP_MAIN.MinLevelForSine Then
+                If TNL > GAP_MAIN.MaxLevelForNoise Then
                     MAINNoiseLevelTextBox.Text = ""
                     MAINPSDTextBox.Text = ""
                     MsgBox("Number from the range (" & GAP_MAIN.MinLevelForSine.ToString & ", " & GAP_MAIN.MaxLevelForNoise.ToString & ") expected!!", MsgBoxStyle.OkOnly, GAP_MAIN.Msg)

@@ -58,7 +58,7 @@ Partial Public Class Trial
         If AddNoiseLevelTypeComboBox.SelectedIndex = 0 Then 'Noise level in dB
             Try
                 Dim f As Double = Convert.ToDouble(DalroLix.CheckForComas(AddNoiseLevelTextBox.Text))
-                If (f > GAP_MAIN.MaxLevelForNoise) Or (f < GAP_MAIN.MinLevelForSine) Then 'AS MAX LEVEL FOR THE WHOLE SOUND!
+                If f > GAP_MAIN.MaxLevelForNoise Then 'AS MAX LEVEL FOR THE WHOLE SOUND! (the minimum is checked on MouseLeave)
                     AddNoiseLevelTextBox.Text = ""
                     AddPSDTextBox.Text = ""
                     MsgBox("Number from the range (" & GAP_MAIN.MinLevelForSine.ToString & ", " & GAP_MAIN.MaxLevelForNoise.ToString & ") expected!!", MsgBoxStyle.OkOnly, GAP_MAIN.Msg)

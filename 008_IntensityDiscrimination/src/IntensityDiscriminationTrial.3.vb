@@ -201,10 +201,11 @@ Partial Public Class IntensityDiscriminationTrial
         MainStartup.FMDepthDiscriminationTrialSetupPresent = False
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
         Me.Hide()
+        ' Shown before this form closes, so it stays open and the program goes on with it.
+        MainStartup.Show()
         ' Close raises FormClosed, which clears this flag again and calls EnableStartingForm a
         ' second time.
         Me.Close()
-        MainStartup.Show()
         MainStartup.EnableStartingForm()
     End Sub
 

@@ -170,6 +170,17 @@ Partial Public Class BIN_MAIN
             Application.Exit()
         End If
     End Sub
+    ''' <summary>
+    ''' Screen scale factors for the plot's JPEG copy: the true resolution is the primary screen's
+    ''' bounds (no gdi32 GetDeviceCaps), as seen by the program.
+    ''' </summary>
+    Sub MyResolution()
+        TrueScreenSize = Screen.PrimaryScreen.Bounds.Size
+        True_ResX = TrueScreenSize.Width
+        True_ResY = TrueScreenSize.Height
+        sclX = True_ResX / Screen.PrimaryScreen.Bounds.Width
+        sclY = True_ResY / Screen.PrimaryScreen.Bounds.Height
+    End Sub
 
     ''' <summary>
     ''' Edits take effect only when the pointer leaves the box, and only if TextChanged fired since

@@ -171,8 +171,10 @@ Partial Public Class BIN_MAIN
                     DecisionComboBox.SelectedIndex = CInt(SSS(10))
                     NoOfTurnpointsComboBox.SelectedIndex = CInt(SSS(11))
                     RiseDecayTimeTextBox.Text = Convert.ToString(SSS(12))
+                    RiseDecayTime = Convert.ToDouble(SSS(12))
                     InterToneTextBox.Text = SSS(13)
                     Inner_isi = Convert.ToDouble(SSS(13)) / 1000
+                    Inner_isi_MS = Convert.ToDouble(SSS(13))
                 End If
                 If SSS(1) = 2 Then
                     Subject = SSS(2)
@@ -217,8 +219,10 @@ Partial Public Class BIN_MAIN
                     DecisionComboBox.SelectedIndex = CInt(SSS(11))
                     NoOfTurnpointsComboBox.SelectedIndex = CInt(SSS(12))
                     RiseDecayTimeTextBox.Text = Convert.ToString(SSS(13))
+                    RiseDecayTime = Convert.ToDouble(SSS(13))
                     InterToneTextBox.Text = SSS(14)
                     Inner_isi = Convert.ToDouble(SSS(14)) / 1000
+                    Inner_isi_MS = Convert.ToDouble(SSS(14))
                 End If
             End If
         Catch Myerror As Exception

@@ -228,7 +228,7 @@ Partial Public Class BIN_MAIN
                        & "This should not be greater than 2 times" & Chr(13) & Chr(10) _
                        & "the centre frequency."
     End Sub
-    Private Sub SignalTypeIAComboBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalTypeIAComboBox.TextChanged
+    Private Sub SignalTypeIAComboBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignalTypeIAComboBox.TextChanged, SignalTypeIAComboBox.SelectedIndexChanged ' Mono raises no TextChanged for a DropDownList's selection
         ' Index 0 is the tone, 1 the noise band with a bandwidth field, and 2 hides both frequency
         ' fields. This handler also sets the Polish labels, which
         ' SignalTypeIAComboBox_SelectedIndexChanged does not.
@@ -459,7 +459,7 @@ Partial Public Class BIN_MAIN
         System.IO.Directory.SetCurrentDirectory(Subject)
         DataArr(0) = "1" : DataArr(1) = "0" : DataArr(2) = Subject : DataArr(3) = "500"
         DataArr(4) = "60" : DataArr(5) = "60" : DataArr(6) = "400" : DataArr(7) = "300"
-        DataArr(8) = "0.2" : DataArr(9) = "0.79" : DataArr(10) = "0" : DataArr(11) = "1"
+        DataArr(8) = "0.2" : DataArr(9) = "0" : DataArr(10) = "0" : DataArr(11) = "1"
         DataArr(12) = "20" : DataArr(13) = "100"
         If System.IO.File.Exists(FileName) Then System.IO.File.SetAttributes(FileName, System.IO.FileAttributes.Normal)
         System.IO.File.WriteAllLines(FileName, DataArr)

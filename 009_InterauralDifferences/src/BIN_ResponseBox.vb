@@ -13,7 +13,7 @@ Public Class BIN_ResponseBox
     Private Const TwoPi As Double = 6.283185307179586
     ''' <summary>
     ''' Practice trials left before the staircase. It is Shared, counted down by the answer
-    ''' handlers, and not reset on Load.
+    ''' handlers, and set to 3 again on Load.
     ''' </summary>
     Public Shared InitialPairs As Integer = 3
     ''' <summary>
@@ -32,12 +32,12 @@ Public Class BIN_ResponseBox
     Public Sounddevice As New Device
     Public SignalBuffer As SecondaryBuffer
     Public Shared sig_dur_total As Double = 4 * BIN_MAIN.sig_dur_TFS_LF + 3 * BIN_MAIN.Inner_isi
-    Private TurnpointNumber As Integer = 0
+    Protected TurnpointNumber As Integer = 0
     Private NoTurnPointCounter As Integer = 0
     Private ExtraCounter As Integer = 0
     Private MaxNoTurnPointCounter As Integer = 2
     Private Overfloat As Boolean = False
-    Private KeyboardButtonPressed As Boolean = False
+    Protected KeyboardButtonPressed As Boolean = False
     Private Flag As Boolean = False
     Sub BIN_ResponseBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This is recomputed here because the Shared initializer ran only once, with whatever
@@ -59,6 +59,7 @@ Public Class BIN_ResponseBox
         Refresh()
         TopMost = True
         InitialChoiceIA.MyExtraCounter = 0
+        InitialPairs = 3
         Dim path As String
         path = InitialChoiceIA.TempDirectory & "\numlock.exe"
         ' numlock.exe is started with "off" on every load, so keypad mode begins switched off
@@ -416,7 +417,7 @@ Public Class BIN_ResponseBox
     ''' Runs one practice trial. With InitialPairs at 3, this gives three practice trials: one from
     ''' Load and two from the answer handlers.
     ''' </summary>
-    Sub Two_initial_trials()
+    Overridable Sub Two_initial_trials()
         Directory.SetCurrentDirectory(InitialChoiceIA.ApplicationRootDirectory)
         Dim WavFileName As String = "#.wav"
 
@@ -520,9 +521,8 @@ Public Class BIN_ResponseBox
         ResponseButton2.Enabled = False
         Application.DoEvents()
 
-        ' Here TrialNumber is raised before DEV is written, while BIN_MainExperimentType2 writes
-        ' DEV first and raises it afterwards. Changing either order shifts which DEV index holds
-        ' each trial's value.
+        ' TrialNumber is raised before DEV is written, here and in BIN_MainExperimentType2, so
+        ' DEV(k) and DEV1(k) (set by ResponseAnalysis) belong to trial k.
         BIN_MAIN.TrialNumber += 1
         BIN_MAIN.DEV(BIN_MAIN.TrialNumber) = Phase
         QuestionTextBox.Visible = True
@@ -699,6 +699,7 @@ Public Class BIN_ResponseBox
             End If
             If Response <> SignalINterval Then
                 Answer = "Incorrect"
+                BIN_MAIN.DEV1(BIN_MAIN.TrialNumber) = 0
                 If PreviousAnswer = "Correct" Then
                     ' A zero counter here means the previous correct answer just completed a step
                     ' down, so this error reverses the track. If the counter is not zero, it is a
@@ -792,7 +793,7 @@ Public Class BIN_ResponseBox
     ''' TotalNumberOfTurnpoints, it instead hides the buttons, switches keypad mode off and shows
     ''' the final result.
     ''' </summary>
-    Sub BIN_MainExperimentType2(ByVal Response As Integer)
+    Overridable Sub BIN_MainExperimentType2(ByVal Response As Integer)
         BIN_MAIN.ExperimentType = 2
         Dim Channels As Integer = Int(2 * InitialChoiceIA.SoundCardResolution / 8)
         Me.SelectNextControl(BreakButton, True, True, True, True)
@@ -874,6 +875,7 @@ Public Class BIN_ResponseBox
             ResponseButton2.BackColor = Color.LightGray
             ResponseButton2.Refresh()
             Application.DoEvents()
+            BIN_MAIN.TrialNumber += 1
             BIN_MAIN.DEV(BIN_MAIN.TrialNumber) = Phase
             BreakButton.Enabled = True
             QuestionTextBox.Visible = True
@@ -886,7 +888,6 @@ Public Class BIN_ResponseBox
             ResponseButton2.Visible = True
             ResponseButton1.Enabled = True
             ResponseButton2.Enabled = True
-            BIN_MAIN.TrialNumber += 1
 
             FeedbackTextBox.Refresh()
             InitialChoiceIA.KeyBoardActive = True
@@ -1128,15 +1129,15 @@ Public Class BIN_ResponseBox
     End Sub
 
     ''' <summary>
-    ''' Summarises the turnpoints on a log scale after dropping the first A (2 with 8 turnpoints,
-    ''' otherwise 4). RES(1) is the geometric mean, and RES(2) is the standard deviation of the
+    ''' Summarises the turnpoints on a log scale after dropping the first A (4 with 12 turnpoints,
+    ''' otherwise 2: the last 6, 8 or 8 of 8, 10 or 12). RES(1) is the geometric mean, and RES(2) is the standard deviation of the
     ''' log10 values, divided by n. RES(3) is half the spread between RES(1) x 10^RES(2) and RES(1)
     ''' / 10^RES(2). Example with kept turnpoints 2 and 8: RES(1) = 4, RES(2) = 0.301, RES(3) = (8 -
     ''' 2) / 2 = 3.
     ''' </summary>
     Function FinalCalculationType2() As Double()
         Dim A As Integer
-        If BIN_MAIN.TotalNumberOfTurnpoints = 8 Then A = 2 Else A = 4
+        If BIN_MAIN.TotalNumberOfTurnpoints = 12 Then A = 4 Else A = 2
         BIN_MAIN.RES(0) = 0
         BIN_MAIN.RES(1) = 0
         BIN_MAIN.RES(2) = 0

@@ -124,6 +124,7 @@ Public Class InitialChoiceIA
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         End If
+        If Environment.GetEnvironmentVariable("PSYCHOACOUSTICS") <> "" Then TempDirectory = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
 
 
         ExtraFunctions.DecimalPointShapeChange()
@@ -308,6 +309,7 @@ Public Class InitialChoiceIA
         ' OSFullName is split on spaces and its third word is used, so "Microsoft Windows 10 Pro"
         ' gives "10". A name with fewer than three words throws here.
         aSplitString = OperatingSystemFullName.Split(aString)
+        If OperatingSystemFullName = "Unix" Then aSplitString = {"Mono", "on", "10"} ' this host (Mono) is taken as Windows 10
         SumStr = ""
         SumStr2 = aSplitString(2)
         ' Words longer than five characters are cut to their first five before matching.
@@ -341,6 +343,7 @@ Public Class InitialChoiceIA
             Case "10"
                 OSName = "WINDOWS 10"
                 SystemMixer = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System) & "\sndvol.exe"
+                If OperatingSystemFullName = "Unix" Then SystemMixer = Application.StartupPath & "\sndvol.exe"
             Case "11"
                 OSName = "WINDOWS 11"
                 SystemMixer = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System) & "\sndvol.exe"

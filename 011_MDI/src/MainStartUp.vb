@@ -357,11 +357,8 @@ Public Class MainStartup
             ' This is the digital RMS that lies 0 dB below a full-scale sine (RMS 1/√2) at the
             ' maximum level. Example: a maximum of 100 dB gives 0.7071 × 10^-5 ≈ 7.07e-6.
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-(MaxLevelForSine) / 20)
-            ' MaxLevelForSine is replaced by the rounded level only after the limits and
-            ' UZeroDigital were taken from the floored one. Example: a level of 99.6 floors to 99,
-            ' so a 16-bit card gets MinLevelForSine 9 and UZeroDigital uses 99, but
-            ' MaxLevelForSine ends as 100.
-            MaxLevelForSine = Math.Round(DalroLix1.LevelCalc(MeasuredVoltage), 0)
+            ' Floored like the limits and UZeroDigital above.
+            MaxLevelForSine = Math.Floor(DalroLix1.LevelCalc(MeasuredVoltage))
         Else
             Application.Exit()
         End If

@@ -447,12 +447,12 @@ Partial Public Class ModulationTrial
         MainStartup.FMDepthDiscriminationTrialSetupPresent = False
         MainStartup.ModulationTypeDiscriminationTrialSetupPresent = False
 
-        ' This form is closed before the main form is shown and re-enabled, so the two are never
-        ' active together.
+        ' This form is hidden before the main form is shown and re-enabled, so the two are never
+        ' active together; the main form is open before this one closes, so the program goes on.
         Me.Hide()
+        MainStartup.Show()
         Me.Close()
 
-        MainStartup.Show()
         MainStartup.EnableStartingForm()
     End Sub
 

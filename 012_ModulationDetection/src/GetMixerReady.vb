@@ -1,4 +1,9 @@
+''' <summary>
+''' Own copy of 013_ModulationIdentification's GetMixerReady (the winmm mixer before and after a
+''' run), holding only the members this program calls.
+''' </summary>
 Public Class GetMixerReady
+    Inherits System.Windows.Forms.Form
 
 #Region "Restore And Save And Activate Current Mixer Settings"
 
@@ -244,55 +249,6 @@ Public Class GetMixerReady
             MixerControl.mixerClose(MainStartup.MixerNumber)
         End If
     End Sub
-
-    ''' <summary>
-    ''' Zeroes and mutes everything first. Only speakers and wave out are then raised, so the other
-    ''' lines stay silent during calibration.
-    ''' </summary>
-    Public Sub SetMixerForCalibration()
-        'This subroutine sets the mixer before calibratoion.
-
-        MakeVolumeZeroInAllChannels()
-
-        MakeAllChannelsMute()
-
-        Dim mx As New MixerControl ' Need object not variable! For checking purposes
-
-        If MixerControl.mixerGetNumDevs() > 0 Then
-            'Open Mixer
-            Dim Mcontrol As MixerControl.MIXERCONTROL
-            Mcontrol = New MixerControl.MIXERCONTROL
-
-            MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
-            ' Both raised lines get the same fixed level during calibration. For example, 40000 is
-            ' about 61% of 65535.
-            Dim Hop As Integer = 40000
-
-            If MixerControl.mixerGetNumDevs() > 0 Then
-
-                Dim index As Integer
-                ' The speaker line uses SetOutLineUnMute, while wave out below writes 0 straight
-                ' to its mute control. Keep the two paths paired with their lines.
-                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MainStartup.NNGG(4).ControlType, Hop)
-                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                MixerControl.SetOutLineUnMute(MainStartup.MixerNumber, MainStartup.NNGG(4).Value)
-
-                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MainStartup.NNGG(17).ControlType, Hop)
-                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
-                MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
-
-                ' Lets the form repaint and pending window messages run before the mixer is
-                ' closed.
-                Me.Refresh()
-                Application.DoEvents()
-
-            End If
-
-            MixerControl.mixerClose(MainStartup.MixerNumber)
-        End If
-
-    End Sub
     ''' <summary>
     ''' Returns True only when the saved levels were applied. It returns False when no calibration
     ''' exists or the sound card differs from the one calibrated. With no mixer device, the
@@ -389,49 +345,5 @@ Public Class GetMixerReady
 
 
     End Function
-
-
-    ''' <summary>
-    ''' Writes back the gain and mute state captured by CheckGainsAndSaveThem and
-    ''' CheckMutesAndSaveThem. Only entries that passed the gain filter at capture time are
-    ''' restored.
-    ''' </summary>
-    Public Sub RestorMixerSettings()
-        'This subroutine restores the mixer at the end of program.
-
-        Dim mx As New MixerControl ' Need object not variable! For checking purposes
-
-        If MixerControl.mixerGetNumDevs() > 0 Then
-            'Open Mixer
-            MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
-
-            Dim DidUpdate As Integer
-            Dim Mcontrol As MixerControl.MIXERCONTROL
-            Mcontrol = New MixerControl.MIXERCONTROL
-
-            For k As Integer = 0 To MainStartup.NNGG.Length - 1
-                If MainStartup.NNGG(k).Gain <> -1 And MainStartup.NNGG(k).Gain <= 65536 Then
-                    ' Gain is restored before mute, so each line ends with its original level and
-                    ' mute state together.
-                    MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MainStartup.NNGG(k).ControlType, MainStartup.NNGG(k).Gain)
-                    ' A recorded mute of True writes 1 to the mute control, and False writes 0.
-                    ' Entries sharing a line write that line's mute once for each entry.
-                    If MainStartup.NNGG(k).Mute = True Then
-                        DidUpdate = 1
-                    End If
-                    If MainStartup.NNGG(k).Mute = False Then
-                        DidUpdate = 0
-                    End If
-                    Dim junk As Integer
-                    MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, junk)
-                    MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, DidUpdate)
-                End If
-            Next
-
-            MixerControl.mixerClose(MainStartup.MixerNumber)
-        End If
-
-
-    End Sub
 #End Region
 End Class

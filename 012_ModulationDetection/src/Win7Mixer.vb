@@ -1,3 +1,7 @@
+''' <summary>
+''' Own copy of 013_ModulationIdentification's Win7Mixer (the Vista and later mixer over Core Audio),
+''' holding only the members this program calls.
+''' </summary>
 Option Strict On
 Option Explicit On
 Option Compare Binary
@@ -33,9 +37,6 @@ Public Class Win7Mixer
     Public ApplicationRootDir As String = Directory.GetCurrentDirectory()
     Public ShowMessages As Boolean = True
     Public SoundCardFileName As String = MainStartup.ApplicationRootDirectory & "\SoundCardFilename.txt"
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
-    End Sub
     Public Function GetActiveCurrentMixerLinesWin7() As Object
         Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator()
         Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
@@ -59,34 +60,6 @@ Public Class Win7Mixer
         ReDim Preserve MixerLines(mixeline - 1)
         Return MixerLines
     End Function
-    ''' <summary>
-    ''' Reads the master volume (dB) of each active endpoint into MixerLines, in the order of
-    ''' GetActiveCurrentMixerLinesWin7, and lists them when ShowMessages is set.
-    ''' </summary>
-    Public Sub GetPresentMixerStatus()
-        GetActiveCurrentMixerLinesWin7()
-        Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator()
-        Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
-        Dim MixerStatus As String = ""
-        For k = 0 To MixerLines.Length - 1
-            MixerLines(k).LineMasterVolume = endPoints.Item(MixerLines(k).LineIndex).AudioEndpointVolume.MasterVolumeLevel
-            MixerStatus = MixerStatus & MixerLines(k).LineName & "    " & MixerLines(k).LineMasterVolume & vbCrLf
-        Next
-        If ShowMessages Then MsgBox(MixerStatus)
-    End Sub
-    Public Sub SavePresentMixerVolume()
-        ShowMessages = False
-        GetPresentMixerStatus()
-        ShowMessages = True
-        ' One line per entry, in MixerLines order; the restore pairs saved line k with the k-th
-        ' active endpoint.
-        Dim MixerVolumeData(MixerLines.Length - 1) As String
-        For i = 0 To MixerLines.Length - 1
-            MixerVolumeData(i) = MixerLines(i).LineMasterVolume.ToString
-        Next
-        Dim fileName As String = MainStartup.ApplicationRootDirectory & "\Win7MixerVolume.txt"
-        File.WriteAllLines(FileName, MixerVolumeData)
-    End Sub
     Public Function SetWin7MixerForExperiment() As Boolean
         ' Overwrites the field, so later uses of SoundCardFileName point to TempDirectory.
         SoundCardFileName = MainStartup.TempDirectory & "\SoundCardFilename.txt"
@@ -132,25 +105,4 @@ Public Class Win7Mixer
             SetWin7MixerForExperiment = False
         End If
     End Function
-
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        GetPresentMixerStatus()
-    End Sub
-    Public Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        SavePresentMixerVolume()
-    End Sub
-
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        SetWin7MixerForExperiment()
-    End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator
-        Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
-        Dim MixerStatus As String = ""
-        For i = 0 To endPoints.Count - 1
-            MixerStatus = MixerStatus & CUInt(endPoints.Item(i).State) & "   " & System.Convert.ToString(endPoints.Item(i).FriendlyName) & _
-                           "    " & i & vbCrLf
-        Next
-        MsgBox(MixerStatus)
-    End Sub
 End Class

@@ -853,10 +853,9 @@ Public Class MELTENOR
         IP = 0
         Dim lty As Integer
         Dim line(200) As String
-        ' ##.in and ##.out are relative names in ApplicationRootDirectory, the executable there is
-        ' named by its full path. ##.in
-        ' is the copy that SaveInputData last wrote, so running this without a fresh save fits the
-        ' previous data.
+        ' ##.in and ##.out are relative names in ApplicationRootDirectory; the executable there is
+        ' named by its full path. ##.in is the copy that SaveInputData last wrote, so running this
+        ' without a fresh save fits the previous data.
         LInPut = Chr(34) & ApplicationRootDirectory & "\ROEX3_CALRELIN.exe" & Chr(34) & " -i " & InTextFile & " -o " & OutTextFile
 
         '''''' Creating of  .bat  file for manual testing of .exe program

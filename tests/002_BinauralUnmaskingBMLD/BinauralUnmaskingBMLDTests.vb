@@ -195,6 +195,21 @@ Namespace BinauralUnmaskingBMLDTests
                     Assert.True(masker > 0)
                 End Sub, files:={Example("BMLDExampleSIMNoise")})
         End Sub
+
+        <Fact>
+        Public Sub StopGivesTheSetupBack()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Ann"
+                    setup.BMLDStartButton.PerformClick()
+                    Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                    box.StopButton.PerformClick()
+                    Assert.False(box.Visible)
+                    Assert.True(setup.Visible And setup.Enabled)
+                End Sub, files:={Example("BMLDExampleSIM")})
+            Assert.Empty(Messages)
+        End Sub
     End Class
 
 End Namespace

@@ -180,6 +180,21 @@ Namespace CMRTests
                 End Sub)
         End Sub
 
+
+        <Fact>
+        Public Sub StopGivesTheSetupBack()
+            Run(Sub()
+                    Dim setup = Start()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Ann"
+                    setup.StartButton.PerformClick()
+                    Dim box = Application.OpenForms.OfType(Of Global.CMR.ResponseBox)().Single()
+                    box.StopButton.PerformClick()
+                    Assert.False(box.Visible)
+                    Assert.True(setup.Visible And setup.Enabled)
+                End Sub, files:={ExampleFile})
+            Assert.Empty(Messages)
+        End Sub
     End Class
 
 End Namespace

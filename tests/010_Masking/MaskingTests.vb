@@ -8,7 +8,7 @@ Namespace MaskingTests
     ''' folder: 1 V gives 100.6 dB SPL, so the highest sine level is 100 dB.</summary>
     Public Class MaskingTests
 
-        Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "masking_tests")
+        Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "masking_tests" & Process.GetCurrentProcess().Id)
         Private Shared ReadOnly AppRoot As String = Path.Combine(Root, "Masking")
 
         Private Shared Function Setup() As Trial

@@ -5,17 +5,18 @@ Namespace MDITests
 
     ''' <summary>Drives 011's setup form ModulationTrial as the program joins it (the start form's default instance, its
     ''' boxes and buttons, NewFlankers, the response boxes, FinalRes and MainStartup), with a calibrated temporary
-    ''' PSYCHOACOUSTICS folder (1 V gives 100 dB SPL) and the example files the program writes at its start.</summary>
+    ''' PSYCHOACOUSTICS folder (1 V gives 100.6 dB SPL, the highest sine level 100 dB) and the example files the
+    ''' program writes at its start.</summary>
     Public Class MDITests
 
-        Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "mdi_tests")
+        Private Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "mdi_tests" & Process.GetCurrentProcess().Id)
         Private Shared ReadOnly AppRoot As String = Path.Combine(Root, "MDI")
         Private Shared ReadOnly Example As String = Path.Combine(AppRoot, "Input_data", "Example", "Example.in")
         Private Shared ReadOnly ExampleFlankers As String = Path.Combine(AppRoot, "Input_data", "Example", "Example_FLANKERS.fla")
 
         Private Shared Function Setup() As ModulationTrial
             If Directory.Exists(Root) Then Directory.Delete(Root, True)
-            WriteCalibration(Root, 1.0, 1.0, 100)
+            WriteCalibration(Root, 1.0, 1.0, 100.6)
             ' The launcher's Calibration names it VOL_SLIDERS.TXT, as every reader here does.
             If File.Exists(Path.Combine(Root, "VOL_SLIDERS.txt")) Then File.Move(Path.Combine(Root, "VOL_SLIDERS.txt"), Path.Combine(Root, "VOL_SLIDERS.TXT"))
             File.Copy(Path.Combine(Suite, "numlock.exe"), Path.Combine(Root, "numlock.exe"))
@@ -67,6 +68,7 @@ Namespace MDITests
                     Dim form = Setup()
                     Assert.Equal(AppRoot, MainStartup.ApplicationRootDirectory)
                     Assert.Equal("WINDOWS 10", MainStartup.OSName)
+                    Assert.Equal(100.0, MainStartup.MaxLevelForSine)
                     Assert.Equal("AM", form.ExperimentTypeComboBox.Text)
                     form.SubjectTextBox.Text = "Ann"
                     form.EarTextBox.Text = "R"

@@ -171,17 +171,33 @@ Namespace PsychoacousticsTests
                        UI.Enter(th.ThSubjectTextBox, "Tom")
                        UI.Enter(th.FrequencyTextBox, "1000")
                        Dim answers = 0
+                       Dim pending = False
+                       Dim shown As Date = Nothing
+                       ' Answers are posted to the window like a user's, a moment after the boxes light up, so that the
+                       ' timer is free while the next trial waits.
                        Dim answer As New System.Windows.Forms.Timer With {.Interval = 20}
                        AddHandler answer.Tick, Sub()
-                                                   If Not (th.FirstIntervalButton.Enabled AndAlso th.FirstIntervalButton.Visible) Then Return
+                                                   If pending OrElse Not (th.FirstIntervalButton.Enabled AndAlso th.FirstIntervalButton.Visible) Then
+                                                       shown = Nothing
+                                                       Return
+                                                   End If
+                                                   If shown = Nothing Then shown = Now
+                                                   If Now < shown.AddMilliseconds(300) Then Return
+                                                   pending = True
                                                    answers += 1
                                                    Dim interval = th.ThSignalInterval
                                                    If answers Mod 3 = 0 Then interval = 3 - interval
-                                                   If answers Mod 2 = 0 Then
-                                                       UI.Raise(th.KBD, "KeyDown", New KeyEventArgs(CType(Keys.NumPad0 + interval, Keys)))
-                                                   Else
-                                                       If interval = 1 Then th.FirstIntervalButton.PerformClick() Else th.SecondIntervalButton.PerformClick()
-                                                   End If
+                                                   Dim useKeypad = answers Mod 2 = 0
+                                                   th.BeginInvoke(Sub()
+                                                                      pending = False
+                                                                      If useKeypad Then
+                                                                          UI.Raise(th.KBD, "KeyDown", New KeyEventArgs(CType(Keys.NumPad0 + interval, Keys)))
+                                                                      ElseIf interval = 1 Then
+                                                                          th.FirstIntervalButton.PerformClick()
+                                                                      Else
+                                                                          th.SecondIntervalButton.PerformClick()
+                                                                      End If
+                                                                  End Sub)
                                                End Sub
                        answer.Start()
                        th.StartButton.PerformClick()

@@ -20,15 +20,6 @@ Namespace TFS1Tests
             Global.TFS1.TFS1.MultiRunExperiment = False
             Global.TFS1.TFS1.Subject = "Example"
             Global.TFS1.TFS1.TotalNumberOfRuns = 1
-            ' numlock.exe of an earlier test may be ending: TFS1's scan of the processes reads every name
-            UI.WaitFor(Function()
-                           Try
-                               Dim names = Process.GetProcesses().Select(Function(p) p.ProcessName).ToList()
-                               Return True
-                           Catch
-                               Return False
-                           End Try
-                       End Function, 10)
             Return dir
         End Function
 
@@ -38,7 +29,9 @@ Namespace TFS1Tests
         Private Shared Function Start(dir As String) As Global.TFS1.TFS1
             Directory.SetCurrentDirectory(dir)
             Dim starting As Exception = Nothing
+            Dim thread = Threading.Thread.CurrentThread ' the event is shared: earlier tests' handlers stay on it
             AddHandler Application.ThreadException, Sub(s, e)
+                                                        If Threading.Thread.CurrentThread IsNot thread Then Return
                                                         If starting IsNot Nothing Then Throw New Exception("in a handler", e.Exception)
                                                         starting = e.Exception
                                                     End Sub
@@ -75,8 +68,8 @@ Namespace TFS1Tests
         End Function
 
         ''' <summary>Answers each trial from ResponseBox's buttons, correct or not as answer(trial) says, until the
-        ''' results window opens; returns it.</summary>
-        Private Shared Function Answer(correct As Func(Of Integer, Boolean)) As Global.TFS1.TFS1FinalRes
+        ''' results window opens (keypad: NumPad1/NumPad2 after the Keyboard button); returns it.</summary>
+        Private Shared Function Answer(correct As Func(Of Integer, Boolean), Optional keypad As Boolean = False) As Global.TFS1.TFS1FinalRes
             Dim n As Integer = 0
             Dim res As Global.TFS1.TFS1FinalRes = Nothing
             Assert.True(UI.WaitFor(Function()
@@ -86,7 +79,13 @@ Namespace TFS1Tests
                                        If rb IsNot Nothing AndAlso rb.ResponseButton1.Enabled AndAlso rb.ResponseButton1.Visible Then
                                            Dim right = correct(n)
                                            n += 1
-                                           If (rb.SignalInterval = 1) = right Then rb.ResponseButton1.PerformClick() Else rb.ResponseButton2.PerformClick()
+                                           Dim one = (rb.SignalInterval = 1) = right
+                                           If Not keypad Then
+                                               If one Then rb.ResponseButton1.PerformClick() Else rb.ResponseButton2.PerformClick()
+                                           Else
+                                               If n = 1 Then rb.KeyBoardButton.PerformClick()
+                                               GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rb.KeyBoardButton, {New KeyEventArgs(If(one, Keys.NumPad1, Keys.NumPad2))})
+                                           End If
                                        End If
                                        Return False
                                    End Function, 240), "the run did not reach its results")
@@ -145,7 +144,7 @@ Namespace TFS1Tests
                        f.PracticingButtonTFS.PerformClick()
                        Assert.True(Global.TFS1.InitialChoice.TFS1PracticeButtonPressed)
                        f.StartMeasurementButton.PerformClick()
-                       Dim res = Answer(Function(i) i >= 4 AndAlso i Mod 2 = 0)
+                       Dim res = Answer(Function(i) i >= 4 AndAlso i Mod 2 = 0, keypad:=True)
                        Dim outs = Directory.GetFiles(Path.Combine(dir, "TFS1", "output_data", "Example"), "Example_*.out")
                        Assert.Single(outs)
                        Dim text = File.ReadAllText(outs(0))

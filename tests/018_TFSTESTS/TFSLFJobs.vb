@@ -20,14 +20,6 @@ Namespace TFSLFTests
             Global.TFS_TESTS.BIN_MAIN.Subject = "Example"
             Global.TFS_TESTS.BIN_MAIN.MultiRunExperiment = False
             Global.TFS_TESTS.BIN_MAIN.TotalNumberOfRuns = 1
-            ' numlock.exe of an earlier test may be ending: BIN_MAIN's scan of the processes reads every name
-            UI.WaitFor(Function()
-                           Try
-                               Return Process.GetProcesses().Select(Function(p) p.ProcessName).Count() > 0
-                           Catch
-                               Return False
-                           End Try
-                       End Function, 10)
             Return dir
         End Function
 
@@ -37,7 +29,9 @@ Namespace TFSLFTests
         Private Shared Function Start(dir As String) As Global.TFS_TESTS.BIN_MAIN
             Directory.SetCurrentDirectory(dir)
             Dim starting As Exception = Nothing
+            Dim thread = Threading.Thread.CurrentThread ' the event is shared: earlier tests' handlers stay on it
             AddHandler Application.ThreadException, Sub(s, e)
+                                                        If Threading.Thread.CurrentThread IsNot thread Then Return
                                                         If starting IsNot Nothing Then Throw New Exception("in a handler", e.Exception)
                                                         starting = e.Exception
                                                     End Sub
@@ -74,8 +68,8 @@ Namespace TFSLFTests
         End Function
 
         ''' <summary>Answers each trial from BIN_ResponseBox's buttons, correct or not as correct(trial) says, until the
-        ''' results window opens; returns it.</summary>
-        Private Shared Function Answer(correct As Func(Of Integer, Boolean)) As Global.TFS_TESTS.BIN_TFSFinalRes
+        ''' results window opens (keypad: NumPad1/NumPad2 after the Keyboard button); returns it.</summary>
+        Private Shared Function Answer(correct As Func(Of Integer, Boolean), Optional keypad As Boolean = False) As Global.TFS_TESTS.BIN_TFSFinalRes
             Dim n As Integer = 0
             Dim res As Global.TFS_TESTS.BIN_TFSFinalRes = Nothing
             Assert.True(UI.WaitFor(Function()
@@ -85,7 +79,13 @@ Namespace TFSLFTests
                                        If rb IsNot Nothing AndAlso rb.ResponseButton1.Enabled AndAlso rb.ResponseButton1.Visible Then
                                            Dim right = correct(n)
                                            n += 1
-                                           If (rb.SignalINterval = 1) = right Then rb.ResponseButton1.PerformClick() Else rb.ResponseButton2.PerformClick()
+                                           Dim one = (rb.SignalINterval = 1) = right
+                                           If Not keypad Then
+                                               If one Then rb.ResponseButton1.PerformClick() Else rb.ResponseButton2.PerformClick()
+                                           Else
+                                               If n = 1 Then rb.KeyBoardButton.PerformClick()
+                                               GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rb.KeyBoardButton, {New KeyEventArgs(If(one, Keys.NumPad1, Keys.NumPad2))})
+                                           End If
                                        End If
                                        Return False
                                    End Function, 240), "the run did not reach its results")
@@ -179,7 +179,7 @@ Namespace TFSLFTests
                        Enter(f.StimulusDurationTextBox, "50")
                        Enter(f.ISITextBox, "50")
                        f.StartButton.PerformClick()
-                       Dim res = Answer(Function(i) i >= 2 AndAlso i < 4 OrElse i Mod 2 = 0)
+                       Dim res = Answer(Function(i) i >= 2 AndAlso i < 4 OrElse i Mod 2 = 0, keypad:=True)
                        Dim outs = Directory.GetFiles(Path.Combine(dir, "TFS_LF", "OUT_LF_data", "Fix"), "Fix_*.out")
                        Assert.Single(outs)
                        Assert.Contains(File.ReadAllLines(outs(0)), Function(l) l.Contains("50 %"))
