@@ -13,7 +13,7 @@ trap 'kill $xvfb 2>/dev/null' EXIT
 sleep 2
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 cd suite
-DISPLAY=$display MONO_IOMAP=all PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
+DISPLAY=$display MONO_IOMAP=all MONO_PATH=$root/suite PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
   timeout 3600 mono "$runner" Tests.dll -noshadow "$@" 2>&1 | tee /tmp/psycho-tests.log
 summary=$(grep -E "Total: [0-9]+" /tmp/psycho-tests.log | tail -1)
 total=$(echo "$summary" | sed -E 's/.*Total: ([0-9]+).*/\1/')

@@ -17,13 +17,16 @@ Public Class ResponseBox_3AFC
         ResponseButton3.BackColor = ResponseButton2.BackColor
         ResponseButton3.UseVisualStyleBackColor = False
         ResponseButton3.Text = "3"
-        ResponseButton3.SetBounds(388, 75, 165, 160)
+        ' The third button stands as far right of the second as the second of the first.
+        Dim Shift As Integer = ResponseButton2.Left - ResponseButton1.Left
+        ResponseButton3.Bounds = ResponseButton2.Bounds
+        ResponseButton3.Left += Shift
         ResponseButton3.Visible = False
         Controls.Add(ResponseButton3)
-        ClientSize = New Size(580, 326)
-        QuestionTextBox.Width = 552
-        FeedbackTextBox.Width = 539
-        BreakButton.Left = 438
+        ClientSize = New Size(ClientSize.Width + Shift, ClientSize.Height)
+        QuestionTextBox.Width += Shift
+        FeedbackTextBox.Width += Shift
+        BreakButton.Left += Shift
     End Sub
 
     Public Overrides Sub Two_initial_trials()

@@ -11,8 +11,6 @@ Namespace TFS1Tests
         Private Shared Function Prepare() As String
             Dim dir = Path.Combine(Path.GetTempPath(), "tfs1_" & Guid.NewGuid().ToString("N").Substring(0, 8))
             UI.WriteCalibration(dir, 1.2, 1.0, 100)
-            File.WriteAllText(Path.Combine(dir, "SoundCardFilename.txt"), Microsoft.DirectX.DirectSound.DevicesCollection.DeviceDescription)
-            File.WriteAllText(Path.Combine(dir, "Win7MixerVolume.txt"), "0")
             File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(dir, "numlock.exe"))
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", dir)
             Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
@@ -51,17 +49,6 @@ Namespace TFS1Tests
             Next
             Throw New Exception("no start", starting)
         End Function
-
-        ''' <summary>Types into a box the way the user does: hover (unlocks it), text, leave (validates it).</summary>
-        Private Shared Sub Enter(box As TextBox, text As String)
-            Raise(box, "OnMouseHover")
-            box.Text = text
-            Raise(box, "OnMouseLeave")
-        End Sub
-
-        Private Shared Sub Raise(c As Control, method As String)
-            GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        End Sub
 
         Private Shared Function OpenForm(Of T As Form)() As T
             Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
@@ -181,10 +168,10 @@ Namespace TFS1Tests
             UI.Run(Sub()
                        Dim f = Start(dir)
                        Enter(f.SubjectTextBox, "Other")
-                       LoadFile(f, Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"))
-                       Assert.Empty(UI.Messages)                     ' the Example.in that POCZ writes loads
+                       f.LoadInputDataButton.PerformClick()          ' the Example.in that POCZ writes
+                       Assert.Empty(UI.Messages)
                        Assert.Equal("Example", f.SubjectTextBox.Text)
-                       LoadFile(f, file2)
+                       f.LoadInputDataButton.PerformClick()
                        Assert.True("2 runs to go" = f.RunNumberTextBox.Text, String.Join("|", UI.Messages))
                        f.StartMeasurementButton.PerformClick()       ' run 1 of 2 starts although Save is locked
                        Answer(Function(i) i Mod 5 <> 4).BackToTFS1Button.PerformClick()
@@ -195,23 +182,7 @@ Namespace TFS1Tests
                        Assert.Equal(0.4, Global.TFS1.TFS1.isi, 6)
                        Assert.Equal(0.3, Global.TFS1.TFS1.sig_dur_TFS1, 6)
                        OpenForm(Of Global.TFS1.ResponseBox)().BreakButton.PerformClick()
-                   End Sub)
-        End Sub
-
-        ''' <summary>LoadInputDataButton with the open-file dialog answered by fileName.</summary>
-        Private Shared Sub LoadFile(f As Global.TFS1.TFS1, fileName As String)
-            Dim t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "DialogForm")
-                                   If d Is Nothing Then Return
-                                   t.Stop()
-                                   Dim dlg = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
-                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = fileName
-                                   CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
-                               End Sub
-            t.Start()
-            f.LoadInputDataButton.PerformClick()
-            t.Stop()
+                   End Sub, files:={Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"), file2})
         End Sub
 
         <Fact>

@@ -11,8 +11,6 @@ Namespace TFSLFTests
         Private Shared Function Prepare() As String
             Dim dir = Path.Combine(Path.GetTempPath(), "tfslf_" & Guid.NewGuid().ToString("N").Substring(0, 8))
             UI.WriteCalibration(dir, 1.2, 1.0, 100)
-            File.WriteAllText(Path.Combine(dir, "SoundCardFilename.txt"), Microsoft.DirectX.DirectSound.DevicesCollection.DeviceDescription)
-            File.WriteAllText(Path.Combine(dir, "Win7MixerVolume.txt"), "0")
             File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(dir, "numlock.exe"))
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", dir)
             Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
@@ -52,17 +50,6 @@ Namespace TFSLFTests
             Throw New Exception("no start", starting)
         End Function
 
-        ''' <summary>Types into a box the way the user does: hover (unlocks it), text, leave (validates it).</summary>
-        Private Shared Sub Enter(box As TextBox, text As String)
-            Raise(box, "OnMouseHover")
-            box.Text = text
-            Raise(box, "OnMouseLeave")
-        End Sub
-
-        Private Shared Sub Raise(c As Control, method As String)
-            GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        End Sub
-
         Private Shared Function OpenForm(Of T As Form)() As T
             Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
         End Function
@@ -91,22 +78,6 @@ Namespace TFSLFTests
                                    End Function, 240), "the run did not reach its results")
             Return res
         End Function
-
-        ''' <summary>LoadINputDataButton with the open-file dialog answered by fileName.</summary>
-        Private Shared Sub LoadFile(f As Global.TFS_TESTS.BIN_MAIN, fileName As String)
-            Dim t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "DialogForm")
-                                   If d Is Nothing Then Return
-                                   t.Stop()
-                                   Dim dlg = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
-                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = fileName
-                                   CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
-                               End Sub
-            t.Start()
-            f.LoadINputDataButton.PerformClick()
-            t.Stop()
-        End Sub
 
         <Fact>
         Public Sub EnterParameters_RefusesDurationOutside50To800()
@@ -196,7 +167,7 @@ Namespace TFSLFTests
                                        "Ben", "750", "55", "45", "400", "300", "90", "End"})
             UI.Run(Sub()
                        Dim f = Start(dir)
-                       LoadFile(f, file2)
+                       f.LoadINputDataButton.PerformClick()
                        Assert.True("2 runs to go" = f.RunNumberTextBox.Text, String.Join("|", UI.Messages))
                        f.StartButton.PerformClick()                  ' run 1 of 2
                        Answer(Function(i) i < 2 OrElse i Mod 5 <> 1).BackToTFS1Button.PerformClick()
@@ -208,7 +179,7 @@ Namespace TFSLFTests
                        Assert.Equal(90.0, Global.TFS_TESTS.BIN_MAIN.StartingPhaseShift)
                        OpenForm(Of Global.TFS_TESTS.BIN_ResponseBox)().BreakButton.PerformClick()
                        Assert.True(f.Visible)
-                   End Sub)
+                   End Sub, files:={file2})
         End Sub
 
         <Fact>
