@@ -685,7 +685,7 @@ no_signal_generation:
             If CMR_Trial.MaskingTypeComboBox.SelectedIndex = 0 Then
                 If CMR.SignalLevel < CMR.MinLevelForSine_TRUE Then '-------------- sprawdzenie maskera ??? ---------------
                     CMR.SignalLevel = CMR.MinLevelForSine_TRUE + 2
-                    MsgBox("Warning: desired signal level is below the least-significant bit." & vbCrLf & "To achieve lower levels repeat the calibration procedure" & vbCrLf & "and reduce the output voltage of your sound card.", MsgBoxStyle.OkOnly, "MASKING")
+                    MsgBox("Warning: desired signal level is below the least-significant bit." & vbCrLf & "To achieve lower levels repeat the calibration procedure" & vbCrLf & "and reduce the output voltage of your sound card.", MsgBoxStyle.OkOnly, "CMR")
                 End If
             Else
                 ' The noise floor is MinLevelForSine_TRUE + 12, and each reset lands 2 dB above
@@ -693,7 +693,7 @@ no_signal_generation:
                 ' noise to 24. The modal warning appears on every trial that crosses the floor.
                 If CMR.NoiseLevel < CMR.MinLevelForSine_TRUE + 12 Then '-------------- sprawdzenie maskera ??? ---------------
                     CMR.NoiseLevel = CMR.MinLevelForSine_TRUE + 12 + 2
-                    MsgBox("Warning: desired noise level is below the least-significant bit." & vbCrLf & "To achieve lower levels repeat the calibration procedure" & vbCrLf & "and reduce the output voltage of your sound card.", MsgBoxStyle.OkOnly, "MASKING")
+                    MsgBox("Warning: desired noise level is below the least-significant bit." & vbCrLf & "To achieve lower levels repeat the calibration procedure" & vbCrLf & "and reduce the output voltage of your sound card.", MsgBoxStyle.OkOnly, "CMR")
                 End If
             End If
 
@@ -989,7 +989,7 @@ no_signal_generation:
     ''' <summary>
     ''' Averages the later turnpoints: the mean goes into Res(1) and the standard deviation into
     ''' Res(2). The first 4 turnpoints are dropped when there are 12, otherwise the first 2. So 12
-    ''' turnpoints give 8 averaged, 10 give 8, and 8 give 6. Res is the shared MASK array, changed
+    ''' turnpoints give 8 averaged, 10 give 8, and 8 give 6. Res is the CMR form's array, changed
     ''' in place and also returned.
     ''' </summary>
     Function FinalCalculation(ByVal Turnpoints() As Double) As Double()

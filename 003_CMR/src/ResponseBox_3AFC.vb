@@ -923,7 +923,7 @@ Public Class ResponseBox_3AFC
                 ' The box is modal, so the next trial starts only after it is closed.
                 If (CMR.SignalLevel < CMR.MinLevelForSine_TRUE) Then
                     CMR.SignalLevel = CMR.MinLevelForSine_TRUE + 2 'setting ability to avoid ZERO-SOUND-EXECUTION
-                    MsgBox("Warning: desired signal level is below the least-significant bit." + vbCrLf + "To achieve lower levels repeat the calibration procedure" + vbCrLf + "and reduce the output voltage of your sound card.", , "MASKING")
+                    MsgBox("Warning: desired signal level is below the least-significant bit." + vbCrLf + "To achieve lower levels repeat the calibration procedure" + vbCrLf + "and reduce the output voltage of your sound card.", , "CMR")
                 End If
             Else
                 ' The noise floor sits 12 above MinLevelForSine_TRUE, and a noise level below it
@@ -931,7 +931,7 @@ Public Class ResponseBox_3AFC
                 ' value is 24.
                 If (CMR.NoiseLevel < CMR.MinLevelForSine_TRUE + 12) Then
                     CMR.NoiseLevel = CMR.MinLevelForSine_TRUE + 12 + 2 'setting ability to avoid ZERO-SOUND-EXECUTION
-                    MsgBox("Warning: desired noise level is below the least-significant bit." + vbCrLf + "To achieve lower levels repeat the calibration procedure" + vbCrLf + "and reduce the output voltage of your sound card.", , "MASKING")
+                    MsgBox("Warning: desired noise level is below the least-significant bit." + vbCrLf + "To achieve lower levels repeat the calibration procedure" + vbCrLf + "and reduce the output voltage of your sound card.", , "CMR")
                 End If
             End If
         End If

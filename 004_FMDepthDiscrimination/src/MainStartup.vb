@@ -7,7 +7,8 @@ Imports Microsoft.DirectX.DirectSound
 Public Class MainStartup
     Public Sub POCZ()
         ' The first call records the starting directory; the second, after entering the subfolder,
-        ' replaces it.
+        ' replaces it. A second start (Back, then the label) begins in the folder the first one began in.
+        If ApplicationRootDirectory <> "" Then IO.Directory.SetCurrentDirectory(IO.Path.GetDirectoryName(ApplicationRootDirectory))
         ApplicationRootDirectory = System.IO.Directory.GetCurrentDirectory()
 
         ' Relative paths resolve against the current directory, so the folder is created beside

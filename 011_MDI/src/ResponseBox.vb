@@ -977,7 +977,7 @@ Public Class ResponseBox
                 rec = "Flanker " & Convert.ToString(j).ToString
                 ' Each flanker adds a 10-character right-aligned column plus five spaces to every
                 ' row, and the row labels are prepended after the loop. For 12 AM turnpoints j2 =
-                ' 27, so rows run to 37, inside the 50 limit.
+                ' 27, so rows run to 38, inside the 50 limit.
                 array(j2 + 1) = array(j2 + 1) & String.Format("{0,10}", rec.ToString()) + "     "
                 ' NewFlankers arrays are read from index 1 to NumberOfFlankers.
                 array(j2 + 2) = array(j2 + 2) & String.Format("{0,10}", NewFlankers.FlankerType(j).ToString()) + "     "

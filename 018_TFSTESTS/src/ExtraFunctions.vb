@@ -1,3 +1,4 @@
+' Copy of 017's ExtraFunctions (signal, level, wave-file and system-sound helpers) holding the members TFS_LF uses.
 Imports System.IO
 Imports System.Globalization
 Imports System.Math
@@ -10,77 +11,6 @@ Imports System.Threading
 Public Class ExtraFunctions
     Public Const CR As String = vbCr & vbLf
     Public REG(28) As String
-
-    Public Function HeadPhoneToneCorrection(ByVal FREQ As Double) As Double
-        Dim Correction As Double
-        Dim FileData(), f(), PM() As Double
-        FileData = LoadBinWhole(InitialChoice.TempDirectory & "\" & "HeadPhonesFreqChar.bin")
-        ' The file holds (frequency, level) pairs from FileData(1) on, as LoadBinWhole leaves
-        ' index 0 empty; it needs an even count of values and ascending frequencies. f(0) and
-        ' PM(0) stay 0.
-        ReDim f((FileData.Length - 1) / 2) ' FREQUENCY
-        ReDim PM((FileData.Length - 1) / 2)
-
-        Dim i, j As Integer
-        j = 0
-        For i = 1 To FileData.Length - 1 Step 2
-            j = j + 1
-            f(j) = FileData(i)
-            PM(j) = FileData(i + 1)
-        Next i
-
-        ' Frequencies outside the table take the nearest end value, with no extrapolation.
-        If (FREQ < f(1)) Then
-            Correction = PM(1)
-
-            Console.WriteLine("Level Correction = " & Correction)
-        Else
-            If (FREQ > f(f.Length - 1)) Then
-                Correction = PM(PM.Length - 1)
-                Console.WriteLine("Level Correction = " & Correction)
-            Else
-                For i = 1 To (f.Length - 1)
-                    If ((FREQ > f(i - 1)) And (FREQ <= f(i))) Then
-                        ' Linear interpolation: points 1000 -> 2 and 2000 -> 4 give 3 at 1500. If
-                        ' no interval matches, Correction stays 0.
-                        Correction = PM(i - 1) + (((FREQ - f(i - 1)) * (PM(i) - PM(i - 1))) / (f(i) - f(i - 1)))
-                        Console.WriteLine("Level Correction = " & Correction)
-                    End If
-                Next
-            End If
-
-        End If
-
-        Return Correction
-
-    End Function
-
-
-    Public Function Filtering(ByVal sig() As Double, ByVal Coeffs() As Double) As Double()
-
-        Dim signal(sig.Length - 1) As Double
-        ' The signal is copied Coeffs.Length - 1 places in, so the zero padding in front stands
-        ' for samples before the start.
-        Dim Convolution(sig.Length - 1 + (Coeffs.Length - 1)) As Double
-        Dim i, j As Integer
-
-        For i = 1 To sig.Length - 1
-            Convolution(i + (Coeffs.Length - 1)) = sig(i)
-        Next i
-
-        For i = 1 To sig.Length - 1
-            For j = 1 To Coeffs.Length - 1
-
-                ' signal(i) = sum over j = 1..Coeffs.Length - 1 of sig(i - j) * Coeffs(j); only
-                ' earlier samples are used and Coeffs(0) is never read.
-                signal(i) = signal(i) + Convolution(-j + i + (Coeffs.Length - 1)) * Coeffs(j)
-             Next j
-
-        Next i
-
-        Return signal
-    End Function
-
 
     Public Sub DecimalPointShapeChange()
         ' Forces "." as the decimal separator for parsing and formatting on this thread.
@@ -95,7 +25,6 @@ Public Class ExtraFunctions
         InitialChoice.UZero = InitialChoice.Voltage * (10 ^ (-InitialChoice.HeadphonesEmits / 20))
         Return InitialChoice.UZero ' ground level more or less
     End Function
-
 
     Public Function LevelCalc(ByVal ZZZ As Double) As Double 'LEVEL without CALIBRATION
         Dim IIIO As Double
@@ -167,50 +96,6 @@ Public Class ExtraFunctions
 
     End Function
 
-    Public Function LevelToRMS(ByVal BBB As Double, ByVal Uzero_o As Double) As Double
-        Dim IIIO As Double
-
-        ' Inverse of LevelCalc: 60 dB over 1e-5 gives 0.01.
-        IIIO = Uzero_o * 10 ^ (BBB / 20)
-        Return IIIO
-
-    End Function
-
-    Public Function LoadBinWhole(ByVal filename As String) As Double()
-
-
-        Dim fs As FileStream
-        fs = New FileStream(filename, FileMode.Open)
-        Dim br As BinaryReader = New BinaryReader(fs)
-
-        Dim fffff As FileInfo
-        fffff = My.Computer.FileSystem.GetFileInfo(filename)
-        ' The Double from "/" is rounded, not truncated, so the file length should be a multiple
-        ' of 8; for 12 bytes LND becomes 2 and the second ReadDouble hits the end.
-        Dim LND As Integer = fffff.Length / 8
-
-        Console.WriteLine(LND)
-
-        Dim i As Integer
-
-        Dim wav(LND) As Double
-
-        ' Values land at indices 1..LND, little-endian as BinaryReader always reads; this matches
-        ' SaveBin, which writes from index 1.
-        For i = 1 To LND
-            wav(i) = br.ReadDouble
-        Next
-        br.Close()
-        fs.Close()
-
-        Return wav
-
-    End Function
-
-    Public Function Log2(ByVal x As Double) As Double
-        Log2 = Math.Log(x) / Math.Log(2)
-    End Function
-
     Public Function Normalize_RMS(ByVal xxx() As Double, ByVal N_RMS As Double) As Double()
         Dim RMSrec As Double
         Dim i As Long
@@ -220,34 +105,6 @@ Public Class ExtraFunctions
         Next i
         Return xxx
     End Function
-
-    Public Function Normalize_PEAK(ByVal xxx() As Double, ByVal N_PEAK As Double) As Double()
-        Dim przeko As Double
-        Dim i As Long
-        przeko = FindMax(xxx)
-        ' All-zero input turns every sample into NaN.
-        For i = 0 To xxx.Length - 1
-            xxx(i) = xxx(i) * (N_PEAK / przeko)
-        Next i
-        Return xxx
-    End Function
-
-
-    Private Sub ParseCommandLineArgs()
-        Dim sPrefix As String = "/input="
-        Dim sArg As String = ""
-
-        For Each arg As String In My.Application.CommandLineArgs()
-            If arg.ToLower.StartsWith(sPrefix) Then
-                sArg = arg.Remove(0, sPrefix.Length)
-            End If
-        Next
-        If sArg = "" Then
-            MsgBox("No input name")
-        Else
-            MsgBox("Input name: " & sArg)
-        End If
-    End Sub
 
     Public Function pause(ByVal duration As Long) As Boolean
         Dim currentTime As Long
@@ -267,40 +124,6 @@ Public Class ExtraFunctions
 
     End Function
 
-    Public Function DelayInSeconds(ByVal Delay As Double) As Boolean
-        Dim currentTime As Integer
-        ' Grab the current time
-
-        currentTime = System.DateTime.Now.Second
-        Console.WriteLine("POCZĄTEK" & "    " & System.DateTime.Now.Second)
-
-        ' Only the seconds field is read, so timing moves in whole seconds. Past the minute
-        ' boundary the wait first spins until Second drops below the start, then on to the
-        ' remainder: start 50 and Delay 15 end at second 5.
-        If Delay + currentTime <= 60 Then
-            While ((System.DateTime.Now.Second < currentTime + Delay))
-                For t As Integer = 1 To 10000 Step 1
-                Next t
-            End While
-        Else
-            While ((System.DateTime.Now.Second >= currentTime))
-                For t As Integer = 1 To 10000 Step 1
-
-                Next t
-            End While
-
-            While ((System.DateTime.Now.Second < Delay + currentTime - 60))
-                For t As Integer = 1 To 10000 Step 1
-                Next t
-            End While
-        End If
-
-        Console.WriteLine("KONIEC" & "    " & System.DateTime.Now.Second)
-
-        Return True
-
-    End Function
-
     Public Function RMS(ByVal xxx() As Double) As Double
         Dim RMSrec As Double = 0
         Dim i As Long
@@ -311,21 +134,6 @@ Public Class ExtraFunctions
         ' must be 0; {0, 3, 4} gives Sqrt(25 / 2), about 3.54.
         RMSrec = Sqrt(RMSrec / (xxx.Length - 1))
         Return RMSrec
-    End Function
-
-    Public Function SaveBin(ByVal filename As String, ByVal data As Double()) As Boolean
-        Dim fs As FileStream
-        fs = New FileStream(filename, FileMode.Create)
-        Dim bw As BinaryWriter = New BinaryWriter(fs)
-        Dim i As Integer
-
-        ' Index 0 is not written, so LoadBinWhole restores this array with index 0 as 0.
-        For i = 1 To data.Length - 1
-            bw.Write(data(i))
-        Next
-        bw.Close()
-        fs.Close()
-        Return True
     End Function
 
     Public Sub TurnOffSystemSounds()
@@ -360,7 +168,6 @@ Public Class ExtraFunctions
         REG(26) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\AppEvents\Schemes\Apps\.Default\SystemStart\.Current", "", -1)
         REG(27) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\AppEvents\Schemes\Apps\.Default\WindowsLogoff\.Current", "", -1)
         REG(28) = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\AppEvents\Schemes\Apps\.Default\WindowsLogon\.Current", "", -1)
-
 
         Dim b, sum As Integer
 
@@ -425,7 +232,6 @@ Public Class ExtraFunctions
 
         Dim i As Integer
 
-
         Try
             For i = 0 To SSSS.Length - 2
                 ' SSSS feeds the first channel, TTTT the second, so TTTT needs at least
@@ -446,79 +252,11 @@ Public Class ExtraFunctions
         Return True
     End Function
 
-    Public Function SortNumbers(ByVal z As Double()) As Double()
-        Dim i, j As Integer
-        Dim MaxNumber As Integer = z.Length
-        Dim Temp As Double
-
-        For i = 0 To z.Length - 1
-            For j = i + 1 To z.Length - 1
-                If z(i) > z(j) Then Temp = z(i) : z(i) = z(j) : z(j) = Temp
-            Next
-        Next
-
-        Return z
-
-    End Function
-
-    Public Function U_Zero(ByVal Vol As Double, ByVal Head As Double) As Double
-        U_Zero = Convert.ToDouble(Vol) * (10 ^ (((-1) * Convert.ToDouble(Head)) / 20))
-    End Function
-
-
-    Public Function WaveRead(ByVal filename As String) As Integer()
-
-        Dim E As Char
-        Dim fs As System.IO.FileStream
-        Dim chunksize, data, SamplingRate, i As Integer
-        fs = New System.IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
-        Dim br As System.IO.BinaryReader = New System.IO.BinaryReader(fs)
-        ' Expects the 44-byte layout: a 16-byte fmt chunk followed directly by the data chunk.
-        For i = 0 To 3
-            E = Chr(br.ReadByte())
-        Next
-        chunksize = br.ReadInt32()
-        For i = 0 To 7
-            E = Chr(br.ReadByte()) ' WAVEfmt
-        Next
-
-        chunksize = br.ReadInt32()
-        chunksize = br.ReadInt32()
-        SamplingRate = br.ReadInt32()
-        chunksize = br.ReadInt32()
-        chunksize = br.ReadInt16()
-        chunksize = br.ReadInt16()
-        For i = 0 To 3
-            E = Chr(br.ReadByte())
-        Next
-        ' Count of 16-bit values, with stereo channels left interleaved.
-        data = br.ReadInt32() / 2
-
-        Dim y(data) As Integer
-        For i = 1 To data
-            y(i) = br.ReadInt16()
-        Next
-        br.Close()
-        fs.Close()
-        ' Index 0 carries the sampling rate; samples start at index 1.
-        y(0) = SamplingRate
-
-        WaveRead = y
-
-    End Function
-
-    Public Sub SaveSouncCardName()
-        Dim path As String = InitialChoice.ApplicationRootDirectory & "\SoundCardFilename.txt"
-
-        System.IO.File.WriteAllText(path, InitialChoice.SoundCardName)
-    End Sub
-
     Public Function SaveSignalTo24BIT_WaveFile(ByVal SSSS() As Double, ByVal TTTT() As Double, ByVal filename As String, ByVal SamplingRate As Integer) As Boolean
 
         Dim fs As FileStream
         fs = New FileStream(filename, FileMode.Create)
         Dim bw As BinaryWriter = New BinaryWriter(fs)
-
 
         bw.Write("R"c)
         bw.Write("I"c)
@@ -686,7 +424,6 @@ Public Class ExtraFunctions
                    "the maximum output voltage from your system", , "TFS TESTS warning message")
             Return False
         End Try
-
 
     End Function
 

@@ -20,6 +20,7 @@ Namespace AMDepthDiscriminationTests
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", Root)
             Environment.SetEnvironmentVariable("DSOUND_SPEED", "50")
             Directory.SetCurrentDirectory(Root)
+            MainStartup.ApplicationRootDirectory = Nothing
             AMDepthDiscriminationTrial.olek = True
             Dim form = Global.AM_Depth_Discrimination.My.MyProject.Forms.AMDepthDiscriminationTrial
             form.Show()
@@ -139,6 +140,7 @@ Namespace AMDepthDiscriminationTests
                     Assert.True(Main().Visible)
                     Assert.False(MainStartup.AMDepthDiscriminationTrialSetupPresent)
                     Raise(Main().AMDepthDiscrminationLabel, "Click")
+                    Assert.Equal(AppRoot, MainStartup.ApplicationRootDirectory)
                     Assert.True(Global.AM_Depth_Discrimination.My.MyProject.Forms.AMDepthDiscriminationTrial.Visible)
                     Assert.False(Main().AMDepthDiscrminationLabel.Enabled)
                 End Sub)

@@ -210,6 +210,30 @@ Namespace BinauralUnmaskingBMLDTests
                 End Sub, files:={Example("BMLDExampleSIM")})
             Assert.Empty(Messages)
         End Sub
+
+        ''' <summary>2 AFC: with Nu the right ear's masker is drawn anew for the second interval, and a forward
+        ''' noise-band probe shifted by 1000 µs reaches the right ear 48 samples after the left in both
+        ''' intervals.</summary>
+        <Fact>
+        Public Sub TwoAFCStimuliRenewTheRightEarNoiseAndKeepTheTimeShift()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Bob"
+                    setup.MaskerTypeComboBox.SelectedIndex = 2
+                    setup.ProbeTypeComboBox.SelectedIndex = 1
+                    setup.MicroSecondsTextBox.Text = "1000"
+                    setup.SaveInDtataButton.PerformClick()
+                    Forms.SignalsGeneration.BMLDMakeNarrowBandOfNoise(1)
+                    Dim gap As Integer = CInt((BMLD_1.BMLDMaskerDuration + BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate)
+                    Assert.NotEqual(BMLD_1.NOISE(2, 100), BMLD_1.NOISE(2, gap + 101))
+                    For interval = 1 To 2
+                        Forms.SignalsForward.CalculateSineForBMLD_FORWARD(interval)
+                        Dim onset = Function(ear As Integer) Enumerable.Range(0, BMLD_1.NOISE_SIGNAL_FORWARD.GetLength(1)).First(Function(i) BMLD_1.NOISE_SIGNAL_FORWARD(ear, i) <> 0)
+                        Assert.Equal(48, onset(2) - onset(1))
+                    Next
+                End Sub, files:={Example("BMLDExampleFORNoise")})
+        End Sub
     End Class
 
 End Namespace

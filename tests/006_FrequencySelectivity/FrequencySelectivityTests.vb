@@ -117,6 +117,26 @@ Namespace FrequencySelectivityTests
                    End Sub)
         End Sub
 
+        ''' <summary>Keyboard mode: a keypad 1 answers the trial as button 1 would; Stop/Break then gives the setup
+        ''' back, and Quit/Back closes the start form, which ends the program.</summary>
+        <Fact>
+        Public Sub KeypadAnswerThenStopThenQuit()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       EnterRun(form, "NNkeys")
+                       form.StartButton.PerformClick()
+                       Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                       box.KeyboardButton.PerformClick()
+                       Assert.True(FreqSelMain.KeyBoardActive)
+                       UI.Raise(box.KeyboardButton, "KeyDown", New KeyEventArgs(Keys.NumPad1))
+                       Assert.Equal(2, FreqSelMain.InitialPairs)
+                       box.StopButton.PerformClick()
+                       Assert.True(form.Enabled)
+                       form.QuitBackButton.PerformClick()
+                       Assert.True(form.IsDisposed)
+                   End Sub)
+        End Sub
+
         ''' <summary>FinalCalculation averages the last 8 of 10 turnpoints and of 12, and the last 6 of 8.</summary>
         <Fact>
         Public Sub FinalCalculationOmitsTheFirstTwoOrFour()

@@ -27,6 +27,7 @@ Namespace MDITests
             ' Mono reads a process's name only when asked: one that ends during Trial_Load's scan fails that Load, so a
             ' busy host gets another try.
             For i = 1 To 5
+                MainStartup.ModulationTrialSetupPresent = False
                 Dim form = Global.MDI.My.MyProject.Forms.ModulationTrial
                 form.Show()
                 If MainStartup.ModulationTrialSetupPresent Then Return form

@@ -83,6 +83,8 @@ Namespace PsychoacousticsTests
             MakeRoot(False)
             Dim bad = Path.Combine(Folder, "Headphones", "No1000.txt")
             File.WriteAllText(bad, "% no 1000 Hz" & vbCrLf & "500 3" & vbCrLf & "2000 5" & vbCrLf)
+            Dim good = Path.Combine(Folder, "Headphones", "HDA200.txt")
+            File.WriteAllText(good, "% HDA200" & vbCrLf & "90 105" & vbCrLf & "1000  100" & vbCrLf & "16000 90" & vbCrLf)
             UI.Run(Sub()
                        Main.Show()
                        UI.Raise(Main.SettingsLabel, "Click")
@@ -104,6 +106,13 @@ Namespace PsychoacousticsTests
                        s.HeadphonesButton.PerformClick()
                        Assert.Contains("is in an incorrect format", UI.Messages.Single())
                        Assert.Equal("Flat", File.ReadAllText(Path.Combine(Folder, "HeadphonesNameFile.txt")))
+
+                       ' Levels become corrections against 1000 Hz.
+                       UI.Files.Enqueue(good)
+                       s.HeadphonesButton.PerformClick()
+                       Assert.Equal("HDA200", File.ReadAllText(Path.Combine(Folder, "HeadphonesNameFile.txt")))
+                       Assert.Equal("PSYCHOACOUSTICS (HDA200)", Main.Text)
+                       Assert.Equal({90.0, -5, 1000, 0, 16000, 10}, ReadDoubles(Path.Combine(Folder, "HeadPhonesFreqChar.bin")))
 
                        UI.Enter(s.HeadphonesEmitsTextBox, "100")
                        UI.Enter(s.VoltageTextBox, "1")
@@ -171,25 +180,24 @@ Namespace PsychoacousticsTests
                        UI.Enter(th.ThSubjectTextBox, "Tom")
                        UI.Enter(th.FrequencyTextBox, "1000")
                        Dim answers = 0
-                       Dim pending = False
+                       Dim answered = -1
                        Dim shown As Date = Nothing
-                       ' Answers are posted to the window like a user's, a moment after the boxes light up, so that the
-                       ' timer is free while the next trial waits.
+                       ' One answer per trial, posted to the window like a user's a moment after the boxes light up, so
+                       ' that the timer is free while the next trial waits.
                        Dim answer As New System.Windows.Forms.Timer With {.Interval = 20}
                        AddHandler answer.Tick, Sub()
-                                                   If pending OrElse Not (th.FirstIntervalButton.Enabled AndAlso th.FirstIntervalButton.Visible) Then
+                                                   If th.ThTrialNumber = answered OrElse Not (th.FirstIntervalButton.Enabled AndAlso th.FirstIntervalButton.Visible) Then
                                                        shown = Nothing
                                                        Return
                                                    End If
                                                    If shown = Nothing Then shown = Now
                                                    If Now < shown.AddMilliseconds(300) Then Return
-                                                   pending = True
+                                                   answered = th.ThTrialNumber
                                                    answers += 1
                                                    Dim interval = th.ThSignalInterval
                                                    If answers Mod 3 = 0 Then interval = 3 - interval
                                                    Dim useKeypad = answers Mod 2 = 0
                                                    th.BeginInvoke(Sub()
-                                                                      pending = False
                                                                       If useKeypad Then
                                                                           UI.Raise(th.KBD, "KeyDown", New KeyEventArgs(CType(Keys.NumPad0 + interval, Keys)))
                                                                       ElseIf interval = 1 Then

@@ -5,19 +5,33 @@ Namespace TFS1Tests
 
     ''' <summary>TFS1 (017) as its start form TFS1 drives it: the jobs of issue 19, each through the program's own forms.</summary>
     Public Class TFS1Jobs
+        Implements IDisposable
+
+        ' Each test points TempDirectory at a folder of its own; the host's settings come back after it.
+        Private ReadOnly HostTemp As String = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
+        Private ReadOnly HostSpeed As String = Environment.GetEnvironmentVariable("DSOUND_SPEED")
+
+        Private Folder As String
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Folder IsNot Nothing Then Directory.Delete(Folder, True)
+            Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", HostTemp)
+            Environment.SetEnvironmentVariable("DSOUND_SPEED", HostSpeed)
+        End Sub
 
         ''' <summary>A TempDirectory as the launcher's Settings/Calibration leave it (calibration files, the mixer's saved
         ''' sound card and volume, numlock.exe); the working folder, where TFS1 makes its own folder TFS1.</summary>
-        Private Shared Function Prepare() As String
+        Private Function Prepare() As String
             Dim dir = Path.Combine(Path.GetTempPath(), "tfs1_" & Guid.NewGuid().ToString("N").Substring(0, 8))
             UI.WriteCalibration(dir, 1.2, 1.0, 100)
             File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(dir, "numlock.exe"))
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", dir)
-            Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
+            If HostSpeed Is Nothing Then Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
             Global.TFS1.InitialChoice.TFS1PracticeButtonPressed = False
             Global.TFS1.TFS1.MultiRunExperiment = False
             Global.TFS1.TFS1.Subject = "Example"
             Global.TFS1.TFS1.TotalNumberOfRuns = 1
+            Folder = dir
             Return dir
         End Function
 

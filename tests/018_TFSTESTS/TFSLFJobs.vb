@@ -5,19 +5,33 @@ Namespace TFSLFTests
 
     ''' <summary>TFS_LF (018) as its start form BIN_MAIN drives it: the jobs of issue 20, each through the program's own forms.</summary>
     Public Class TFSLFJobs
+        Implements IDisposable
+
+        ' Each test points TempDirectory at a folder of its own; the host's settings come back after it.
+        Private ReadOnly HostTemp As String = Environment.GetEnvironmentVariable("PSYCHOACOUSTICS")
+        Private ReadOnly HostSpeed As String = Environment.GetEnvironmentVariable("DSOUND_SPEED")
+
+        Private Folder As String
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Folder IsNot Nothing Then Directory.Delete(Folder, True)
+            Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", HostTemp)
+            Environment.SetEnvironmentVariable("DSOUND_SPEED", HostSpeed)
+        End Sub
 
         ''' <summary>A TempDirectory as the launcher's Settings/Calibration leave it, also the working folder (TFS_LF goes
         ''' into it); BIN_MAIN's own flag calrelin stands for the launcher's process.</summary>
-        Private Shared Function Prepare() As String
+        Private Function Prepare() As String
             Dim dir = Path.Combine(Path.GetTempPath(), "tfslf_" & Guid.NewGuid().ToString("N").Substring(0, 8))
             UI.WriteCalibration(dir, 1.2, 1.0, 100)
             File.Copy(Path.Combine(UI.Suite, "numlock.exe"), Path.Combine(dir, "numlock.exe"))
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", dir)
-            Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
+            If HostSpeed Is Nothing Then Environment.SetEnvironmentVariable("DSOUND_SPEED", "40")
             Global.TFS_TESTS.BIN_MAIN.calrelin = True
             Global.TFS_TESTS.BIN_MAIN.Subject = "Example"
             Global.TFS_TESTS.BIN_MAIN.MultiRunExperiment = False
             Global.TFS_TESTS.BIN_MAIN.TotalNumberOfRuns = 1
+            Folder = dir
             Return dir
         End Function
 

@@ -25,40 +25,45 @@ Public Module UI
 
     ''' <summary>Runs body on a new STA thread (so that My.Forms gives fresh default instances) and rethrows its
     ''' exception. Message boxes that open meanwhile are closed with the next of answers and their texts kept in
-    ''' Messages; file dialogs get the next of files.</summary>
+    ''' Messages; file dialogs get the next of files. The parts' start-up scan reads the name of every running process,
+    ''' which throws when one of them ends meanwhile (a race of this machine, not of the program): a body whose event
+    ''' handler met that is run again, up to three times.</summary>
     Public Sub Run(body As Action, Optional answers As DialogResult() = Nothing, Optional files As String() = Nothing)
-        Messages.Clear()
-        UI.Files = New Queue(Of String)(If(files, New String() {}))
-        UI.Answers = New Queue(Of DialogResult)(If(answers, New DialogResult() {}))
-        Directory.SetCurrentDirectory(Suite)
-        ' The parts scan the process list at start and read each name: a numlock.exe of an earlier run that exits
-        ' during that scan makes the name throw, so those are let end first.
-        For Each p In Process.GetProcessesByName("numlock")
-            p.WaitForExit(10000)
+        For attempt = 1 To 3
+            Messages.Clear()
+            UI.Files = New Queue(Of String)(If(files, New String() {}))
+            UI.Answers = New Queue(Of DialogResult)(If(answers, New DialogResult() {}))
+            Directory.SetCurrentDirectory(Suite)
+            For Each p In Process.GetProcessesByName("numlock")
+                p.WaitForExit(10000)
+            Next
+            Dim failure As Exception = Nothing
+            Dim raced As Boolean = False
+            Dim t As New Thread(Sub()
+                                    Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
+                                    AddHandler closer.Tick, AddressOf CloseDialogs
+                                    AddHandler Application.ThreadException, Sub(s, e) raced = raced OrElse e.Exception.Message.Contains("has exited")
+                                    closer.Start()
+                                    Try
+                                        body()
+                                    Catch ex As Exception
+                                        failure = ex
+                                    Finally
+                                        closer.Stop()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            f.Dispose()
+                                        Next
+                                    End Try
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            If Not t.Join(TimeSpan.FromMinutes(5)) Then
+                t.Abort()
+                Throw New TimeoutException("the test's UI thread did not finish in 5 minutes")
+            End If
+            If failure Is Nothing Then Return
+            If Not raced OrElse attempt = 3 Then Throw New Exception("UI thread: " & failure.ToString(), failure)
         Next
-        Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
-                                AddHandler closer.Tick, AddressOf CloseDialogs
-                                closer.Start()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                Finally
-                                    closer.Stop()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                        f.Dispose()
-                                    Next
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        If Not t.Join(TimeSpan.FromMinutes(5)) Then
-            t.Abort()
-            Throw New TimeoutException("the test's UI thread did not finish in 5 minutes")
-        End If
-        If failure IsNot Nothing Then Throw New Exception("UI thread: " & failure.ToString(), failure)
     End Sub
 
     Private Sub CloseDialogs(sender As Object, e As EventArgs)
@@ -117,7 +122,7 @@ Public Module UI
     ''' <summary>Writes the files that the launcher's Settings and Calibration leave in a folder: calib.txt, voltage.txt,
     ''' Headphones.txt, HeadphonesNameFile.txt, a flat HeadPhonesFreqChar.bin, a short pass-through
     ''' HeadphonesCoefficients.bin, SoundCardFilename.txt (the stand-in sound card), Win7MixerVolume.txt and
-    ''' VOL_SLIDERS.txt.</summary>
+    ''' VOL_SLIDERS.TXT.</summary>
     Public Sub WriteCalibration(folder As String, measuredVoltage As Double, voltage As Double, headphonesEmits As Double)
         Dim inv = Globalization.CultureInfo.InvariantCulture
         Directory.CreateDirectory(folder)
@@ -129,7 +134,7 @@ Public Module UI
         WriteDoubles(Path.Combine(folder, "HeadphonesCoefficients.bin"), {0, 0, 1, 0})
         File.WriteAllText(Path.Combine(folder, "SoundCardFilename.txt"), Microsoft.DirectX.DirectSound.DevicesCollection.DeviceDescription)
         File.WriteAllText(Path.Combine(folder, "Win7MixerVolume.txt"), "0" & vbCrLf)
-        File.WriteAllText(Path.Combine(folder, "VOL_SLIDERS.txt"), "65535" & vbCrLf & "65535" & vbCrLf)
+        File.WriteAllText(Path.Combine(folder, "VOL_SLIDERS.TXT"), "65535" & vbCrLf & "65535" & vbCrLf)
     End Sub
 
     Private Sub WriteDoubles(file As String, values As Double())
