@@ -4,7 +4,8 @@
 set -uo pipefail
 cd "$(dirname "$0")/.."
 root=$PWD
-dotnet build Psychoacoustics.slnx -v q -nologo > /tmp/psycho-build.log 2>&1 || { grep -E "error|rror:" /tmp/psycho-build.log | sort -u | head -50; exit 1; }
+log=$(mktemp)
+dotnet build Psychoacoustics.slnx -v q -nologo > "$log" 2>&1 || { grep -E "error|rror:" "$log" | sort -u | head -50; exit 1; }
 bash .ci/nosounds.sh
 display=${TEST_DISPLAY:-:99}
 Xvfb "$display" -screen 0 1280x1024x24 >/dev/null 2>&1 &
@@ -14,8 +15,8 @@ sleep 2
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 cd suite
 DISPLAY=$display MONO_IOMAP=all MONO_PATH=$root/suite PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
-  timeout 3600 mono "$runner" Tests.dll -noshadow "$@" 2>&1 | tee /tmp/psycho-tests.log
-summary=$(grep -E "Total: [0-9]+" /tmp/psycho-tests.log | tail -1)
+  timeout 3600 mono "$runner" Tests.dll -noshadow "$@" 2>&1 | tee "$log"
+summary=$(grep -E "Total: [0-9]+" "$log" | tail -1)
 total=$(echo "$summary" | sed -E 's/.*Total: ([0-9]+).*/\1/')
 failed=$(echo "$summary" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
 errors=$(echo "$summary" | sed -E 's/.*Errors: ([0-9]+).*/\1/')

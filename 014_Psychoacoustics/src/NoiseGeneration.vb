@@ -165,7 +165,7 @@ Public Class NoiseGeneration
                     Next
                 End If
 
-                If filename = "#.wav" Then
+                If filename = "#.wav" Or filename = "##.wav" Then
                     Directory.SetCurrentDirectory(PSYCHOACOUSTICS_Main.ApplicationRootDirectory)
                     For numb As Integer = 0 To SSSS.Length - 2
                         IRLeveles = CInt((Fix(SSSS(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23

@@ -224,6 +224,39 @@ Namespace PsychoacousticsTests
                    End Sub)
         End Sub
 
+        ''' <summary>With a 24-bit card (sound_24bit.wav opens) the range below the maximum is 100 dB and the trial's tone is
+        ''' written as 24-bit samples; STOP ends the run and BACK, with no retry, gives the launcher back.</summary>
+        <Fact>
+        Public Sub AbsoluteThreshold24BitTrialStopAndBack()
+            MakeRoot(True)
+            Using w As New BinaryWriter(File.Create(Path.Combine(Folder, "sound_24bit.wav")))
+                For Each v In {&H46464952, 36 + 600, &H45564157, &H20746D66, 16, &H20001, 48000, 6 * 48000, &H180006, &H61746164, 600}
+                    w.Write(v)
+                Next
+                w.Write(New Byte(599) {})
+            End Using
+            UI.Run(Sub()
+                       Main.Show()
+                       Assert.Equal(24, PSYCHOACOUSTICS_Main.SoundCardResolution)
+                       Assert.Equal(9, PSYCHOACOUSTICS_Main.MinLevelForSine)
+                       UI.Raise(Main.AbsoluteThresholdDeterminationLabel, "Click")
+                       Dim th = OpenForm(Of Threshold_Measurement_3AFC)()
+                       UI.Enter(th.ThSubjectTextBox, "Tom")
+                       UI.Enter(th.FrequencyTextBox, "1000")
+                       th.StartButton.PerformClick()
+                       ' 0.5 s tone, 0.2 s gap, 0.5 s silence at 48 kHz, 6 bytes a frame, after the 44-byte header.
+                       Dim wav = File.ReadAllBytes(Path.Combine(Folder, "##.wav"))
+                       Assert.Equal(44 + 6 * 57600, wav.Length)
+                       Assert.Contains(wav.Skip(44), Function(b) b <> 0)
+                       th.StopButton.PerformClick()
+                       Assert.True(th.StartButton.Visible)
+                       th.ThQuit.PerformClick()
+                       Assert.Equal({"The absolute threshold has not been determined properly." & vbCrLf & "Would you like to try again?"}, UI.Messages)
+                       Assert.True(Main.Visible)
+                       Assert.True(Main.AbsoluteThresholdDeterminationLabel.Enabled)
+                   End Sub, {DialogResult.No})
+        End Sub
+
         ''' <summary>The checks the threshold window's input rests on: a frequency outside 30..16000 Hz and the protected
         ''' THExample are refused, a bad turnpoint index in a loaded .in falls back to the first item, and a second
         ''' calculation averages its own turnpoints only.</summary>
