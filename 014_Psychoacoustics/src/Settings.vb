@@ -347,8 +347,8 @@ Public Class Settings
 
             Dim FIRcoef As Double() = FilterCoefficientCalculations(N, hzRect, SamplingRate) ' Call FIR Filter Coefficients Calculation Function
             i = 0
-            ' i ends at the last backslash (or this host's folder separator). The Substring drops the last four characters, so
-            ' "HDA200.txt" gives "HDA200".
+            ' i ends at the last backslash (or this host's folder separator). The Substring drops the
+            ' last four characters, so "HDA200.txt" gives "HDA200".
             For K = 0 To Filename.Length() - 1
                 If Filename(K) = "\" Or Filename(K) = Path.DirectorySeparatorChar Then
                     i = K

@@ -6,8 +6,9 @@ Namespace PsychoacousticsTests
     ''' <summary>The launcher, Psychoacoustics_Main, as the program starts it: the default instance of PSYCHOACOUSTICS_Main
     ''' shown (its Load run) with PSYCHOACOUSTICS naming a folder of its own, and its jobs through its labels.</summary>
     Public Class PsychoacousticsTests
+        Implements IDisposable
 
-        Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "PsychoacousticsTests")
+        Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "PsychoacousticsTests" & Process.GetCurrentProcess().Id)
 
         Private Shared ReadOnly Property Main As PSYCHOACOUSTICS_Main
             Get
@@ -309,16 +310,7 @@ Namespace PsychoacousticsTests
             ' Ends each child as soon as it shows up, keeping its command line.
             Dim watcher As New Threading.Thread(Sub()
                                                     Do
-                                                        For Each p In Directory.GetDirectories("/proc")
-                                                            Try
-                                                                Dim cmd = File.ReadAllText(p & "/cmdline").Replace(ChrW(0), " ").Trim()
-                                                                If cmd.Contains(Folder & "\") AndAlso Not cmd.Contains("sndvol") AndAlso Not cmd.Contains("numlock") Then
-                                                                    Process.GetProcessById(CInt(Path.GetFileName(p))).Kill()
-                                                                    seen.Add(cmd.Substring(cmd.IndexOf(Folder)))
-                                                                End If
-                                                            Catch
-                                                            End Try
-                                                        Next
+                                                        seen.AddRange(EndChildren())
                                                         Threading.Thread.Sleep(20)
                                                     Loop
                                                 End Sub) With {.IsBackground = True}
@@ -350,6 +342,27 @@ Namespace PsychoacousticsTests
                        Main.QUITToolStripMenuItem.PerformClick()
                        Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                    End Sub)
+        End Sub
+
+        ''' <summary>Ends the programs started from the root folder (the system mixer left by a failed test, the parts the
+        ''' launcher starts), giving their command lines from the folder on.</summary>
+        Private Shared Function EndChildren() As List(Of String)
+            Dim ended As New List(Of String)
+            For Each p In Directory.GetDirectories("/proc")
+                Try
+                    Dim cmd = File.ReadAllText(p & "/cmdline").Replace(ChrW(0), " ").Trim()
+                    If cmd.Contains(Folder & "\") Then
+                        Process.GetProcessById(CInt(Path.GetFileName(p))).Kill()
+                        ended.Add(cmd.Substring(cmd.IndexOf(Folder)))
+                    End If
+                Catch
+                End Try
+            Next
+            Return ended
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            EndChildren()
         End Sub
 
         Private Shared Function ReadDoubles(file As String) As Double()
