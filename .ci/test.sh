@@ -17,7 +17,7 @@ cd suite
 DISPLAY=$display MONO_IOMAP=all MONO_PATH=$root/suite PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
   timeout 2400 mono "$runner" Tests.dll -noshadow "$@" > "$log" 2>&1
 # Programs that a test started and left running (the volume mixer stand-in, say) end with the run.
-pkill -f "$root/suite/" 2>/dev/null
+pkill -f "$root/suite" 2>/dev/null
 cat "$log"
 summary=$(grep -E "Total: [0-9]+" "$log" | tail -1)
 total=$(echo "$summary" | sed -E 's/.*Total: ([0-9]+).*/\1/')
