@@ -22,15 +22,11 @@ Namespace FrequencyDiscriminationTests
             FrequencyDiscriminationTrial.olek = True
             ' The launcher's argument, in place of the test runner's.
             GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).SetValue(Global.Frequency_Discrimination.My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)({"on"}))
-            For attempt As Integer = 1 To 3
-                Dim form = Global.Frequency_Discrimination.My.MyProject.Forms.FrequencyDiscriminationTrial
-                form.Show()
-                If MainStartup.ApplicationRootDirectory IsNot Nothing Then Return form
-                ' Load's process scan met a process that ended meanwhile (Mono reads the names
-                ' afterwards) and stopped before POCZ: a busy machine, not the part; start again.
-                Global.Frequency_Discrimination.My.MyProject.Forms.FrequencyDiscriminationTrial = Nothing
-            Next
-            Throw New Exception("the setup form did not start")
+            Dim form = Global.Frequency_Discrimination.My.MyProject.Forms.FrequencyDiscriminationTrial
+            form.Show()
+            ' Load ran POCZ (UI.Run starts again when Load's process scan met a process that ended meanwhile).
+            Assert.NotNull(MainStartup.ApplicationRootDirectory)
+            Return form
         End Function
 
         Private Shared Sub FillSine(form As FrequencyDiscriminationTrial, subject As String)

@@ -29,17 +29,12 @@ Namespace ModulationDetectionTests
             ' The launcher's command line, "on", instead of the test runner's (MainStartup's Load reads it).
             GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                 .SetValue(Global.Modulation_Detection.My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)({"on"}))
-            ' Trial_Load reads every process's name: a process of this busy host (numlock.exe runs of earlier steps
-            ' among them) that ends during that scan makes it throw before POCZ, so the start is tried again.
-            For attempt As Integer = 1 To 5
-                MainStartup.ApplicationRootDirectory = ""
-                Dim form = Global.Modulation_Detection.My.MyProject.Forms.ModulationTrial
-                form.Show()
-                If MainStartup.ApplicationRootDirectory = Root Then Return form
-                form.Dispose()
-                Threading.Thread.Sleep(200)
-            Next
-            Throw New Exception("ModulationTrial's Load did not run POCZ")
+            ' Trial_Load ran POCZ (UI.Run starts again when Load's process scan met a process that ended meanwhile).
+            MainStartup.ApplicationRootDirectory = ""
+            Dim form = Global.Modulation_Detection.My.MyProject.Forms.ModulationTrial
+            form.Show()
+            Assert.Equal(Root, MainStartup.ApplicationRootDirectory)
+            Return form
         End Function
 
         Private Shared Sub EnterAM(form As ModulationTrial, subject As String)

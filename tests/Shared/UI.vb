@@ -42,7 +42,8 @@ Public Module UI
             Dim t As New Thread(Sub()
                                     Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
                                     AddHandler closer.Tick, AddressOf CloseDialogs
-                                    AddHandler Application.ThreadException, Sub(s, e) raced = raced OrElse e.Exception.Message.Contains("has exited")
+                                    Dim race As ThreadExceptionEventHandler = Sub(s, e) raced = raced OrElse e.Exception.Message.Contains("has exited")
+                                    AddHandler Application.ThreadException, race
                                     closer.Start()
                                     Try
                                         body()
@@ -50,6 +51,7 @@ Public Module UI
                                         failure = ex
                                     Finally
                                         closer.Stop()
+                                        RemoveHandler Application.ThreadException, race
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                             f.Dispose()
                                         Next
