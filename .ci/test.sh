@@ -1,6 +1,6 @@
 #!/bin/bash
 # The README's test command: builds the suite and runs the tests on a virtual display with the host settings
-# of the start command. Prints "N passed, N failed" and exits non-zero on any failure.
+# of the start command (start.sh), the font metrics among them. Prints "N passed, N failed" and exits non-zero on any failure.
 set -uo pipefail
 cd "$(dirname "$0")/.."
 root=$PWD
@@ -14,7 +14,7 @@ trap 'kill $xvfb 2>/dev/null' EXIT
 sleep 2
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 cd suite
-DISPLAY=$display MONO_IOMAP=all MONO_PATH=$root/suite PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
+DISPLAY=$display FONTCONFIG_FILE=$root/.ci/fonts.conf MONO_IOMAP=all MONO_PATH=$root/suite PSYCHOACOUSTICS=$root/suite DSOUND_SPEED=${DSOUND_SPEED:-25} \
   timeout 2400 mono "$runner" Tests.dll -noshadow "$@" > "$log" 2>&1
 # Programs that a test started and left running (the volume mixer stand-in, say) end with the run.
 pkill -f "$root/suite" 2>/dev/null

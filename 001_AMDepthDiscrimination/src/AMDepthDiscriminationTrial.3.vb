@@ -11,7 +11,7 @@ Partial Public Class AMDepthDiscriminationTrial
     ''' </summary>
     Private Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim p() As Process
-        p = Process.GetProcesses()
+        p = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim i As Integer
         Dim YYY As Boolean = False
         For i = 0 To p.Length - 1

@@ -5,7 +5,7 @@ Partial Public Class CMR_Trial
 
     Private Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim aProcesses() As Process = Process.GetProcesses
+        Dim aProcesses() As Process = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim local As Integer = 0
         Dim ContinueFlag As Boolean = False
         Do While local <= (aProcesses.Length - 1)

@@ -20,7 +20,7 @@ Partial Public Class FMDepthDiscriminationTrial
         Dim W As Boolean
 
         Dim procesy() As Process
-        procesy = Process.GetProcesses
+        procesy = Process.GetProcessesByName("Psychoacoustics_Main")
         For i As Integer = 0 To procesy.Length - 1
             ' W starts False and is only ever set True, so any single process with this exact name
             ' is enough to pass the check.

@@ -17,7 +17,7 @@ Partial Public Class FrequencyDiscriminationTrial
         Dim runningdProceses() As Process
         ' ProcessName carries no ".exe" extension, and the match is exact and case-sensitive, so
         ' only a process named exactly Psychoacoustics_Main lets the form open.
-        runningdProceses = Process.GetProcesses
+        runningdProceses = Process.GetProcessesByName("Psychoacoustics_Main")
         For i As Integer = 0 To runningdProceses.Length - 1
             If runningdProceses(i).ProcessName = "Psychoacoustics_Main" Then psychoacousticsrunning = True
         Next

@@ -12,7 +12,7 @@ Partial Public Class PattersonMethodTrial
         Dim myProcesses As Process()
         Dim i As Integer
         Dim IsExists As Boolean = False
-        myProcesses = Process.GetProcesses()
+        myProcesses = Process.GetProcessesByName("Psychoacoustics_Main")
         For i = 0 To myProcesses.Length - 1
             ' The name must match exactly, with no extension. Setting calrelin to True skips this
             ' check, so the form can open without the parent suite running.

@@ -13,7 +13,7 @@ Partial Public Class Trial
 
         ' The setup runs only if a process named "Psychoacoustics_Main" is running. The shared
         ' olek flag set to True skips this requirement.
-        Dim startedprocesses As Process() = Process.GetProcesses()
+        Dim startedprocesses As Process() = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim j As Integer
         Dim t As Boolean = False
         For j = 0 To startedprocesses.Length - 1

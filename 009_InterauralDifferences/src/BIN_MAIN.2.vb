@@ -81,7 +81,7 @@ Partial Public Class BIN_MAIN
     ''' </summary>
     Private Sub BIN_MAIN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim liczba As Integer
-        Dim process_array As Process() = System.Diagnostics.Process.GetProcesses
+        Dim process_array As Process() = System.Diagnostics.Process.GetProcessesByName("Psychoacoustics_Main")
         Dim psycho As Boolean = False
 
         ' ProcessName carries no ".exe" extension, so the bare process name is compared. The loop

@@ -18,7 +18,7 @@ Partial Public Class Trial
     Public Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The main experiment program is detected by process name only, so a renamed executable is
         ' not found.
-        Dim Processi As Process() = Process.GetProcesses
+        Dim Processi As Process() = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim ProID As Integer
         Dim wartoscJednaMaQuatNieWypalila As Boolean = False
 

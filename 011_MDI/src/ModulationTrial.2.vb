@@ -8,7 +8,7 @@ Partial Public Class ModulationTrial
 
   Private Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Dim px As Process() ' Declare an array of processes.
-    px = Process.GetProcesses()
+    px = Process.GetProcessesByName("Psychoacoustics_Main")
     Dim i As Integer
     Dim psy As Boolean = False
     For i = 0 To px.Length - 1

@@ -11,7 +11,7 @@ Partial Public Class ModulationTrial
 
     Private Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Scans every running process; the name must match exactly, and any one match is enough.
-        Dim p() As Process = Process.GetProcesses
+        Dim p() As Process = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim i As Integer
         Dim nasze As Boolean = False
 

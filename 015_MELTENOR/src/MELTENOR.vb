@@ -130,7 +130,7 @@ Public Class MELTENOR
 
         ' Run only if the main program "Psychoacoustics" is already running
 
-        Dim AllProcesses As Process() = Process.GetProcesses()
+        Dim AllProcesses As Process() = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim Process_Flag As Boolean = False
         For i = 0 To AllProcesses.Length - 1
             If AllProcesses(i).ProcessName = "Psychoacoustics_Main" Then Process_Flag = True

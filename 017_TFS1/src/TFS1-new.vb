@@ -76,7 +76,7 @@ Partial Public Class TFS1
         ExtraFunctions.DecimalPointShapeChange()
         '--------  Temporary  -----------
 
-        Dim runningprocesses() As Process = Process.GetProcesses
+        Dim runningprocesses() As Process = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim i As Integer
         Dim TFSProcessFinder As Boolean = False
         Dim screenGraphics As Graphics

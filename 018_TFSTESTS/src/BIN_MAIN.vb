@@ -84,7 +84,7 @@ Partial Public Class BIN_MAIN
         ExtraFunctions.DecimalPointShapeChange()
         DBNameLabel.Text = InitialChoice.DataBaseFileName
         Dim Procesy() As System.Diagnostics.Process
-        Procesy = System.Diagnostics.Process.GetProcesses()
+        Procesy = System.Diagnostics.Process.GetProcessesByName("Psychoacoustics_Main")
         Dim i As Integer
         Dim Jest_psycho As Boolean = False
         For i = 0 To Procesy.Length - 1

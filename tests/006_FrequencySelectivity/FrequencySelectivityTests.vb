@@ -153,6 +153,34 @@ Namespace FrequencySelectivityTests
                    End Sub)
         End Sub
 
+        ''' <summary>The start check finds the launcher by its process name while other programs start and end on the
+        ''' machine meanwhile, and still refuses to start once the launcher has ended.</summary>
+        <Fact>
+        Public Sub StartCheckFindsTheLauncherWhileOtherProgramsEnd()
+            Dim launcher = Path.Combine(Path.GetTempPath(), "Psychoacoustics_Main")
+            File.Copy("/bin/sleep", launcher, True)
+            Dim main = Process.Start(launcher, "120")
+            Dim others = Process.Start("/bin/sh", "-c ""while :; do /bin/true; done""")
+            Try
+                UI.Run(Sub()
+                           Setup()
+                           PattersonMethodTrial.calrelin = False
+                           Dim form = Global.Frequency_Selectivity.My.MyProject.Forms.PattersonMethodTrial
+                           For i = 1 To 20
+                               form.PattersonMethodTrial_Load(form, EventArgs.Empty)
+                           Next
+                           Assert.Empty(UI.Messages)
+                           main.Kill()
+                           main.WaitForExit()
+                           form.PattersonMethodTrial_Load(form, EventArgs.Empty)
+                           Assert.True(UI.WaitFor(Function() UI.Messages.Contains("Run PSYCHOACOUSTICS first"), 10))
+                       End Sub)
+            Finally
+                others.Kill()
+                If Not main.HasExited Then main.Kill()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

@@ -36,8 +36,7 @@ Namespace TFS1Tests
         End Function
 
         ''' <summary>Starts TFS1 as the program does (its default instance as main form) in folder dir. An exception in a
-        ''' handler (which Windows Forms would only report) fails the test; but the start is tried again when the Load's
-        ''' scan of the processes met one that ended meanwhile (Mono reads each name late; other programs run on the host).</summary>
+        ''' handler (which Windows Forms would only report) fails the test.</summary>
         Private Shared Function Start(dir As String) As Global.TFS1.TFS1
             Directory.SetCurrentDirectory(dir)
             Dim starting As Exception = Nothing
@@ -47,21 +46,13 @@ Namespace TFS1Tests
                                                         If starting IsNot Nothing Then Throw New Exception("in a handler", e.Exception)
                                                         starting = e.Exception
                                                     End Sub
-            For attempt = 1 To 5
-                starting = Nothing
-                Dim f = Global.TFS1.My.MyProject.Forms.TFS1
-                f.Show()
-                Application.DoEvents()
-                If starting Is Nothing Then
-                    starting = New Exception("started")
-                    Assert.Equal("WINDOWS 10", Global.TFS1.InitialChoice.OSName)
-                    Return f
-                End If
-                If Not starting.Message.Contains("has exited") Then Throw New Exception("in Load", starting)
-                f.Dispose()
-                Global.TFS1.My.MyProject.Forms.TFS1 = Nothing
-            Next
-            Throw New Exception("no start", starting)
+            Dim f = Global.TFS1.My.MyProject.Forms.TFS1
+            f.Show()
+            Application.DoEvents()
+            If starting IsNot Nothing Then Throw New Exception("in Load", starting)
+            starting = New Exception("started")
+            Assert.Equal("WINDOWS 10", Global.TFS1.InitialChoice.OSName)
+            Return f
         End Function
 
         Private Shared Function OpenForm(Of T As Form)() As T

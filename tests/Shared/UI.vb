@@ -25,47 +25,38 @@ Public Module UI
 
     ''' <summary>Runs body on a new STA thread (so that My.Forms gives fresh default instances) and rethrows its
     ''' exception. Message boxes that open meanwhile are closed with the next of answers and their texts kept in
-    ''' Messages; file dialogs get the next of files. The parts' start-up scan reads the name of every running process,
-    ''' which throws when one of them ends meanwhile (a race of this machine, not of the program): a body whose event
-    ''' handler met that is run again, up to three times.</summary>
+    ''' Messages; file dialogs get the next of files.</summary>
     Public Sub Run(body As Action, Optional answers As DialogResult() = Nothing, Optional files As String() = Nothing)
-        For attempt = 1 To 3
-            Messages.Clear()
-            UI.Files = New Queue(Of String)(If(files, New String() {}))
-            UI.Answers = New Queue(Of DialogResult)(If(answers, New DialogResult() {}))
-            Directory.SetCurrentDirectory(Suite)
-            For Each p In Process.GetProcessesByName("numlock")
-                p.WaitForExit(10000)
-            Next
-            Dim failure As Exception = Nothing
-            Dim raced As Boolean = False
-            Dim t As New Thread(Sub()
-                                    Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
-                                    AddHandler closer.Tick, AddressOf CloseDialogs
-                                    Dim race As ThreadExceptionEventHandler = Sub(s, e) raced = raced OrElse e.Exception.Message.Contains("has exited")
-                                    AddHandler Application.ThreadException, race
-                                    closer.Start()
-                                    Try
-                                        body()
-                                    Catch ex As Exception
-                                        failure = ex
-                                    Finally
-                                        closer.Stop()
-                                        RemoveHandler Application.ThreadException, race
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                            f.Dispose()
-                                        Next
-                                    End Try
-                                End Sub)
-            t.SetApartmentState(ApartmentState.STA)
-            t.Start()
-            If Not t.Join(TimeSpan.FromMinutes(5)) Then
-                t.Abort()
-                Throw New TimeoutException("the test's UI thread did not finish in 5 minutes")
-            End If
-            If failure Is Nothing Then Return
-            If Not raced OrElse attempt = 3 Then Throw New Exception("UI thread: " & failure.ToString(), failure)
+        Messages.Clear()
+        UI.Files = New Queue(Of String)(If(files, New String() {}))
+        UI.Answers = New Queue(Of DialogResult)(If(answers, New DialogResult() {}))
+        Directory.SetCurrentDirectory(Suite)
+        For Each p In Process.GetProcessesByName("numlock")
+            p.WaitForExit(10000)
         Next
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler closer.Tick, AddressOf CloseDialogs
+                                closer.Start()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                Finally
+                                    closer.Stop()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        f.Dispose()
+                                    Next
+                                End Try
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        If Not t.Join(TimeSpan.FromMinutes(5)) Then
+            t.Abort()
+            Throw New TimeoutException("the test's UI thread did not finish in 5 minutes")
+        End If
+        If failure IsNot Nothing Then Throw New Exception("UI thread: " & failure.ToString(), failure)
     End Sub
 
     Private Sub CloseDialogs(sender As Object, e As EventArgs)
