@@ -143,6 +143,10 @@ Namespace AMDepthDiscriminationTests
                     Assert.Equal(AppRoot, MainStartup.ApplicationRootDirectory)
                     Assert.True(Global.AM_Depth_Discrimination.My.MyProject.Forms.AMDepthDiscriminationTrial.Visible)
                     Assert.False(Main().AMDepthDiscrminationLabel.Enabled)
+                    UI.ClickMenuItem(Main().AboutToolStripMenuItem)
+                    Assert.True(Global.AM_Depth_Discrimination.My.MyProject.Forms.AboutBox1.Visible)
+                    UI.ClickMenuItem(Main().QUITToolStripMenuItem)
+                    Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                 End Sub)
         End Sub
 

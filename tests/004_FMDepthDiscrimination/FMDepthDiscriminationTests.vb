@@ -130,6 +130,10 @@ Namespace FMDepthDiscriminationTests
                     Assert.Equal(AppRoot, MainStartup.ApplicationRootDirectory)
                     Assert.True(Global.FM_Depth_Discrimination.My.MyProject.Forms.FMDepthDiscriminationTrial.Visible)
                     Assert.False(Main().FMDepthDiscriminationLabel.Enabled)
+                    UI.ClickMenuItem(Main().AboutToolStripMenuItem)
+                    Assert.True(Global.FM_Depth_Discrimination.My.MyProject.Forms.AboutBox1.Visible)
+                    UI.ClickMenuItem(Main().QUITToolStripMenuItem)
+                    Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                 End Sub)
         End Sub
 

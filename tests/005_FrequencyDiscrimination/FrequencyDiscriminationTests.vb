@@ -185,8 +185,10 @@ Namespace FrequencyDiscriminationTests
                     Raise(menu.FrequencyDiscriminationLabel, "Click")
                     Assert.True(Global.Frequency_Discrimination.My.MyProject.Forms.FrequencyDiscriminationTrial.Visible)
                     Assert.Equal(Path.Combine(Root, "FreqDiscrimination"), MainStartup.ApplicationRootDirectory)
-                    menu.AboutToolStripMenuItem.PerformClick()
+                    UI.ClickMenuItem(menu.AboutToolStripMenuItem)
                     Assert.True(Global.Frequency_Discrimination.My.MyProject.Forms.AboutBox1.Visible)
+                    UI.ClickMenuItem(menu.QUITToolStripMenuItem)
+                    Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                 End Sub)
         End Sub
 

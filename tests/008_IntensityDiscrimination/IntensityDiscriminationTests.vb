@@ -204,6 +204,10 @@ Namespace IntensityDiscriminationTests
                     Raise(Menu.IntensityDiscriminationLabel, "Click")
                     Assert.True(Global.Intensity_Discrimination.My.MyProject.Forms.IntensityDiscriminationTrial.Visible)
                     Assert.Equal(Path.Combine(Root, "IntDiscrimination"), MainStartup.ApplicationRootDirectory)
+                    UI.ClickMenuItem(Menu.AboutToolStripMenuItem)
+                    Assert.True(Global.Intensity_Discrimination.My.MyProject.Forms.AboutBox1.Visible)
+                    UI.ClickMenuItem(Menu.QUITToolStripMenuItem)
+                    Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                 End Sub)
         End Sub
 

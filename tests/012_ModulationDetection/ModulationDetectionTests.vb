@@ -201,8 +201,10 @@ Namespace ModulationDetectionTests
                        form.QuitBackButton.PerformClick()
                        Assert.True(Main.Visible)
                        Assert.False(form.Visible)
-                       Main.AboutToolStripMenuItem.PerformClick()
+                       UI.ClickMenuItem(Main.AboutToolStripMenuItem)
                        Assert.Contains("ver.", Global.Modulation_Detection.My.MyProject.Forms.AboutBox1.LabelVersion.Text)
+                       UI.ClickMenuItem(Main.QUITToolStripMenuItem)
+                       Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                    End Sub)
         End Sub
 

@@ -107,10 +107,10 @@ Namespace ModulationIdentificationTests
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
                        OpenSetup()
-                       Main.AboutToolStripMenuItem.PerformClick()
+                       UI.ClickMenuItem(Main.AboutToolStripMenuItem)
                        Assert.True(Global.Modulation_Identification.My.MyProject.Forms.AboutBox1.Visible)
                        Assert.Contains("ver.", Global.Modulation_Identification.My.MyProject.Forms.AboutBox1.LabelVersion.Text)
-                       Main.QUITToolStripMenuItem.PerformClick()
+                       UI.ClickMenuItem(Main.QUITToolStripMenuItem)
                        Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                    End Sub)
         End Sub

@@ -105,6 +105,17 @@ Public Module UI
         m.Invoke(target, {If(args, EventArgs.Empty)})
     End Sub
 
+    ''' <summary>Clicks a menu item where the user sees it: laid out on its strip, inside it, and the strip not covered
+    ''' there by another control of its form.</summary>
+    Public Sub ClickMenuItem(item As ToolStripItem)
+        Dim strip = item.Owner
+        Dim centre As New Drawing.Point(strip.Left + item.Bounds.X + item.Width \ 2, strip.Top + item.Bounds.Y + item.Height \ 2)
+        Assert.Equal(ToolStripItemPlacement.Main, item.Placement)
+        Assert.True(strip.ClientRectangle.Contains(item.Bounds), item.Text & " lies outside its strip")
+        Assert.Same(strip, strip.Parent.GetChildAtPoint(centre))
+        item.PerformClick()
+    End Sub
+
     ''' <summary>Types text into a box and leaves it, as the forms take their values on MouseLeave.</summary>
     Public Sub Enter(box As Control, text As String)
         Raise(box, "MouseHover")
