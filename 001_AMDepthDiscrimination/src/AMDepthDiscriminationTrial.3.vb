@@ -20,6 +20,7 @@ Partial Public Class AMDepthDiscriminationTrial
         ' Setting olek to True before the form loads lets setup proceed without the main process.
         If YYY = True Or olek = True Then
             MainStartup.POCZ()
+            MainStartup.ExperimentType = ExperimentTypeTextBox.Text
             ' Only the AM depth flag is left True, so exactly one trial type is marked as present.
             MainStartup.AMDepthDiscriminationTrialSetupPresent = True
             MainStartup.FMDepthDiscriminationTrialSetupPresent = False
@@ -55,6 +56,7 @@ Partial Public Class AMDepthDiscriminationTrial
             OrderOfPresentationComboBox.SelectedIndex = MainStartup.OrderOfPresentation
             NumberofPairsComboBox.SelectedIndex = MainStartup.NumberOfPairs
             ModulatorStartingPhasesComboBox.SelectedIndex = MainStartup.ModulatorStartingPhases
+            AMSpacingTypeComboBox.SelectedIndex = MainStartup.AMSpacingTypeIndex
             RemainingAMDepthsTextBox.Text = ""
             ' ReDim without Preserve gives a fresh array of six elements, indexes 0 to 5, dropping
             ' earlier depths.

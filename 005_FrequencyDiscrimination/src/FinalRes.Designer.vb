@@ -238,7 +238,7 @@ Partial Class FinalRes
         Me.Name = "FinalRes"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "Intensity Discrimination: Final result"
+        Me.Text = "Frequency Discrimination: Final result"
         Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -70,7 +70,7 @@ Public Class FinalRes
                 Label6.Visible = True
                 '----Results of threhsold Geometric Mean & SD
                 TextBox1.Text = Convert.ToString(Math.Round(CDbl(MainStartup.Res(1) * 100), 2))
-                SDEquivalentTextBox.Text = Convert.ToString(Math.Round(CDbl(MainStartup.Res(3)), 2))
+                SDEquivalentTextBox.Text = Convert.ToString(Math.Round(CDbl(MainStartup.Res(3) * 100), 2))
                 SDLogTextBox.Text = Convert.ToString(Math.Round(CDbl(MainStartup.Res(2)), 2))
                 Label1.Text = "The AM detection threshold (geometric mean) = "
                 Label2.Text = "Equivalent value of SD = "

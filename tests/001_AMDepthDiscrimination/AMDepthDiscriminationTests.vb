@@ -31,17 +31,18 @@ Namespace AMDepthDiscriminationTests
             Return Global.AM_Depth_Discrimination.My.MyProject.Forms.MainStartup
         End Function
 
-        Private Shared Sub Fill(form As AMDepthDiscriminationTrial, subject As String)
+        ''' <summary>Fills every box; asShown leaves the carrier type and the spacing as the form shows them.</summary>
+        Private Shared Sub Fill(form As AMDepthDiscriminationTrial, subject As String, Optional asShown As Boolean = False)
             form.SubjectTextBox.Text = subject
             form.EarTextBox.Text = "L"
-            Enter(form.ExperimentTypeTextBox, "SIN")
+            If Not asShown Then Enter(form.ExperimentTypeTextBox, "SIN")
             Enter(form.SignalFrequencyTextBox, "1000")
             Enter(form.SignalLevelTextBox, "70")
             Enter(form.AMModulationRateTextBox, "10")
             Enter(form.AMSteadyStateDurationTextBox, "20")
             Enter(form.BaseLineAMDepthTextBox, "0.1")
             Enter(form.MaxAMDepthTextBox, "0.6")
-            form.AMSpacingTypeComboBox.SelectedIndex = 0
+            If Not asShown Then form.AMSpacingTypeComboBox.SelectedIndex = 0
             Enter(form.SignalDurationTextBox, "300")
             Enter(form.RiseFallTextBox, "20")
             Enter(form.ISITextBox, "200")
@@ -101,6 +102,20 @@ Namespace AMDepthDiscriminationTests
             Assert.Equal(2, Messages.Count)
             Assert.Contains("protected", Messages(0))
             Assert.Equal("Your input file is wrong", Messages(1))
+        End Sub
+
+        <Fact>
+        Public Sub ShownCarrierAndSpacingAreSavedAndLoadBack()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann", asShown:=True)
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.True(Main().DataHasBeenSaved)
+                    Assert.Equal("0.2;  0.3;  0.4;  0.5;  0.6;  ", form.RemainingAMDepthsTextBox.Text)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("Ann", form.SubjectTextBox.Text)
+                End Sub, files:={Path.Combine(AppRoot, "Input_Data", "Ann", "Ann.in")})
+            Assert.Empty(Messages)
         End Sub
 
         <Fact>

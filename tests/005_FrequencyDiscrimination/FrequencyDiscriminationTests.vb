@@ -142,6 +142,7 @@ Namespace FrequencyDiscriminationTests
                     Dim res = Application.OpenForms.OfType(Of FinalRes)().Single()
                     Assert.InRange(MainStartup.RESP(1), 6.0, 16.0)
                     Assert.Equal(Convert.ToString(Math.Round(MainStartup.RESP(1), 2)), res.TextBox1.Text)
+                    Assert.Equal("Frequency Discrimination: Final result", res.Text)
                     res.Button1.PerformClick()
                     Assert.True(form.Visible And form.Enabled)
                 End Sub)

@@ -151,6 +151,7 @@ Namespace MDITests
                     Dim result = Answer({box.ResponseButton1, box.ResponseButton2}, Function() MainStartup.AMDepthCurrent > 0.3)
                     Assert.InRange(MainStartup.Res(1), 0.15, 0.6)
                     Assert.Equal(Math.Round(MainStartup.Res(1) * 100, 2).ToString(), result.TextBox1.Text)
+                    Assert.Equal(Math.Round(MainStartup.Res(3) * 100, 2).ToString(), result.SDEquivalentTextBox.Text)
                     result.Button1.PerformClick()
                     Assert.True(form.Enabled)
                     Assert.True(form.Visible)
