@@ -257,6 +257,18 @@ Public Class CMR
     Private Sub QUITToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles QUITToolStripMenuItem.Click
         Application.Exit()
     End Sub
+    Public Sub RunBMLD()
+        CMR_Trial.Close()
+        Me.Hide()
+        CMR_Trial.Show()
+        Me.Refresh()
+    End Sub
+    Private Sub BMLDLabel_Click(sender As Object, e As EventArgs) Handles BMLDLabel.Click
+        RunBMLD()
+    End Sub
+    Private Sub BMLDButton_Click(sender As Object, e As EventArgs) Handles BMLDButton.Click
+        RunBMLD()
+    End Sub
     Private Sub NewTrialToolStripMenuItem_MouseHover(sender As Object, e As System.EventArgs)
         If TrialSetupPresent Then ' If Trial Setup Form is present
             CMR_Trial.HelpLabel.Text = "Close the existing Trial Setup Form" & vbCrLf &

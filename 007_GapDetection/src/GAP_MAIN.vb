@@ -317,10 +317,9 @@ Public Class GAP_MAIN
             'TAKEN ARBITRARILY, BUT PLAUSABLY, E.G. 100 dB SPL OF SINEWAVE AND 88 dB SPL NBN 
             '***********************************************************************************************
             Funkcje.CalcUZero()
-            ' The bounds below are taken from the floored level, and MaxLevelForSine is only
-            ' replaced by the rounded level afterwards. For example, a level of 99.6 on a 16-bit
-            ' card gives MinLevelForSine 9, MinLevelForSine_TRUE 3 and MaxLevelForNoise 87, while
-            ' MaxLevelForSine ends as 100.
+            ' The bounds below and the digital scale are all taken from the floored level. For
+            ' example, a level of 99.6 on a 16-bit card gives MaxLevelForSine 99, MinLevelForSine 9,
+            ' MinLevelForSine_TRUE 3 and MaxLevelForNoise 87.
             MaxLevelForSine = Floor(Funkcje.LevelCalc(MeasuredVoltage))
             ' The 24-bit branch keeps bounds 100 and 138 dB below the maximum. The 16-bit branch
             ' keeps them 90 and 96 dB below.
@@ -332,12 +331,9 @@ Public Class GAP_MAIN
                 MinLevelForSine_TRUE = MaxLevelForSine - 96
             End If
             MaxLevelForNoise = MaxLevelForSine - 12
-            ' Uses the floored MaxLevelForSine, before the rounding below. For example,
+            ' Uses the floored MaxLevelForSine. For example,
             ' MaxLevelForSine = 100 gives 0.7071 * 10^-5 = 7.07e-6.
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
-            ' This overwrites the floored value used just above, so MaxLevelForSine can end 1 dB
-            ' higher than the base of the other bounds. Keep this after those lines.
-            MaxLevelForSine = CDbl(Round(Funkcje.LevelCalc(MeasuredVoltage), 0))
 
             '***********************************************************************************************
         Else

@@ -108,11 +108,11 @@ Partial Public Class Trial
     Private Sub EarTextBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles EarTextBox.MouseClick
     End Sub
     ''' <summary>
-    ''' The main form is shown again and its BMLD menu item is re-enabled when this form closes.
+    ''' The main form is shown again before this form closes, and its BMLD menu item is re-enabled.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Close()
         GAP_MAIN.Show()
+        Me.Close()
         GAP_MAIN.BMLDMenuItem.Enabled = True
     End Sub
 

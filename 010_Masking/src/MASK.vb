@@ -289,6 +289,19 @@ Public Class MASK
     Private Sub QUITToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QUITToolStripMenuItem.Click
         Application.Exit()
     End Sub
+    Private Sub MaskingLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskingLabel.Click
+        RunMasking()
+    End Sub
+    Private Sub MaskingButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskingButton.Click
+        RunMasking()
+    End Sub
+    Public Sub RunMasking()
+        ' Opens the trial setup only when none is present, then hides this form.
+        If Not TrialSetupPresent Then
+            Trial.Show()
+            Me.Hide()
+        End If
+    End Sub
     Private Sub NewTrialToolStripMenuItem_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
         If TrialSetupPresent = True Then
             Trial.HelpLabel.Text = "Close the existing Trial Setup Form" & vbCrLf & "to open a new one"

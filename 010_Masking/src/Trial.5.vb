@@ -501,9 +501,9 @@ Partial Public Class Trial
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Close()
         ' Control returns to the MASK form, and its BMLD menu item is re-enabled.
         MASK.Show()
+        Me.Close()
         MASK.BMLDMenuItem.Enabled = True
     End Sub
 

@@ -195,6 +195,18 @@ Namespace CMRTests
                 End Sub, files:={ExampleFile})
             Assert.Empty(Messages)
         End Sub
+
+        ''' <summary>Back shows the CMR form, whose BMLD button opens the setup again.</summary>
+        <Fact>
+        Public Sub BackShowsTheCMRFormWhoseBMLDButtonReopensTheSetup()
+            Run(Sub()
+                    Start().Button2.PerformClick()
+                    Forms.CMR.BMLDButton.PerformClick()
+                    Assert.False(Forms.CMR.Visible)
+                    Assert.True(Forms.CMR_Trial.Visible)
+                End Sub)
+        End Sub
+
     End Class
 
 End Namespace

@@ -13,9 +13,9 @@ Namespace GapDetectionTests
             Return Global.Gap_Detection.My.MyProject.Forms.GAP_MAIN
         End Function
 
-        Private Shared Function Setup() As Trial
+        Private Shared Function Setup(Optional headphonesEmits As Double = 100) As Trial
             Environment.SetEnvironmentVariable("PSYCHOACOUSTICS", UI.Suite)
-            UI.WriteCalibration(UI.Suite, 1, 1, 100)
+            UI.WriteCalibration(UI.Suite, 1, 1, headphonesEmits)
             Trial.olek = True
             Dim form = Global.Gap_Detection.My.MyProject.Forms.Trial
             form.Show()
@@ -167,6 +167,45 @@ Namespace GapDetectionTests
                        Assert.Equal(root, Main.ApplicationRootDirectory)
                        Assert.True(Global.Gap_Detection.My.MyProject.Forms.Trial.Visible)
                    End Sub)
+        End Sub
+
+        ''' <summary>The program as it runs (Trial the main form, ending with its last open form): Back shows GAP_MAIN
+        ''' and the program stays; the hub's About and Gap Detection label work, and QUIT ends the program.</summary>
+        <Fact>
+        Public Sub BackShowsTheHubAndTheProgramStays()
+            Dim reopened = False
+            UI.Run(Sub()
+                       Dim forms = Global.Gap_Detection.My.MyProject.Forms
+                       Dim steps As New Timer With {.Interval = 500}
+                       AddHandler steps.Tick, Sub()
+                                                  If Not Main.Visible Then
+                                                      forms.Trial.Button2.PerformClick()
+                                                      Return
+                                                  End If
+                                                  steps.Stop()
+                                                  Main.About1ToolStripMenuItem.PerformClick()
+                                                  UI.Raise(Main.MaskingLabel, "Click")
+                                                  reopened = forms.AboutBox1.Visible And forms.Trial.Visible
+                                                  Main.QUIT1ToolStripMenuItem.PerformClick()
+                                              End Sub
+                       steps.Start()
+                       Setup()
+                       GetType(Trial).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
+                   End Sub)
+            Assert.True(reopened)
+        End Sub
+
+        ''' <summary>A calibration to 102.9 dB SPL: the digital scale's top is 102 dB, and a sine level of 103 dB is
+        ''' refused.</summary>
+        <Fact>
+        Public Sub SineLevelAboveTheScaleIsRefused()
+            UI.Run(Sub()
+                       Dim form = Setup(102.9)
+                       form.SignalTypeComboBox.SelectedIndex = 1
+                       UI.Enter(form.SignalLevelTextBox, "103")
+                       Assert.Equal("", form.SignalLevelTextBox.Text)
+                   End Sub)
+            Assert.Equal({"Number less than 102 expected!!"}, UI.Messages.ToArray())
         End Sub
 
     End Class

@@ -221,6 +221,31 @@ Namespace MaskingTests
                 End Sub)
         End Sub
 
+        ''' <summary>The program as it runs (Trial the main form, ending with its last open form): Back shows MASK and the
+        ''' program stays; MASK's Masking button opens the setup again, and QUIT ends the program.</summary>
+        <Fact>
+        Public Sub BackShowsMaskWhoseMaskingButtonReopensTheSetup()
+            Dim reopened = False
+            Run(Sub()
+                    Dim forms = Global.Masking.My.MyProject.Forms
+                    Dim steps As New Timer With {.Interval = 500}
+                    AddHandler steps.Tick, Sub()
+                                               If Not Main().Visible Then
+                                                   forms.Trial.Button2.PerformClick()
+                                                   Return
+                                               End If
+                                               steps.Stop()
+                                               Main().MaskingButton.PerformClick()
+                                               reopened = forms.Trial.Visible And Not Main().Visible
+                                               Main().QUITToolStripMenuItem.PerformClick()
+                                           End Sub
+                    steps.Start()
+                    Setup()
+                    GetType(Trial).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
+                End Sub)
+            Assert.True(reopened)
+        End Sub
+
     End Class
 
 End Namespace
