@@ -160,6 +160,8 @@ Public Class CMR
     Sub POCZ()
         ' The working directory moves to the CMR subfolder. Every relative path after this
         ' resolves there, and ApplicationRootDirectory is read again to hold the full path.
+        ' A second start (Back, then the hub) begins in the folder the first one began in.
+        If ApplicationRootDirectory <> "" Then IO.Directory.SetCurrentDirectory(IO.Path.GetDirectoryName(ApplicationRootDirectory))
         ApplicationRootDirectory = IO.Directory.GetCurrentDirectory
         If Not IO.Directory.Exists("CMR") Then
             '====== Create directory where all applications will be saved
@@ -262,6 +264,9 @@ Public Class CMR
         Me.Hide()
         CMR_Trial.Show()
         Me.Refresh()
+    End Sub
+    Private Sub BMLDPictureBox_Click(sender As Object, e As EventArgs) Handles BMLDPictureBox.Click
+        RunBMLD()
     End Sub
     Private Sub BMLDLabel_Click(sender As Object, e As EventArgs) Handles BMLDLabel.Click
         RunBMLD()

@@ -146,6 +146,8 @@ Public Class NoiseGeneration
                 sr.Close()
                 fs.Close()
             Catch
+                sr.Close()
+                IO.File.Delete(filename)
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
             End Try
         End With
@@ -409,6 +411,8 @@ Public Class NoiseGeneration
                 Return True
 
             Catch
+                sr.Close()
+                IO.File.Delete(filename)
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
                 Return False
             End Try

@@ -104,6 +104,10 @@ Public Class ResponseBox
         Else
             Generator.MakeSignal(GAP_MAIN.SignalInterval)
         End If
+        If Not File.Exists(FileName) Then ' not written: the writer has said that the level cannot be achieved
+            BeginInvoke(New EventHandler(AddressOf StopButton_Click), Me, EventArgs.Empty)
+            Return
+        End If
         Play(FileName)
         StopButton.Enabled = True
         KeyboardButton.Enabled = True

@@ -175,6 +175,8 @@ Public Class MASK
 
     Public Sub POCZ()
         'change decimal point into period
+        ' A second start (Back, then the hub) begins in the folder the first one began in.
+        If ApplicationRootDirectory <> "" Then IO.Directory.SetCurrentDirectory(IO.Path.GetDirectoryName(ApplicationRootDirectory))
         ApplicationRootDirectory = IO.Directory.GetCurrentDirectory
         If IO.Directory.Exists("Masking") = False Then
             IO.Directory.CreateDirectory("Masking")

@@ -204,6 +204,7 @@ Namespace CMRTests
                     Forms.CMR.BMLDButton.PerformClick()
                     Assert.False(Forms.CMR.Visible)
                     Assert.True(Forms.CMR_Trial.Visible)
+                    Assert.Equal(Program, Shared_.ApplicationRootDirectory)
                 End Sub)
         End Sub
 

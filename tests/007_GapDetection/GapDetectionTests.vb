@@ -195,17 +195,26 @@ Namespace GapDetectionTests
             Assert.True(reopened)
         End Sub
 
-        ''' <summary>A calibration to 102.9 dB SPL: the digital scale's top is 102 dB, and a sine level of 103 dB is
-        ''' refused.</summary>
+        ''' <summary>After a 102.9 dB calibration, 103 dB is refused in its box; 102 dB is taken, but its ramped tone
+        ''' cannot be written: the run stops with the warning and the setup comes back, and a lower level then plays.</summary>
         <Fact>
-        Public Sub SineLevelAboveTheScaleIsRefused()
+        Public Sub SineLevelsAboveTheScaleAreRefusedWithoutEnding()
             UI.Run(Sub()
                        Dim form = Setup(102.9)
-                       form.SignalTypeComboBox.SelectedIndex = 1
+                       LoadExample(form, "GDtop")
                        UI.Enter(form.SignalLevelTextBox, "103")
                        Assert.Equal("", form.SignalLevelTextBox.Text)
-                   End Sub)
-            Assert.Equal({"Number less than 102 expected!!"}, UI.Messages.ToArray())
+                       UI.Enter(form.SignalLevelTextBox, "102")
+                       form.StartButton.PerformClick()
+                       Assert.True(UI.WaitFor(Function() form.Enabled, 10))
+                       Assert.Empty(Application.OpenForms.OfType(Of ResponseBox)())
+                       UI.Enter(form.SignalLevelTextBox, "100")
+                       form.StartButton.PerformClick()
+                       Assert.True(UI.WaitFor(Function() Application.OpenForms.OfType(Of ResponseBox)().Single().ResponseButton1.Enabled))
+                   End Sub, files:={Path.Combine(Inputs, "ExampleSin", "ExampleSin.in")})
+            Assert.Equal("Number less than 102 expected!!", UI.Messages(0))
+            Assert.StartsWith("Level you requested cannot be acheived", UI.Messages(1))
+            Assert.Equal(2, UI.Messages.Count)
         End Sub
 
     End Class

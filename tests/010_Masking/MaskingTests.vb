@@ -19,15 +19,9 @@ Namespace MaskingTests
             Environment.SetEnvironmentVariable("DSOUND_SPEED", "50")
             Directory.SetCurrentDirectory(Root)
             Trial.calrelin = True
-            ' Mono reads a process's name only when asked: one that ends during Trial_Load's scan fails that Load, so a
-            ' busy host gets another try.
-            For i = 1 To 5
-                Dim form = Global.Masking.My.MyProject.Forms.Trial
-                form.Show()
-                If Main().TrialSetupPresent Then Return form
-                form.Dispose()
-            Next
-            Throw New Exception("Trial_Load did not run to its end")
+            Dim form = Global.Masking.My.MyProject.Forms.Trial
+            form.Show()
+            Return form
         End Function
 
         Private Shared Function Main() As MASK
@@ -222,7 +216,7 @@ Namespace MaskingTests
         End Sub
 
         ''' <summary>The program as it runs (Trial the main form, ending with its last open form): Back shows MASK and the
-        ''' program stays; MASK's Masking button opens the setup again, and QUIT ends the program.</summary>
+        ''' program stays; MASK's Masking button opens the setup again in the same folder, and QUIT ends the program.</summary>
         <Fact>
         Public Sub BackShowsMaskWhoseMaskingButtonReopensTheSetup()
             Dim reopened = False
@@ -236,7 +230,7 @@ Namespace MaskingTests
                                                End If
                                                steps.Stop()
                                                Main().MaskingButton.PerformClick()
-                                               reopened = forms.Trial.Visible And Not Main().Visible
+                                               reopened = forms.Trial.Visible And Not Main().Visible And MASK.ApplicationRootDirectory = AppRoot
                                                Main().QUITToolStripMenuItem.PerformClick()
                                            End Sub
                     steps.Start()

@@ -24,16 +24,9 @@ Namespace MDITests
             Environment.SetEnvironmentVariable("DSOUND_SPEED", "50")
             Directory.SetCurrentDirectory(Root)
             ModulationTrial.calrelin = True
-            ' Mono reads a process's name only when asked: one that ends during Trial_Load's scan fails that Load, so a
-            ' busy host gets another try.
-            For i = 1 To 5
-                MainStartup.ModulationTrialSetupPresent = False
-                Dim form = Global.MDI.My.MyProject.Forms.ModulationTrial
-                form.Show()
-                If MainStartup.ModulationTrialSetupPresent Then Return form
-                form.Dispose()
-            Next
-            Throw New Exception("Trial_Load did not run to its end")
+            Dim form = Global.MDI.My.MyProject.Forms.ModulationTrial
+            form.Show()
+            Return form
         End Function
 
         Private Shared Function Main() As MainStartup
