@@ -43,6 +43,7 @@ Partial Public Class BMLD_Trial
         LeftEarCFTextBox.Text = BMLD_1.LeftEarCF.ToString
         LeftEarSignalBandwidthTextBox.Text = BMLD_1.LeftEarSignalBandwidth.ToString
         StartingNoisebanLevelLETextBox.Text = BMLD_1.StartingNoisebanLevelLE.ToString
+        MicroSecondsTextBox.Text = BMLD_1.RightEarSignalNoisebandDelay.ToString
         ToneOrNoisebandAsSignalComboBox.SelectedIndex = BMLD_1.ToneOrNoisebandInitialIndex
         MaskingTypeComboBox.SelectedIndex = 0
         LeftEarNoiseLevelTypeComboBox.SelectedIndex = 0
@@ -52,6 +53,12 @@ Partial Public Class BMLD_Trial
         MethodComboBox.SelectedIndex = 0
         DecisionComboBox.SelectedIndex = 0
         NoOfTurnpointsComboBox.SelectedIndex = 2
+    End Sub
+
+    ' Hovering opens the left-ear masker boxes for typing, as the right-ear ones open
+    ' (RightEarNBCentreFrequencyTextBox_MouseHover); under NmR (index 4) the left masker stays locked.
+    Private Sub LeftEarMaskerTextBoxes_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarNBCentreFrequencyTextBox.MouseHover, LeftEarNBBandwidthTextBox.MouseHover, LeftEarNoiseLevelTextBox.MouseHover
+        If MaskerTypeComboBox.SelectedIndex < 4 Then CType(sender, System.Windows.Forms.TextBox).ReadOnly = False
     End Sub
 
     ''' <summary>

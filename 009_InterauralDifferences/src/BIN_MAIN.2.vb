@@ -104,6 +104,7 @@ Partial Public Class BIN_MAIN
             SubjectTextBox.Text = Subject
 
             ToneFrequencyTextBox.Text = Convert.ToString(ToneFrequency)
+            BandwidthIATextBox.Text = Convert.ToString(BandwidthIA)
 
             SignalLevelInLeftEarTextBox.Text = Convert.ToString(SignalLevelInLeftEar)
             SignalLevelInRightEarTextBox.Text = Convert.ToString(SignalLevelInRightEar)

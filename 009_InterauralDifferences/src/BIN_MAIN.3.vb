@@ -265,7 +265,7 @@ Partial Public Class BIN_MAIN
             ' A conversion failure in any field jumps to the Catch, so nothing is written.
             ToneFrequency = Convert.ToDouble(ToneFrequencyTextBox.Text)
             SignalLevelInLeftEar = Convert.ToDouble(SignalLevelInLeftEarTextBox.Text)
-            SignalLevelInRightEar = Convert.ToDouble(SignalLevelInRightEarTextBox.Text)
+            SignalLevelInRightEar = SignalLevelInLeftEar
 
 
             sig_dur_TFS_LF_MS = Convert.ToDouble(StimulusDurationTextBox.Text)

@@ -453,7 +453,7 @@ Partial Public Class ModulationTrial
       AMFMPhaseShiftTextBox.Visible = False
       Label8.Visible = False
 
-      MethodGroupBox.Location = New System.Drawing.Point(430, 140)
+      MethodGroupBox.Location = New System.Drawing.Point(430, 45)
       SignalGroupBox.Height = 245
       ControlButtonGroupBox.Location = New System.Drawing.Point(23, 350)
       Me.MaximumSize = New System.Drawing.Size(712, 465)

@@ -72,6 +72,28 @@ Namespace BinauralUnmaskingBMLDTests
             Assert.Contains("50", Messages(0))
         End Sub
 
+        ''' <summary>On a fresh setup the left-ear masker boxes take typing once hovered, as the other boxes do, and
+        ''' Start runs on the typed values.</summary>
+        <Fact>
+        Public Sub FreshSetupRunsOnTypedLeftEarMasker()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.SubjectTextBox.Text = "Ann"
+                    For Each typed In {Tuple.Create(setup.LeftEarNBCentreFrequencyTextBox, "500"), Tuple.Create(setup.LeftEarNBBandwidthTextBox, "200"), Tuple.Create(setup.LeftEarNoiseLevelTextBox, "55"),
+                                       Tuple.Create(setup.MaskerDurationTextBox, "400"), Tuple.Create(setup.SignalDurationTextBox, "300"), Tuple.Create(setup.RampTextBox, "10"),
+                                       Tuple.Create(setup.SignalDelayAheadMaskerTextBox, "50"), Tuple.Create(setup.BMLDisiTextBox, "500")}
+                        Raise(typed.Item1, "MouseHover")
+                        Assert.False(typed.Item1.ReadOnly, typed.Item1.Name)
+                        Enter(typed.Item1, typed.Item2)
+                    Next
+                    setup.BMLDStartButton.PerformClick()
+                    Assert.Equal({500.0, 200.0, 55.0}, {BMLD_1.LeftEarNBCentreFrequency, BMLD_1.LeftEarNBBandwidth, BMLD_1.LeftEarNoiseLevel})
+                    Application.OpenForms.OfType(Of ResponseBox)().Single().StopButton.PerformClick()
+                End Sub)
+            Assert.Empty(Messages)
+            Assert.Equal({"500", "200", "0", "55"}, File.ReadAllLines(Path.Combine(Program, "Input_data", "Ann", "Ann.in")).Skip(12).Take(4))
+        End Sub
+
         <Fact>
         Public Sub LoadFillsTheSetupFromAnExample()
             Run(Sub()

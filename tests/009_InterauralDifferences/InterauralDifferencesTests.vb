@@ -98,6 +98,20 @@ Namespace InterauralDifferencesTests
             Assert.Contains(UI.Messages, Function(m) m.Contains("ExampleILDsin.in is protected"))
         End Sub
 
+        ''' <summary>Both ears get the mean level typed, and the noise band's bandwidth shown is the one saved and used.</summary>
+        <Fact>
+        Public Sub SaveGivesBothEarsTheMeanLevelAndTheShownBandwidth()
+            Dim saved = Path.Combine(Root, "Input_data", "IAmean", "IAmean.in")
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       EnterRun(form, "IAmean", 0, 1, 0)
+                       UI.Enter(form.SignalLevelInLeftEarTextBox, "65")
+                       form.SaveInputDataButton.PerformClick()
+                       Assert.Equal({65.0, 65.0}, {BIN_MAIN.SignalLevelInLeftEar, BIN_MAIN.SignalLevelInRightEar})
+                       Assert.Equal({form.BandwidthIATextBox.Text, "65", "65"}, File.ReadAllLines(saved).Skip(4).Take(3))
+                   End Sub)
+        End Sub
+
         ''' <summary>The ITD sine example loads as 2 AFC, and a load sets the ramps and inter-tone interval that Start and
         ''' the report read, not only their boxes.</summary>
         <Fact>

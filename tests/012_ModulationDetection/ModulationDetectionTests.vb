@@ -143,6 +143,28 @@ Namespace ModulationDetectionTests
             Assert.Contains("Stimulus duration ................... = 300 ms", out)
         End Sub
 
+        ''' <summary>The noise-band carrier's centre-frequency and bandwidth boxes are not covered by the Method box, and
+        ''' a run plays the band typed into them.</summary>
+        <Fact>
+        Public Sub NoiseBandRunUsesTheTypedBand()
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       EnterAM(form, "NNnb")
+                       form.ExperimentTypeComboBox.SelectedIndex = 3
+                       For Each box In {form.NBCentreFrequencyTextBox, form.NBBandwidthTextBox}
+                           Dim centre = New Drawing.Point(form.NBGroupBox.Left + box.Left + box.Width \ 2, form.NBGroupBox.Top + box.Top + box.Height \ 2)
+                           Assert.Same(form.NBGroupBox, form.SignalGroupBox.GetChildAtPoint(centre))
+                       Next
+                       UI.Enter(form.NBCentreFrequencyTextBox, "2000")
+                       UI.Enter(form.NBBandwidthTextBox, "400")
+                       form.StartButton.PerformClick()
+                       Answer()
+                   End Sub)
+            Dim out = File.ReadAllLines(Directory.GetFiles(Path.Combine(Root, "OUT_data", "NNnb"), "NNnb_*_1.out").Single())
+            Assert.Contains("Centre Frequency of the band ........ = 2000 Hz", out)
+            Assert.Contains("Bandwidth  .......................... = 400 Hz", out)
+        End Sub
+
         <Fact>
         Public Sub Run3AFCFmDifferenceLimenTracksTheDifference()
             UI.Run(Sub()
