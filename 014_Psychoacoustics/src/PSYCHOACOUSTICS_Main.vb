@@ -1213,6 +1213,7 @@ Public Class PSYCHOACOUSTICS_Main
         ' SelectedIndex = 0 assignments made in Load raise this event without starting any
         ' program.
         If (START <> 0) Then
+            SWPTCComboBox.DroppedDown = False
             If SWPTCComboBox.SelectedIndex = 1 Then
                 If Not IO.Directory.Exists("SWPTC") Then
                     IO.Directory.CreateDirectory("SWPTC")
@@ -1321,6 +1322,7 @@ Public Class PSYCHOACOUSTICS_Main
         TFSGroupBox.Height = 55
         ' The same START guard as the SWPTC box, so the assignment in Load starts nothing.
         If (START <> 0) Then
+            TFSComboBox.DroppedDown = False
             If TFSComboBox.SelectedIndex = 1 Then
                 ' TFSSelectedIndex is the private Integer field, separate from the shared Object
                 ' TFSSelctedIndex.

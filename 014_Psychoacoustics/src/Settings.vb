@@ -113,13 +113,13 @@ Public Class Settings
     Private Sub HeadphonesEmitsTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeadphonesEmitsTextBox.MouseLeave
         Me.HeadphonesEmitsTextBox.ReadOnly = True
         Try
-            ' The value is stored before the sign check, so a negative number stays in
-            ' HeadphonesEmits even though the box is cleared. Text that does not parse leaves the
-            ' previous value.
-            HeadphonesEmits = System.Convert.ToDouble(Me.HeadphonesEmitsTextBox.Text)
-            If HeadphonesEmits < 0 Then
+            ' The value is stored only after the sign check; a negative number is refused and the
+            ' box cleared. Text that does not parse leaves the previous value.
+            If System.Convert.ToDouble(Me.HeadphonesEmitsTextBox.Text) < 0 Then
                 Me.HeadphonesEmitsTextBox.Text = ""
                 MsgBox("Number >0 expected!", MsgBoxStyle.OkOnly, "FreqSel warning message")
+            Else
+                HeadphonesEmits = System.Convert.ToDouble(Me.HeadphonesEmitsTextBox.Text)
             End If
         Catch
             Me.HeadphonesEmitsTextBox.Text = ""
@@ -133,12 +133,13 @@ Public Class Settings
     Private Sub VoltageTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VoltageTextBox.MouseLeave
         Me.VoltageTextBox.ReadOnly = True
         Try
-            ' The value is stored before the sign check, so a negative number stays in Voltage
-            ' even though the box is cleared. Text that does not parse leaves the previous value.
-            Voltage = System.Convert.ToDouble(Me.VoltageTextBox.Text)
-            If Voltage < 0 Then
+            ' The value is stored only after the sign check; a negative number is refused and the
+            ' box cleared. Text that does not parse leaves the previous value.
+            If System.Convert.ToDouble(Me.VoltageTextBox.Text) < 0 Then
                 Me.VoltageTextBox.Text = ""
                 MsgBox("Number >0 expected!", MsgBoxStyle.OkOnly, "FreqSel warning message")
+            Else
+                Voltage = System.Convert.ToDouble(Me.VoltageTextBox.Text)
             End If
         Catch
             Me.VoltageTextBox.Text = ""

@@ -70,7 +70,7 @@ Partial Public Class Threshold_Measurement_3AFC
         ThresholdDescriptionLabel.Visible = False
         KBD.Visible = False
         groupLocation.X = 160
-        groupLocation.Y = 488
+        groupLocation.Y = ControlGroupBox.Top
         ControlGroupBox.Location = groupLocation
         numlockPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\numlock.exe"
         ' numlock.exe is started with "off" and not waited for. The same call is made at start and

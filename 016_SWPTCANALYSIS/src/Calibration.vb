@@ -225,10 +225,11 @@ Public Class Calibration
     Private Sub MeasuredVoltageTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasuredVoltageTextBox.MouseLeave
         MeasuredVoltageTextBox.ReadOnly = True
         Try
-            SWPTC_MAIN.MeasuredVoltage = System.Convert.ToDouble(MeasuredVoltageTextBox.Text)
-            If SWPTC_MAIN.MeasuredVoltage < 0.0 Then
+            If System.Convert.ToDouble(MeasuredVoltageTextBox.Text) < 0.0 Then
                 MeasuredVoltageTextBox.Text = ""
                 MsgBox("Number >0 expected!", MsgBoxStyle.OkOnly, "Psychoacoustics warning message")
+            Else
+                SWPTC_MAIN.MeasuredVoltage = System.Convert.ToDouble(MeasuredVoltageTextBox.Text)
             End If
         Catch ex As Exception
             ' On a parse failure the box is cleared but MeasuredVoltage keeps its previous value.

@@ -113,17 +113,17 @@ Public Class Settings
 
     ''' <summary>
     ''' The value reaches SWPTC_MAIN only here, on mouse leave. Text that does not parse throws
-    ''' before the assignment, so the old value stays. A negative value is still stored, though the
-    ''' box is cleared. Zero passes the check.
+    ''' before the assignment, so the old value stays. A negative value is not stored and the box is
+    ''' cleared. Zero passes the check.
     ''' </summary>
     Private Sub HeadphonesEmitsTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles HeadphonesEmitsTextBox.MouseLeave
         HeadphonesEmitsTextBox.ReadOnly = True
         Try
-            SWPTC_MAIN.HeadphonesEmits = Convert.ToDouble(HeadphonesEmitsTextBox.Text)
-
-            If (SWPTC_MAIN.HeadphonesEmits < 0) Then
+            If (Convert.ToDouble(HeadphonesEmitsTextBox.Text) < 0) Then
                 HeadphonesEmitsTextBox.Text = ""
                 MsgBox("Number >0 expected!", , "SWPTC warning message")
+            Else
+                SWPTC_MAIN.HeadphonesEmits = Convert.ToDouble(HeadphonesEmitsTextBox.Text)
             End If
         Catch ex As Exception
             HeadphonesEmitsTextBox.Text = ""
@@ -136,16 +136,16 @@ Public Class Settings
 
     ''' <summary>
     ''' Same rules as the headphone box: stored on leave, old value kept on parse failure, negatives
-    ''' stored but cleared.
+    ''' not stored and cleared.
     ''' </summary>
     Private Sub VoltageTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles VoltageTextBox.MouseLeave
         VoltageTextBox.ReadOnly = True
         Try
-            SWPTC_MAIN.Voltage = Convert.ToDouble(VoltageTextBox.Text)
-
-            If (SWPTC_MAIN.Voltage < 0) Then
+            If (Convert.ToDouble(VoltageTextBox.Text) < 0) Then
                 VoltageTextBox.Text = ""
                 MsgBox("Number >0 expected!", , "SWPTC warning message")
+            Else
+                SWPTC_MAIN.Voltage = Convert.ToDouble(VoltageTextBox.Text)
             End If
         Catch ex As Exception
             VoltageTextBox.Text = ""

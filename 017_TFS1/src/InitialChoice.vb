@@ -180,6 +180,7 @@ Public Class InitialChoice
                 ' that is not numeric throws here. If the file is absent, the value keeps what it
                 ' had before, which is 0 at start-up.
                 MeasuredVoltage = ss
+                TFS1.CurrentVoltage = ss
             End If
 
             If File.Exists(TempDirectory & "\voltage.txt") Then

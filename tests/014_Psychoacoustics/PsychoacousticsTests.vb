@@ -144,8 +144,10 @@ Namespace PsychoacousticsTests
                        Assert.True(c.VASTARTButton.Enabled)
 
                        UI.Messages.Clear()
+                       Dim kept = PSYCHOACOUSTICS_Main.MeasuredVoltage
                        UI.Enter(c.MeasuredVoltageTextBox, "-3")
                        Assert.Equal({"Number >0 expected!"}, UI.Messages)
+                       Assert.Equal(kept, PSYCHOACOUSTICS_Main.MeasuredVoltage)
                        Assert.Equal("", c.MeasuredVoltageTextBox.Text)
                        UI.Enter(c.MeasuredVoltageTextBox, "3")
                        c.ContinueButton.PerformClick()
@@ -163,6 +165,23 @@ Namespace PsychoacousticsTests
                        Assert.True(Main.Visible)
                        Assert.True(Main.AbsoluteThresholdDeterminationLabel.Enabled)
                        Assert.False(PSYCHOACOUSTICS_Main.SettingsPresent)
+                   End Sub)
+        End Sub
+
+        ''' <summary>A negative sensitivity typed into Settings is refused and not kept: Calibrate writes the one stored
+        ''' before.</summary>
+        <Fact>
+        Public Sub SettingsRefusedNegativeLevelIsNotWritten()
+            MakeRoot(True)
+            UI.Run(Sub()
+                       Main.Show()
+                       UI.Raise(Main.SettingsLabel, "Click")
+                       Dim s = Global.Psychoacoustics.My.MyProject.Forms.Settings
+                       UI.Enter(s.HeadphonesEmitsTextBox, "-5")
+                       Assert.Equal({"Number >0 expected!"}, UI.Messages)
+                       UI.Raise(s.CalibrateTexbox, "Click")
+                       Main.MixerProcess.Kill()
+                       Assert.Equal("100", File.ReadAllLines(Path.Combine(Folder, "Headphones.txt"))(0))
                    End Sub)
         End Sub
 
@@ -298,6 +317,19 @@ Namespace PsychoacousticsTests
                    End Sub)
         End Sub
 
+        ''' <summary>The threshold window's Control group (START, Load, Save, BACK) lies inside the window, whatever the
+        ''' font's scaling made of the form.</summary>
+        <Fact>
+        Public Sub AbsoluteThresholdControlsLieInsideTheWindow()
+            MakeRoot(True)
+            UI.Run(Sub()
+                       Main.Show()
+                       UI.Raise(Main.AbsoluteThresholdDeterminationLabel, "Click")
+                       Dim th = OpenForm(Of Threshold_Measurement_3AFC)()
+                       Assert.True(th.ClientRectangle.Contains(th.ControlGroupBox.Bounds), th.ControlGroupBox.Bounds.ToString() & " outside " & th.ClientSize.ToString())
+                   End Sub)
+        End Sub
+
         ''' <summary>A launcher label starts its part from the root folder with "on", and the TFS box its program, each
         ''' time waiting for it to end before the launcher comes back.</summary>
         <Fact>
@@ -327,6 +359,36 @@ Namespace PsychoacousticsTests
                        Assert.True(Main.TFSGroupBox.Enabled)
                    End Sub)
             watcher.Abort()
+        End Sub
+
+        ''' <summary>An item chosen from the open list of the Fast PTC box and of the TFS box starts its program with the
+        ''' list closed: an open list keeps the pointer, so the program would get no mouse clicks.</summary>
+        <Fact>
+        Public Sub ChosenProgramStartsWithTheListClosed()
+            MakeRoot(True)
+            For Each f In Directory.GetFiles(UI.Suite, "*.dll").Concat({"SWPTC_ANALYSIS.exe", "TFS_LF.exe"}.Select(Function(n) Path.Combine(UI.Suite, n)))
+                File.Copy(f, Path.Combine(Folder, Path.GetFileName(f)))
+            Next
+            UI.Run(Sub()
+                       Main.Show()
+                       For Each choice In {Tuple.Create(Main.FastPTCGroupBox.Controls.OfType(Of ComboBox)().Single(), 3), Tuple.Create(Main.TFSComboBox, 2)}
+                           Dim box = choice.Item1
+                           Dim openWhileRunning As New List(Of Boolean)
+                           ' Ends the program as soon as it has started, then reads whether the list is still open.
+                           Dim watcher As New Threading.Thread(Sub()
+                                                                   Do While EndChildren().Count = 0
+                                                                       Threading.Thread.Sleep(20)
+                                                                   Loop
+                                                                   openWhileRunning.Add(box.DroppedDown)
+                                                               End Sub) With {.IsBackground = True}
+                           watcher.Start()
+                           UI.Raise(box, "MouseHover")
+                           box.DroppedDown = True
+                           box.SelectedIndex = choice.Item2
+                           Assert.True(watcher.Join(10000))
+                           Assert.Equal({False}, openWhileRunning)
+                       Next
+                   End Sub)
         End Sub
 
         <Fact>

@@ -54,6 +54,7 @@ Namespace SWPTCAnalysisTests
                        Assert.Equal("22050", settings.SamplingRateTextBox.Text)
                        UI.Enter(settings.VoltageTextBox, "-1")
                        Assert.Equal("Number >0 expected!", UI.Messages.Single())
+                       Assert.Equal(0.01, SWPTC_MAIN.Voltage)
                        Assert.Equal("", settings.VoltageTextBox.Text)
                        UI.Enter(settings.VoltageTextBox, "0.5")
                        Assert.Equal(0.5, SWPTC_MAIN.Voltage)

@@ -190,6 +190,18 @@ Namespace TFS1Tests
                    End Sub, files:={Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"), file2})
         End Sub
 
+        ''' <summary>After Load input the heading gives the maximum sine level of the calibration (1.2 V measured at
+        ''' 1 V per 100 dB SPL: 102 dB SPL).</summary>
+        <Fact>
+        Public Sub LoadInput_HeadingShowsTheCalibratedMaximum()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       f.LoadInputDataButton.PerformClick()
+                       Assert.EndsWith("Maximum level for a sinewave = 102 dB SPL", f.MainGroupBox.Text)
+                   End Sub, files:={Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in")})
+        End Sub
+
         <Fact>
         Public Sub Masking_SetsContralateralNoise_AndOkGivesTheMenuBack()
             Dim dir = Prepare()
