@@ -72,11 +72,7 @@ Namespace SWPTCAnalysisTests
                        Assert.EndsWith("\sndvol.exe", SWPTC_MAIN.SystemMixer)
                        SWPTC_MAIN.SystemMixer = Path.Combine(UI.Suite, "sndvol.exe")
                        UI.Raise(settings.CalibrateTexbox, "Click")
-                       Try
-                           Assert.False(SWPTC_MAIN.MixerProcess.HasExited)
-                       Finally
-                           If Not SWPTC_MAIN.MixerProcess.HasExited Then SWPTC_MAIN.MixerProcess.Kill()
-                       End Try
+                       Assert.False(SWPTC_MAIN.MixerProcess.HasExited)
                        Assert.Equal(44 + 220500 * 4, New FileInfo(Path.Combine(Folder, "Calibration_Tone_16B.wav")).Length)
                        Assert.Equal("0.5", File.ReadAllLines(Path.Combine(Folder, "voltage.txt"))(0))
                        Assert.Equal("59.6", File.ReadAllLines(Path.Combine(Folder, "Headphones.txt"))(0))
@@ -85,6 +81,7 @@ Namespace SWPTCAnalysisTests
                        Assert.False(settings.Visible)
                        UI.Enter(calibration.MeasuredVoltageTextBox, "2")
                        calibration.ContinueButton.PerformClick()
+                       Assert.True(SWPTC_MAIN.MixerProcess.WaitForExit(5000))
                        Assert.Equal("2", File.ReadAllLines(Path.Combine(Folder, "calib.txt"))(0))
                        Assert.Equal(Math.Round(20 * Math.Log10(2 / (0.5 * 10 ^ (-59.6 / 20)))), SWPTC_MAIN.MaxLevelForSine)
                        Assert.StartsWith("Maximum level for a sinewave", UI.Messages.Last())
