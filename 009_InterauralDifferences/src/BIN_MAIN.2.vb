@@ -85,7 +85,7 @@ Partial Public Class BIN_MAIN
         Dim psycho As Boolean = False
 
         ' ProcessName carries no ".exe" extension, so the bare process name is compared. The loop
-        ' checks every process and does not stop at the first match.
+        ' checks every such process and does not stop at the first match.
         For liczba = 0 To process_array.Length - 1 'test if Psychoacoustics_Main is running
             If process_array(liczba).ProcessName = "Psychoacoustics_Main" Then psycho = True
         Next

@@ -10,7 +10,7 @@ Partial Public Class ModulationTrial
     Public Shared olek As Boolean = False
 
     Private Sub Trial_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Scans every running process; the name must match exactly, and any one match is enough.
+        ' Scans the processes named Psychoacoustics_Main; the name must match exactly, and any one match is enough.
         Dim p() As Process = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim i As Integer
         Dim nasze As Boolean = False
