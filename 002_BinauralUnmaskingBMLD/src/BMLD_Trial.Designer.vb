@@ -726,7 +726,6 @@ Partial Class BMLD_Trial
         Me.LeftEarPSDLabel.Enabled = False
         Me.LeftEarPSDLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.LeftEarPSDLabel.Location = New System.Drawing.Point(750, 101)
-        Me.LeftEarPSDLabel.MinimumSize = New System.Drawing.Size(125, 16)
         Me.LeftEarPSDLabel.Name = "LeftEarPSDLabel"
         Me.LeftEarPSDLabel.Size = New System.Drawing.Size(164, 16)
         Me.LeftEarPSDLabel.TabIndex = 54
@@ -952,7 +951,6 @@ Partial Class BMLD_Trial
         Me.RightEarPSDLabel.Enabled = False
         Me.RightEarPSDLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.RightEarPSDLabel.Location = New System.Drawing.Point(747, 146)
-        Me.RightEarPSDLabel.MinimumSize = New System.Drawing.Size(125, 16)
         Me.RightEarPSDLabel.Name = "RightEarPSDLabel"
         Me.RightEarPSDLabel.Size = New System.Drawing.Size(170, 16)
         Me.RightEarPSDLabel.TabIndex = 54

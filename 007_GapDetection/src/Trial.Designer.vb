@@ -467,7 +467,6 @@ Partial Class Trial
         '
         Me.PSDAddNoiseLabel5.AutoSize = True
         Me.PSDAddNoiseLabel5.Location = New System.Drawing.Point(26, 133)
-        Me.PSDAddNoiseLabel5.MinimumSize = New System.Drawing.Size(125, 16)
         Me.PSDAddNoiseLabel5.Name = "PSDAddNoiseLabel5"
         Me.PSDAddNoiseLabel5.Size = New System.Drawing.Size(157, 16)
         Me.PSDAddNoiseLabel5.TabIndex = 64

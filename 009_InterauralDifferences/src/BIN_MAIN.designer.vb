@@ -191,7 +191,6 @@ Partial Class BIN_MAIN
         Me.FundamentalFrequencyLabel.AutoSize = True
         Me.FundamentalFrequencyLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.FundamentalFrequencyLabel.Location = New System.Drawing.Point(30, 19)
-        Me.FundamentalFrequencyLabel.MinimumSize = New System.Drawing.Size(100, 16)
         Me.FundamentalFrequencyLabel.Name = "FundamentalFrequencyLabel"
         Me.FundamentalFrequencyLabel.Size = New System.Drawing.Size(117, 16)
         Me.FundamentalFrequencyLabel.TabIndex = 59

@@ -174,7 +174,6 @@ Partial Class FinalRes
         Me.Label8.AutoSize = True
         Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.Label8.Location = New System.Drawing.Point(411, 25)
-        Me.Label8.MinimumSize = New System.Drawing.Size(23, 16)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(78, 16)
         Me.Label8.TabIndex = 14
@@ -185,7 +184,6 @@ Partial Class FinalRes
         Me.Label9.AutoSize = True
         Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.Label9.Location = New System.Drawing.Point(405, 96)
-        Me.Label9.MinimumSize = New System.Drawing.Size(23, 16)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(84, 16)
         Me.Label9.TabIndex = 15
