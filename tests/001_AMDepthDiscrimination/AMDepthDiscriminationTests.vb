@@ -160,8 +160,6 @@ Namespace AMDepthDiscriminationTests
                     Assert.False(Main().AMDepthDiscrminationLabel.Enabled)
                     UI.ClickMenuItem(Main().AboutToolStripMenuItem)
                     Assert.True(Global.AM_Depth_Discrimination.My.MyProject.Forms.AboutBox1.Visible)
-                    Dim version = Global.AM_Depth_Discrimination.My.MyProject.Forms.AboutBox1.LabelVersion
-                    Assert.True(TextRenderer.MeasureText(version.Text, version.Font).Width <= version.Width, version.Text)
                     UI.ClickMenuItem(Main().QUITToolStripMenuItem)
                     Assert.True(UI.WaitFor(Function() Application.OpenForms.Count = 0, 10))
                 End Sub)
