@@ -49,7 +49,8 @@ Partial Public Class AMDepthDiscriminationTrial
 
                 ' Text is parsed with the current culture's number format. Empty or non-numeric
                 ' text throws and ends validation.
-                MainStartup.SignalFrequency = Convert.ToDouble(SignalFrequencyTextBox.Text)
+                If MainStartup.ExperimentType.ToUpper = "NB" Then MainStartup.SignalFrequency = 1.0# Else _
+                    MainStartup.SignalFrequency = Convert.ToDouble(SignalFrequencyTextBox.Text)
                 .SignalLevel = Convert.ToDouble(SignalLevelTextBox.Text)
 
                 MainStartup.AMModulationRate = Convert.ToDouble(MainStartup.AMModulationRate)

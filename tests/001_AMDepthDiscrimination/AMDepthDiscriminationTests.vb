@@ -119,6 +119,39 @@ Namespace AMDepthDiscriminationTests
         End Sub
 
         <Fact>
+        Public Sub NoiseBandSetUpIsSavedWithoutACarrierFrequency()
+            Dim saved As String = Path.Combine(AppRoot, "Input_Data", "Nina", "Nina.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    form.SubjectTextBox.Text = "Nina"
+                    form.EarTextBox.Text = "L"
+                    Enter(form.ExperimentTypeTextBox, "NB")
+                    Assert.False(form.SignalFrequencyTextBox.Enabled)
+                    Assert.Equal("", form.SignalFrequencyTextBox.Text)
+                    Enter(form.NBCentreFrequencyTextBox, "2000")
+                    Enter(form.NBBandwidthTextBox, "800")
+                    Enter(form.SignalLevelTextBox, "65")
+                    Enter(form.AMModulationRateTextBox, "10")
+                    Enter(form.AMSteadyStateDurationTextBox, "20")
+                    form.AMSpacingTypeComboBox.SelectedIndex = 1
+                    Enter(form.BaseLineAMDepthTextBox, "0")
+                    Enter(form.MaxAMDepthTextBox, "1")
+                    Enter(form.SignalDurationTextBox, "300")
+                    Enter(form.RiseFallTextBox, "20")
+                    Enter(form.ISITextBox, "200")
+                    Enter(form.RLRTextBox, "0")
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.Equal("0.45;  0.63;  0.77;  0.89;  1;  ", form.RemainingAMDepthsTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+            Dim lines = File.ReadAllLines(saved)
+            Assert.Equal("NB", lines(1))
+            Assert.Equal({"Nina", "L", "1", "65", "10", "0", "1", "300", "200"}, lines.Skip(6).Take(9).ToArray())
+            Assert.Equal({"2000", "800"}, {lines(18), lines(19)})
+            Assert.Equal("1", lines(27))
+        End Sub
+
+        <Fact>
         Public Sub StartRunsThePsychometricFunctionAndShowsTheTable()
             Run(Sub()
                     Dim form = Setup()
