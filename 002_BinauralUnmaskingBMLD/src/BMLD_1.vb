@@ -73,8 +73,8 @@ Public Class BMLD_1
 
     ''' <summary>
     ''' Shared initializers run in text order, so the left-ear fields above are already set when
-    ''' these copy them. They copy only once. Later changes to left-ear values do not carry over to
-    ''' the right ear.
+    ''' these copy them. They copy only once. Later changes to left-ear values reach the right ear
+    ''' only where the setup copies them.
     ''' </summary>
     Public Shared RightEarSignalFrequency As Double = BMLD_1.LeftEarSignalFrequency                  ' BMLD2 500.0
     Public Shared RightEarInitialSignalLevel As Double = BMLD_1.LeftEarInitialSignalLevel

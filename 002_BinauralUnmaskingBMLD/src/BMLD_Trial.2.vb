@@ -61,6 +61,26 @@ Partial Public Class BMLD_Trial
         If MaskerTypeComboBox.SelectedIndex < 4 Then CType(sender, System.Windows.Forms.TextBox).ReadOnly = False
     End Sub
 
+    ' Under No, Npi and Nu a typed left-ear masker centre frequency or bandwidth is stored, the
+    ' spectrum level (or, in spectrum-level mode, the total level) is worked out again from it, and
+    ' the masker-type change carries the band and levels to the right ear.
+    Private Sub LeftEarMaskerBandTextBoxes_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftEarNBCentreFrequencyTextBox.MouseLeave, LeftEarNBBandwidthTextBox.MouseLeave
+        If MaskerTypeComboBox.SelectedIndex < 3 Then
+            Try
+                If sender Is LeftEarNBCentreFrequencyTextBox Then
+                    BMLD_1.LeftEarNBCentreFrequency = Convert.ToDouble(DalroLix.CheckForComas(LeftEarNBCentreFrequencyTextBox.Text))
+                Else
+                    BMLD_1.LeftEarNBBandwidth = Convert.ToDouble(DalroLix.CheckForComas(LeftEarNBBandwidthTextBox.Text))
+                End If
+            Catch
+                CType(sender, System.Windows.Forms.TextBox).Text = ""
+            End Try
+            LeftEarNoiseLevelTextBox_MouseLeave(sender, e)
+            LeftEarPSDTextBox_MouseLeave(sender, e)
+            MaskerTypeComboBox_SelectedIndexChanged(sender, e)
+        End If
+    End Sub
+
     ''' <summary>
     ''' This handler only acts when the level type is total level (index 0). Masker types 0 to 2
     ''' mirror the entry to both ears, while type 3 treats the ears differently.

@@ -94,6 +94,25 @@ Namespace BinauralUnmaskingBMLDTests
             Assert.Equal({"500", "200", "0", "55"}, File.ReadAllLines(Path.Combine(Program, "Input_data", "Ann", "Ann.in")).Skip(12).Take(4))
         End Sub
 
+        ''' <summary>So/No: a left-ear masker band typed after the level is saved for both ears, with the spectrum level
+        ''' of the typed band (65 dB over 100 Hz is 45 dB/Hz).</summary>
+        <Fact>
+        Public Sub TypedLeftEarMaskerBandIsSavedForBothEars()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Ann"
+                    Enter(setup.LeftEarNoiseLevelTextBox, "65")
+                    Enter(setup.LeftEarNBCentreFrequencyTextBox, "500")
+                    Enter(setup.LeftEarNBBandwidthTextBox, "100")
+                    setup.SaveInDtataButton.PerformClick()
+                End Sub, files:={Example("BMLDExampleSIM")})
+            Dim lines = File.ReadAllLines(Path.Combine(Program, "Input_data", "Ann", "Ann.in"))
+            Dim typed = {"500", "100", "0", "65", "45"}
+            Assert.Equal(typed.Concat(typed), lines.Skip(12).Take(5).Concat(lines.Skip(21).Take(5)))
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub LoadFillsTheSetupFromAnExample()
             Run(Sub()
@@ -256,6 +275,7 @@ Namespace BinauralUnmaskingBMLDTests
                     Next
                 End Sub, files:={Example("BMLDExampleFORNoise")})
         End Sub
+
     End Class
 
 End Namespace
