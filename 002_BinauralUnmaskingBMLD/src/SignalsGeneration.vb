@@ -612,7 +612,12 @@ Public Class SignalsGeneration
         ReDim N(SignalDurationPoints), N2(K)
         '/////////////////////////////////////////////////////////////////////////////////////////////////////
 
-        N = NoiseGeneration.GenerateBandNoise(BMLD_1.SamplingRate, BMLD_1.LeftEarNBCentreFrequency - 0.5 * BMLD_1.LeftEarNBBandwidth, BMLD_1.LeftEarNBCentreFrequency + 0.5 * BMLD_1.LeftEarNBBandwidth, SignalDurationPoints)
+        ' MaskerType 4 (right ear only) takes the right-ear band, as it takes the right-ear level below.
+        If BMLD_1.MaskerType = 4 Then
+            N = NoiseGeneration.GenerateBandNoise(BMLD_1.SamplingRate, BMLD_1.RightEarNBCentreFrequency - 0.5 * BMLD_1.RightEarNBBandwidth, BMLD_1.RightEarNBCentreFrequency + 0.5 * BMLD_1.RightEarNBBandwidth, SignalDurationPoints)
+        Else
+            N = NoiseGeneration.GenerateBandNoise(BMLD_1.SamplingRate, BMLD_1.LeftEarNBCentreFrequency - 0.5 * BMLD_1.LeftEarNBBandwidth, BMLD_1.LeftEarNBCentreFrequency + 0.5 * BMLD_1.LeftEarNBBandwidth, SignalDurationPoints)
+        End If
 
         DN = ExtraFunctions.Filtering(N, imp_resp_le)
 

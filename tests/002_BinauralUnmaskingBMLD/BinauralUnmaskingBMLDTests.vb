@@ -276,6 +276,37 @@ Namespace BinauralUnmaskingBMLDTests
                 End Sub, files:={Example("BMLDExampleFORNoise")})
         End Sub
 
+        ''' <summary>NmR: the right ear of the played sound holds the typed right-ear masker band (2000/400 Hz), not the
+        ''' left-ear one (1000/300 Hz).</summary>
+        <Fact>
+        Public Sub NmRPlaysTheTypedRightEarMaskerBand()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Ann"
+                    setup.MaskerTypeComboBox.SelectedIndex = 4
+                    Enter(setup.RightEarNBCentreFrequencyTextBox, "2000")
+                    Enter(setup.RightEarNBBandwidthTextBox, "400")
+                    setup.BMLDStartButton.PerformClick()
+                    Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                    Assert.True(WaitFor(Function() box.ResponseButton1.Enabled))
+                    Dim wav = File.ReadAllBytes(Path.Combine(Program, "#.wav"))
+                    Dim right = Enumerable.Range(0, (wav.Length - 44) \ 4).Select(Function(i) CDbl(BitConverter.ToInt16(wav, 46 + 4 * i))).ToArray()
+                    Dim power = Function(f As Double) As Double
+                                    Dim re As Double = 0, im As Double = 0
+                                    For n = 0 To right.Length - 1
+                                        re += right(n) * Math.Cos(2 * Math.PI * f * n / 48000)
+                                        im += right(n) * Math.Sin(2 * Math.PI * f * n / 48000)
+                                    Next
+                                    Return re * re + im * im
+                                End Function
+                    ' Energy within 100 Hz of a centre frequency, from the power every 10 Hz.
+                    Dim band = Function(centre As Double) Enumerable.Range(-10, 21).Sum(Function(k) power(centre + 10 * k))
+                    Dim at2000 = band(2000), at1000 = band(1000)
+                    Assert.True(at2000 > 100 * at1000, $"right ear: {at2000:E2} around 2000 Hz, {at1000:E2} around 1000 Hz")
+                End Sub, files:={Example("BMLDExampleSIM")})
+            Assert.Empty(Messages)
+        End Sub
     End Class
 
 End Namespace
