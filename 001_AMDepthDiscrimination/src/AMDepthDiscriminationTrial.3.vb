@@ -79,11 +79,12 @@ Partial Public Class AMDepthDiscriminationTrial
                 ' A character outside all of the accepted ranges, and not a space, is rejected.
                 If (Convert.ToInt16(Name(i)) < Asc("0") Or Convert.ToInt16(Name(i)) > Asc("9")) And _
                 (Convert.ToInt16(Name(i)) < Asc("A") Or Convert.ToInt16(Name(i)) > Asc("Z")) And _
-                (Convert.ToInt16(Name(i)) < Asc("a") Or Convert.ToInt16(Name(i)) > 123) And Not Convert.ToInt16(Name(i)) = Asc(" ") Then
+                (Convert.ToInt16(Name(i)) < Asc("a") Or Convert.ToInt16(Name(i)) > Asc("z")) And Not Convert.ToInt16(Name(i)) = Asc(" ") Then
                     MsgBox(Name(i) & "  -  invalid character in the name", , MainStartup.Msg)
                     ' Setting Text raises TextChanged again, so the shortened name is checked
                     ' anew.
-                    SubjectTextBox.Text = Name.Substring(0, Name.Length - 1)
+                    SubjectTextBox.Text = Name.Remove(i, 1)
+                    Exit For
                 Else
                     ' Subject is rewritten with the whole current name for each accepted
                     ' character.
