@@ -13,6 +13,7 @@ Partial Public Class AMDepthDiscriminationTrial
     Function InputDataValidation() As Boolean
 
 
+        Dim AMDepthMessageShown As Boolean = False
         Try
             ' Relative file names below resolve against TempDirectory. A missing calibration file
             ' keeps the previous value; a non-numeric one makes CDbl throw.
@@ -131,6 +132,7 @@ Partial Public Class AMDepthDiscriminationTrial
             ' than Base.
             If MainStartup.MaxLineAMModulationDepth <= MainStartup.BaseLineAMModulationDepth Then
                 MsgBox("Base-line AM depth must be smaller than the Max AM depth", MsgBoxStyle.OkOnly, MainStartup.Msg)
+                AMDepthMessageShown = True
                 Dim x As Double = Convert.ToDouble("")
             End If
 
@@ -172,7 +174,7 @@ Partial Public Class AMDepthDiscriminationTrial
             Return True
         Catch ex As Exception
             MsgBox("Some input data are missing or they are in wrong format !!!", MsgBoxStyle.OkOnly, MainStartup.Msg)
-            If MainStartup.MaxLineAMModulationDepth <= MainStartup.BaseLineAMModulationDepth Then
+            If Not AMDepthMessageShown AndAlso MainStartup.MaxLineAMModulationDepth <= MainStartup.BaseLineAMModulationDepth Then
                 MsgBox("Base-line AM depth must be smaller than the Max AM depth", MsgBoxStyle.OkOnly, MainStartup.Msg)
             Else
 
