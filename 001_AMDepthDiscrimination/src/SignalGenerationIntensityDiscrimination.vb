@@ -434,7 +434,7 @@ Public Class SignalGenerationIntensityDiscrimination
         'shaping the onset and offset of the signal by hanning 
         BandNoise1 = DalroLix.Hanning(MainStartup.SamplingRate, BandNoise1, Int(RiseFallTime * 2 * MainStartup.SamplingRate))
         '  change the level
-        difference = MainStartup.CurrentLevelDifference + 0.5
+        difference = MainStartup.CurrentLevelDifference * 0.5
         Call DalroLix.Normalize_RMS(BandNoise1, MainStartup.UZeroDigital * 10 ^ ((LEV + difference) / 20))
         Return BandNoise1
     End Function
@@ -453,7 +453,7 @@ Public Class SignalGenerationIntensityDiscrimination
         'shaping the onset and offset of the signal by hanning 
         BandNoise1 = DalroLix.Hanning(MainStartup.SamplingRate, BandNoise1, Int(RiseFallTime * 2 * MainStartup.SamplingRate))
         '  change the level
-        difference = MainStartup.CurrentLevelDifference - 0.5
+        difference = MainStartup.CurrentLevelDifference * 0.5
         DalroLix.Normalize_RMS(BandNoise1, MainStartup.UZeroDigital * 10 ^ ((LEV - difference) / 20))
         Return BandNoise1
     End Function
