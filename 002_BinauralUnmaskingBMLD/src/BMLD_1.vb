@@ -226,13 +226,13 @@ Public Class BMLD_1
         ' TempDirectory holds calib.txt, voltage.txt, Headphones.txt, VOL_SLIDERS.TXT,
         ' sound_24bit.wav and Resolution.txt, which are read or written below.
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS\Psychoacoustics\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -244,6 +244,7 @@ Public Class BMLD_1
         DalroLix.DecimalPointShapeChange()
         ' OSName must be set before SoundCardFinding, which branches on it.
         OperatingSystemDetection() ' Gets name and version of OS
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
 
         ' This needs OSName from OperatingSystemDetection. With more than one output, the result
@@ -322,11 +323,9 @@ Public Class BMLD_1
             ' the floored value, so it stays ahead of the reassignment below.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-(MaxLevelForSine / 20)))
 
-            ' This replaces the floored maximum with a rounded one. The limits above and
-            ' UZeroDigital keep the floored base, so MaxLevelForSine can end up 1 dB above it.
-            ' Example: 99.6 gives a floor of 99 for the limits, then MaxLevelForSine becomes 100.
-            ' Math.Round rounds halves to even, so 100.5 gives 100.
-            MaxLevelForSine = Math.Round(AA.LevelCalc(MeasuredVoltage), 0)
+            ' This sets the maximum again from the same floored level, so it matches the limits
+            ' above and UZeroDigital. Example: 99.6 gives 99.
+            MaxLevelForSine = Math.Floor(AA.LevelCalc(MeasuredVoltage))
 
             BMLDExperimentType = 1
 
@@ -456,7 +455,8 @@ Public Class BMLD_1
         If Not (OSName = "WIN-VISTA" Or OSName = "WIN7" Or OSName = "WINXP" Or OSName = "WIN2000" Or OSName = "WIN8.1" Or OSName = "WINDOWS 8" Or OSName = "WINDOWS 10" Or OSName = "WINDOWS 11") Then
             Dim Command As String = Me.ProductName & " software, version  " & Me.ProductVersion
             MsgBox(Command & ", has not been compiled for " & OperatingSystemFullName & ". " & vbNewLine & "You may use it with Windoes 8.1, Windows 8, Windows 7, Windows XP or Windows 2000. " & vbNewLine & "Application will exit now.", , Msg)
-            ' Close and Exit both return. The caller still goes on to the sound card search.
+            ' Close and Exit both return. The caller sees the empty OSName and stops before the
+            ' sound card search.
             Me.Close()
             Application.Exit()
         End If
@@ -524,7 +524,7 @@ Public Class BMLD_1
         BuffDesc.ControlPositionNotify = True
         BuffDesc.ControlVolume = True
         BuffDesc.CanGetCurrentPosition = True
-        Dim Sounds As Microsoft.DirectX.DirectSound.SecondaryBuffer
+        Dim Sounds As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
         Dim Linie() As String
 
         Try
@@ -550,6 +550,10 @@ Public Class BMLD_1
             SoundCardResolution = 16
             File.WriteAllLines(TempDirectory & "\Resolution.txt", Linie)
         End Try
+        If Not (Sounds Is Nothing) Then
+            Sounds.Dispose()
+        End If
+        Device.Dispose()
 
     End Sub
 
