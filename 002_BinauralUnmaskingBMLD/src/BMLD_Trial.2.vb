@@ -117,7 +117,7 @@ Partial Public Class BMLD_Trial
                         RightEarNoiseLevelTextBox.Text = DalroLix.CheckForComas(RightEarNoiseLevelTextBox.Text)
                         'If total level exists, then calculate level/spectrum level and print
 
-                        If BMLD_1.LeftEarNoiseLevel <> Nothing And BMLD_1.LeftEarNBBandwidth <> Nothing Then
+                        If BMLD_1.LeftEarNBBandwidth <> Nothing Then
                             ' Spectrum level equals total level minus 10*log10(bandwidth). For
                             ' example, 50 dB over 100 Hz gives 50 - 20 = 30.0 dB/Hz. The right ear
                             ' copies the left result, so both ears share one spectrum level.
@@ -163,7 +163,7 @@ Partial Public Class BMLD_Trial
                         RightEarNoiseLevelTextBox.Text = DalroLix.CheckForComas(RightEarNoiseLevelTextBox.Text)
                         LeftEarNoiseLevelTextBox.Refresh()
                         RightEarNoiseLevelTextBox.Refresh()
-                        If BMLD_1.LeftEarNoiseLevel <> Nothing And BMLD_1.LeftEarNBBandwidth <> Nothing Then
+                        If BMLD_1.LeftEarNBBandwidth <> Nothing Then
                             BMLD_1.LeftEarPSDofNoise = Round(BMLD_1.LeftEarNoiseLevel - 10 * Log10(BMLD_1.LeftEarNBBandwidth), 1)
                             BMLD_1.RightEarPSDofNoise = Round(BMLD_1.RightEarNoiseLevel - 10 * Log10(BMLD_1.RightEarNBBandwidth), 1)
                             LeftEarPSDTextBox.Text = Convert.ToString(BMLD_1.LeftEarPSDofNoise)
@@ -244,6 +244,7 @@ Partial Public Class BMLD_Trial
                         'MaxLevelForNoise is from spec of 56 dB SL at 1 kHz for headphones
 
                         TempNoiseLimiterMaxNB = Round(BMLD_1.MaxLevelForNoise - 10 * Log10(BMLD_1.NBBandwidth), 1) 'Condition for NB masker
+                        TempNoiseLimiterMinNB = Round(BMLD_1.MinLevelForNoise - 10 * Log10(BMLD_1.NBBandwidth), 1)
                         'Here NBbandwidth is bandwidth of NBmasker at 500 Hz or 2000 Hz center
 
                         If TempPSD > TempNoiseLimiterMaxNB Or TempPSD < TempNoiseLimiterMinNB Then    'Condition for NB masker
@@ -292,6 +293,7 @@ Partial Public Class BMLD_Trial
                         'MaxLevelForNoise is from spec of 56 dB SL at 1 kHz for headphones 
 
                         TempNoiseLimiterMaxLP = Round(BMLD_1.MaxLevelForNoise - 10 * Log10(BMLD_1.LeftEarNBBandwidth), 1)            'Condition for LP noise
+                        TempNoiseLimiterMinLP = Round(BMLD_1.MinLevelForNoise - 10 * Log10(BMLD_1.LeftEarNBBandwidth), 1)
 
                         If TempPSD > TempNoiseLimiterMaxLP Or TempPSD < TempNoiseLimiterMinLP Then   'Condition for NB masker and LP SL noise
                             LeftEarPSDTextBox.Text = ""
@@ -370,12 +372,12 @@ Partial Public Class BMLD_Trial
                 'Masker duration is given by user,masker duration textbox could be null,so if else is executed
                 '------------------
 
-                TempBMLDMaskerDuration = Convert.ToDouble(DalroLix.CheckForComas(MaskerDurationTextBox.Text))
                 'Temporally store a variable for masker duration text box that masker duration is checked for input condition
                 'Here tempbmlddruation is in ms as mask duration enterted by the user in ms
                 If BMLD_1.MaskingType = 0 Then
                     'For no mask
                     Try
+                        TempBMLDMaskerDuration = Convert.ToDouble(DalroLix.CheckForComas(MaskerDurationTextBox.Text))
                         'If signal duration text box is typed with a number, Then code is executed ahead
                         TempBMLDSignalDuration = Convert.ToDouble(DalroLix.CheckForComas(SignalDurationTextBox.Text))
 
