@@ -214,7 +214,7 @@ Partial Public Class BMLD_Trial
 
             ' These example subjects are refused so their files are never overwritten.
             ' DataHasBeenSaved stays False so that no save is assumed.
-            If fileName = "BMLDExampleSIM.in" Or fileName = "BMLDExampleFOR.in" Or fileName = "BMLDExampleBACK.in" Or fileName = "BMLDExampleSIMNoise.in" Or fileName = "BMLDExampleFORNoise.in" Or fileName = "BMLDExampleBACKNoise.in" Then
+            If fileName.Equals("BMLDExampleSIM.in", StringComparison.OrdinalIgnoreCase) Or fileName.Equals("BMLDExampleFOR.in", StringComparison.OrdinalIgnoreCase) Or fileName.Equals("BMLDExampleBACK.in", StringComparison.OrdinalIgnoreCase) Or fileName.Equals("BMLDExampleSIMNoise.in", StringComparison.OrdinalIgnoreCase) Or fileName.Equals("BMLDExampleFORNoise.in", StringComparison.OrdinalIgnoreCase) Or fileName.Equals("BMLDExampleBACKNoise.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & fileName & " is protected, ReadOnly file." & vbCrLf & "Choose any other name for subject to run experiment.")
                 BMLD_1.DataHasBeenSaved = False
             Else
@@ -388,7 +388,7 @@ Partial Public Class BMLD_Trial
                 ' NoOfTurnpointsComboBox_SelectedIndexChanged.
                 BMLD_1.TotalNofTurnpoints = 8 + 2 * NoOfTurnpointsComboBox.SelectedIndex
             Catch ex As Exception
-                If stemp <> "" Then MsgBox(stemp)
+                MsgBox("Some input data are missing or they are in wrong format !!!" & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, BMLD_1.Msg)
             End Try
 
         End If
