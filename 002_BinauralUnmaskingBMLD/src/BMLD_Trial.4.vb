@@ -350,13 +350,13 @@ Partial Public Class BMLD_Trial
         If MaskerTypeComboBox.SelectedIndex = 4 Then
             Try
                 RightEarNBBandwidth = Convert.ToDouble(DalroLix.CheckForComas(RightEarNBBandwidthTextBox.Text))
-                ' The band edges are taken around BMLD_1.LeftEarNBCentreFrequency. A centre of
+                ' The band edges are taken around BMLD_1.RightEarNBCentreFrequency. A centre of
                 ' 1000 Hz with a width of 400 Hz gives edges of 800 and 1200 Hz. The lower edge
                 ' must be above 0 and the upper edge at most SamplingRate / 2 - 1. The width
                 ' itself must be above 0.
                 If RightEarNBBandwidth <= 0 Or RightEarNBBandwidth > BMLD_1.SamplingRate / 2 - 1 Or _
-                            BMLD_1.LeftEarNBCentreFrequency + 0.5 * RightEarNBBandwidth > BMLD_1.SamplingRate / 2 - 1 Or _
-                            BMLD_1.LeftEarNBCentreFrequency - 0.5 * RightEarNBBandwidth <= 0 Then
+                            BMLD_1.RightEarNBCentreFrequency + 0.5 * RightEarNBBandwidth > BMLD_1.SamplingRate / 2 - 1 Or _
+                            BMLD_1.RightEarNBCentreFrequency - 0.5 * RightEarNBBandwidth <= 0 Then
                     RightEarNBBandwidthTextBox.Text = "  "
                     MsgBox("The highest frequency in the band is higher than half of sampling rate," + vbCr + _
                     "or the lowest one is less than zero!!!", , BMLD_1.Msg)
@@ -527,7 +527,7 @@ Partial Public Class BMLD_Trial
                         HelpLabel.Text = " Specify the bandwidth and its center frequency"
                     End If
                 Catch
-                    RightEarNoiseLevelTextBox.Text = ""
+                    RightEarPSDTextBox.Text = ""
                 End Try
             End If
         End If
