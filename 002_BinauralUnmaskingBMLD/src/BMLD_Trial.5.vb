@@ -90,13 +90,13 @@ Partial Public Class BMLD_Trial
                 ' (in case different SignalType was selected before)
                 RightEarSignalFrequency = 500
                 RightEarSignalFrequencyTextBox.Text = RightEarSignalFrequency.ToString
-                RightEarSignalFrequencyTextBox.ReadOnly = False
+                RightEarSignalFrequencyTextBox.ReadOnly = True
                 RightEarInitialSignalLevel = MinLevelForSine
                 RightEarSignalLevelTextBox.Text = RightEarInitialSignalLevel.ToString
-                RightEarSignalLevelTextBox.ReadOnly = False
+                RightEarSignalLevelTextBox.ReadOnly = True
                 RightEarSignalPhase = 0
                 RightEarSignalPhaseTextBox.Text = RightEarSignalPhase.ToString()
-                RightEarSignalPhaseTextBox.ReadOnly = False
+                RightEarSignalPhaseTextBox.ReadOnly = True
                 LeftEarSignalFrequencyTextBox.ReadOnly = False
                 LeftEarSignalLevelTextBox.ReadOnly = False
                 LeftEarSignalPhaseTextBox.ReadOnly = False
@@ -162,11 +162,13 @@ Partial Public Class BMLD_Trial
             End If
 
             If SignalTypeComboBox.SelectedIndex = 1 Then
+                SignalType = 1
                 LeftEarCFTextBox.ReadOnly = False
             End If
 
             If SignalTypeComboBox.SelectedIndex = 2 Then
                 'noiseband signal in the left ear only
+                SignalType = 3
                 LeftEarCFTextBox.ReadOnly = False
                 ' The silent right ear is held at MinLevelForNoise and locked, so only the left
                 ' starting level can be edited.
@@ -179,6 +181,7 @@ Partial Public Class BMLD_Trial
             ' SmR for noisebands copies the right-ear centre frequency and bandwidth to the left
             ' ear, locks them, and drops the left starting level to MinLevelForNoise.
             If SignalTypeComboBox.SelectedIndex = 3 Then
+                SignalType = 4
                 LeftEarCF = RightEarCF
                 LeftEarCFTextBox.Text = LeftEarCF.ToString
                 RightEarCFTextBox.Text = RightEarCF.ToString
@@ -220,7 +223,6 @@ Partial Public Class BMLD_Trial
                 RightEarSignalPhaseTextBox.Text = BMLD_1.RightEarSignalPhase.ToString()
             End If
         Catch
-            LeftEarSignalPhaseTextBox.Text = ""
             RightEarSignalPhaseTextBox.Text = ""
 
         End Try
@@ -340,6 +342,7 @@ Partial Public Class BMLD_Trial
             'left ear masker level is set to the minimum level for noise and its parameters are disabled,
             ' the right ear masker parameters are enabled
             RightEarNBCentreFrequencyTextBox.Enabled = True
+            RightEarNBCentreFrequencyTextBox.ReadOnly = False
             RightEarNoiseLevelTypeComboBox.Enabled = True
             RightEarNBBandwidthTextBox.ReadOnly = False
             ' Only one of level or PSD is editable, chosen by the current right level type: 0
@@ -437,9 +440,9 @@ Partial Public Class BMLD_Trial
 
         ' Both duration boxes must be filled before the delay can be checked, because its upper
         ' bound depends on them.
-        If MaskerDurationTextBox.Text <> "" And SignalDurationTextBox.Text <> "" Then
-            StartTime = Convert.ToDouble(DalroLix.CheckForComas(MaskerDurationTextBox.Text))
-            EndTime = Convert.ToDouble(DalroLix.CheckForComas(SignalDurationTextBox.Text))
+        If MaskerDurationTextBox.Text <> "" And SignalDurationTextBox.Text <> "" _
+            And Double.TryParse(DalroLix.CheckForComas(MaskerDurationTextBox.Text), StartTime) _
+            And Double.TryParse(DalroLix.CheckForComas(SignalDurationTextBox.Text), EndTime) Then
             If StartTime <> EndTime Then 'Forward and backward masking are allowed when SignalDurationText.text<>maskerdurationtext.text
 
                 ' If the signal is longer than the masker, this bound is negative, so every entry
