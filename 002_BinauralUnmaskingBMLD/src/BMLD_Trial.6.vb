@@ -215,15 +215,17 @@ Partial Public Class BMLD_Trial
     ''' </summary>
     Private Sub RightEarCFTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightEarCFTextBox.MouseLeave
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
-            If SignalTypeComboBox.SelectedIndex = 0 Or _
-               SignalTypeComboBox.SelectedIndex = 1 Or _
-               SignalTypeComboBox.SelectedIndex = 2 Then
+            If ProbeTypeComboBox.SelectedIndex = 0 Or _
+               ProbeTypeComboBox.SelectedIndex = 1 Or _
+               ProbeTypeComboBox.SelectedIndex = 2 Or _
+               ProbeTypeComboBox.SelectedIndex = 3 Or _
+               ProbeTypeComboBox.SelectedIndex = 4 Then
                 Me.RightEarCFTextBox.ReadOnly = True
             End If
         End If
 
         If ToneOrNoisebandAsSignalComboBox.SelectedIndex = 1 Then 'Noiseband As signal
-            If SignalTypeComboBox.SelectedIndex = 3 Then
+            If ProbeTypeComboBox.SelectedIndex = 5 Then
                 Me.RightEarCFTextBox.ReadOnly = False
                 Try
                     Dim Freq As Double
@@ -249,8 +251,8 @@ Partial Public Class BMLD_Trial
                         End If
                     End If
                 Catch
-                    Me.LeftEarNBCentreFrequencyTextBox.Text = ""
-                    Me.RightEarNBCentreFrequencyTextBox.Text = ""
+                    Me.LeftEarCFTextBox.Text = ""
+                    Me.RightEarCFTextBox.Text = ""
                 End Try
             End If
         End If
@@ -350,8 +352,8 @@ Partial Public Class BMLD_Trial
 
                     End If
                 Catch
-                    Me.LeftEarNBBandwidthTextBox.Text = ""
-                    Me.RightEarNBBandwidthTextBox.Text = ""
+                    Me.LeftEarSignalBandwidthTextBox.Text = ""
+                    Me.RightEarSignalBandwidthTextBox.Text = ""
                 End Try
 
                 Me.LeftEarNBBandwidthTextBox.BackColor = SystemColors.Control
@@ -433,8 +435,8 @@ Partial Public Class BMLD_Trial
 
                     End If
                 Catch
-                    Me.LeftEarNBBandwidthTextBox.Text = ""
-                    Me.RightEarNBBandwidthTextBox.Text = ""
+                    Me.LeftEarSignalBandwidthTextBox.Text = ""
+                    Me.RightEarSignalBandwidthTextBox.Text = ""
                 End Try
                 Me.LeftEarNBBandwidthTextBox.BackColor = SystemColors.Control
                 Me.RightEarNBBandwidthTextBox.BackColor = SystemColors.Control
@@ -486,9 +488,9 @@ Partial Public Class BMLD_Trial
                         'variable left and right ears have the same value; the variable equal to this in the left ear
                         BMLD_1.StartingNoisebanLevelRE = Mylevel
                         'the user interface shows the same value for the right level
-                        StartingNoisebanLevelRETextBox.ReadOnly = True
-                        Me.StartingNoisebanLevelRETextBox.Text = My.Forms.DalroLix.CheckForComas(BMLD_1.StartingNoisebanLevelRE.ToString)
                         StartingNoisebanLevelRETextBox.ReadOnly = False
+                        Me.StartingNoisebanLevelRETextBox.Text = My.Forms.DalroLix.CheckForComas(BMLD_1.StartingNoisebanLevelRE.ToString)
+                        StartingNoisebanLevelRETextBox.ReadOnly = True
                     End If
 
                     ' Probe type 4 drives only the left ear; the right ear is held at
