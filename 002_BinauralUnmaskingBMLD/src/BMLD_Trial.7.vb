@@ -19,17 +19,18 @@ Partial Public Class BMLD_Trial
             LeftEarSignalBandwidthTextBox.ReadOnly = False
             StartingNoisebanLevelLETextBox.ReadOnly = False
 
-            BMLD_1.LeftEarCF = System.Convert.ToDouble(LeftEarCFTextBox.Text)
+            Dim ParsedValue As Double
+            If Double.TryParse(DalroLix.CheckForComas(LeftEarCFTextBox.Text), ParsedValue) Then BMLD_1.LeftEarCF = ParsedValue
             BMLD_1.RightEarCF = BMLD_1.LeftEarCF
             RightEarCFTextBox.Text = BMLD_1.RightEarCF.ToString()
             RightEarCFTextBox.ReadOnly = True
 
-            BMLD_1.LeftEarSignalBandwidth = System.Convert.ToDouble(LeftEarSignalBandwidthTextBox.Text)
+            If Double.TryParse(DalroLix.CheckForComas(LeftEarSignalBandwidthTextBox.Text), ParsedValue) Then BMLD_1.LeftEarSignalBandwidth = ParsedValue
             BMLD_1.RightEarSignalBandwidth = BMLD_1.LeftEarSignalBandwidth
             RightEarSignalBandwidthTextBox.Text = BMLD_1.RightEarSignalBandwidth.ToString()
             RightEarSignalBandwidthTextBox.ReadOnly = True
 
-            BMLD_1.StartingNoisebanLevelLE = System.Convert.ToDouble(StartingNoisebanLevelLETextBox.Text)
+            If Double.TryParse(DalroLix.CheckForComas(StartingNoisebanLevelLETextBox.Text), ParsedValue) Then BMLD_1.StartingNoisebanLevelLE = ParsedValue
             BMLD_1.StartingNoisebanLevelRE = BMLD_1.StartingNoisebanLevelLE
             StartingNoisebanLevelRETextBox.Text = BMLD_1.StartingNoisebanLevelRE.ToString()
             StartingNoisebanLevelRETextBox.ReadOnly = True
@@ -81,6 +82,9 @@ Partial Public Class BMLD_Trial
 
             LeftEarCFTextBox.ReadOnly = True
             LeftEarSignalBandwidthTextBox.ReadOnly = True
+            RightEarCFTextBox.ReadOnly = False
+            RightEarSignalBandwidthTextBox.ReadOnly = False
+            StartingNoisebanLevelRETextBox.ReadOnly = False
             MicroSecondsTextBox.Visible = False : MicroSecLabel.Visible = False
             ByLabel.Visible = False
         End If
