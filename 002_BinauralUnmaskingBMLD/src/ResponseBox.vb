@@ -200,6 +200,7 @@ Public Class ResponseBox
             Application.DoEvents()
 
             If BMLD_1.SoundCardResolution = 16 Then
+                ReleaseSound()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
                 ' Priority level needs a window handle, which ties the device to this form.
                 ' GlobalFocus and StickyFocus keep the 16-bit buffer audible while another window
@@ -221,6 +222,7 @@ Public Class ResponseBox
             End If
             If BMLD_1.SoundCardResolution = 24 Then
                 System.IO.Directory.SetCurrentDirectory(BMLD_1.ApplicationRootDirectory)
+                ReleaseSound()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BuffDesc As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -672,6 +674,7 @@ Public Class ResponseBox
             If DalroLix.FindMax(Poziomy_DCJM) > 1 Then
                 MsgBox("Levels are too high")
                 StopButton.PerformClick()
+                Exit Sub
             End If
         End If
 
@@ -701,6 +704,7 @@ Public Class ResponseBox
             Application.DoEvents()
 
             If BMLD_1.SoundCardResolution = 16 Then
+                ReleaseSound()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BuffDesc As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -720,6 +724,7 @@ Public Class ResponseBox
             If BMLD_1.SoundCardResolution = 24 Then
                 System.IO.Directory.SetCurrentDirectory(BMLD_1.ApplicationRootDirectory)
                 Me.Refresh()
+                ReleaseSound()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BuffDesc As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -906,6 +911,11 @@ Public Class ResponseBox
         Dim ResultForm As New FinalRes
         Me.Close()
         ResultForm.Show()
+    End Sub
+
+    Private Sub ReleaseSound()
+        If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+        If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
     End Sub
 
 
