@@ -217,8 +217,8 @@ Public Class ResponseBox_3AFC
         End If
 
         ' The code treats 1 as the sample limit. A higher peak aborts the run through the Stop
-        ' button path before any file is written. Only MaskerSource is checked.
-        If DalroLix.FindMax((MaskerSource)) > 1 Then
+        ' button path before any file is written. Both channel arrays are checked.
+        If DalroLix.FindMax((MaskerSource)) > 1 OrElse DalroLix.FindMax((Noiseoutput2)) > 1 Then
             MsgBox("Levels are too high")
             Me.StopButton.PerformClick()
         Else
@@ -250,6 +250,8 @@ Public Class ResponseBox_3AFC
                 ' SoundDevice is declared As Object, so these calls are bound at run time.
                 ' DirectSound needs the cooperative level set on a window handle before the buffer
                 ' plays.
+                If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
 
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
@@ -282,6 +284,8 @@ Public Class ResponseBox_3AFC
 
                 Directory.SetCurrentDirectory(BMLD_1.ApplicationRootDirectory)
 
+                If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device
 
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
@@ -349,7 +353,7 @@ Public Class ResponseBox_3AFC
                 ' stimulus, gap, stimulus, and light the matching button in blue. Each boundary is
                 ' pulled 50 ms early. Example with MaskingType 0, a 300 ms stimulus and a 500 ms
                 ' gap: the sounds span 0-0.3, 0.8-1.1 and 1.6-1.9 s, and button 1 is lit up to
-                ' 0.25 s, button 2 from 0.75 to 1.05 s and button 3 from 1.5 to 1.85 s. The loops
+                ' 0.25 s, button 2 from 0.75 to 1.05 s and button 3 from 1.55 to 1.85 s. The loops
                 ' only call Refresh, so the form takes no input until playback ends.
                 While ((PositionMarker < (Resolution * BMLD_1.SamplingRate) * (StimulusDuration - 0.05)) And (PositionMarker > 0))
 
@@ -411,7 +415,7 @@ Public Class ResponseBox_3AFC
 
                 End While
 
-                While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * ((BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * 2 * ((BMLD_1.BMLDisi / 1000) + StimulusDuration - 0.05)))
+                While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * ((BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)))
 
                     If BMLD_1.SoundCardResolution = 16 Then
                         PositionMarker = SignalBuffer.WritePosition
@@ -432,7 +436,7 @@ Public Class ResponseBox_3AFC
 
                 End While
 
-                While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * 2 * ((BMLD_1.BMLDisi / 1000) + StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 3 * StimulusDuration - 0.05)))
+                While ((PositionMarker >= (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 3 * StimulusDuration - 0.05)))
 
                     If BMLD_1.SoundCardResolution = 16 Then
                         PositionMarker = SignalBuffer.WritePosition
@@ -968,7 +972,7 @@ Public Class ResponseBox_3AFC
                 End If
             End If
 
-            If DalroLix.FindMax((Noiseoutput)) > 1 Then
+            If DalroLix.FindMax((Noiseoutput)) > 1 OrElse DalroLix.FindMax((Noiseoutput2)) > 1 Then
                 MsgBox("Levels are too high")
                 Me.StopButton.PerformClick()
 
@@ -995,6 +999,8 @@ Public Class ResponseBox_3AFC
                 Application.DoEvents()
 
                 If BMLD_1.SoundCardResolution = 16 Then
+                    If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                    If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                     SoundDevice = New Microsoft.DirectX.DirectSound.Device
 
                     SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
@@ -1023,6 +1029,8 @@ Public Class ResponseBox_3AFC
                     Directory.SetCurrentDirectory(BMLD_1.ApplicationRootDirectory)
                     Refresh()
 
+                    If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                    If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                     SoundDevice = New Microsoft.DirectX.DirectSound.Device
 
                     SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
@@ -1142,7 +1150,7 @@ Public Class ResponseBox_3AFC
 
                     End While
 
-                    While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * ((BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * 2 * ((BMLD_1.BMLDisi / 1000) + StimulusDuration - 0.05)))
+                    While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * ((BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)))
 
                         If BMLD_1.SoundCardResolution = 16 Then
                             PositionMarker = SignalBuffer.WritePosition
@@ -1162,7 +1170,7 @@ Public Class ResponseBox_3AFC
 
                     End While
 
-                    While ((PositionMarker > (Resolution * BMLD_1.SamplingRate) * 2 * ((BMLD_1.BMLDisi / 1000) + StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 3 * StimulusDuration - 0.05)))
+                    While ((PositionMarker >= (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 2 * StimulusDuration - 0.05)) And (PositionMarker < (Resolution * BMLD_1.SamplingRate) * ((2 * BMLD_1.BMLDisi / 1000) + 3 * StimulusDuration - 0.05)))
 
                         If BMLD_1.SoundCardResolution = 16 Then
                             PositionMarker = SignalBuffer.WritePosition
@@ -1318,6 +1326,7 @@ Public Class ResponseBox_3AFC
 
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
 
                 ' This is the same InitialPairs count the click handlers use, so button and keypad
                 ' answers can be mixed.
@@ -1370,6 +1379,7 @@ Public Class ResponseBox_3AFC
 
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
 
                 If BMLD_1.SignalInterval = 2 Then
 
@@ -1421,6 +1431,7 @@ Public Class ResponseBox_3AFC
 
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
 
                 If BMLD_1.SignalInterval = 3 Then
 
