@@ -172,7 +172,7 @@ Public Class SignalsGeneration
                 ' N_LEsample for the left ear.
                 For I = SignalDurationPoints + 1 To SignalDurationPoints + SIGNAL_LE.Length - 1
                     SIGNAL_LE2(I + N_LEsample - 1) = SIGNAL_LE(I - SignalDurationPoints)
-                    SIGNAL_RE2(I + N_REsample - 1) = SIGNAL_RE(I - SignalDurationPoints)
+                    If I + N_REsample - 1 < SIGNAL_RE2.Length Then SIGNAL_RE2(I + N_REsample - 1) = SIGNAL_RE(I - SignalDurationPoints)
                 Next
             End If
             ' NOISE_SIGNAL is cleared again before copying. Rows 1 and 2 carry left and right; row
@@ -292,7 +292,7 @@ Public Class SignalsGeneration
                 Next
                 For I = 1 To SIGNAL_LE.Length - 2
                     SIGNAL_LE2(2 * SignalDurationPoints + I + distance_between_maskerstart_and_signalstart_LEsample) = SIGNAL_LE(I)
-                    SIGNAL_RE2(2 * SignalDurationPoints + I + distance_between_maskerstart_and_signalstart_REsample) = SIGNAL_RE(I)
+                    If 2 * SignalDurationPoints + I + distance_between_maskerstart_and_signalstart_REsample < SIGNAL_RE2.Length Then SIGNAL_RE2(2 * SignalDurationPoints + I + distance_between_maskerstart_and_signalstart_REsample) = SIGNAL_RE(I)
                 Next
             End If
 
@@ -867,10 +867,10 @@ Public Class SignalsGeneration
         Dim I, N_LEsample, N_REsample, Trailing_LE_after_Signal, Trailing_LE_after_Signal2, Trailing_RE_after_Signal, Trailing_RE_after_Signal2, Trailing_After_ODD_INTERVAL_LE, Trailing_After_ODD_INTERVAL_RE As Integer
         NoiseGeneration = New NoiseGeneration
         If BMLD_1.Method = "2 AFC" Then
-            ReDim NB_noise_LE2(0 To CInt(Int((2 * (BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000) + BMLD_1.BMLDisi) * BMLD_1.SamplingRate))), _
-                                NB_noise_RE2(0 To CInt(Int((2 * (BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000) + BMLD_1.BMLDisi) * BMLD_1.SamplingRate)))
+            ReDim NB_noise_LE2(0 To CInt(Int((2 * (BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000) + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate))), _
+                                NB_noise_RE2(0 To CInt(Int((2 * (BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000) + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate)))
 
-            maskerend_longerthantarget = CInt(Int((BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000 + BMLD_1.BMLDisi) * BMLD_1.SamplingRate))
+            maskerend_longerthantarget = CInt(Int((BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.DeltaT / 1000 + BMLD_1.ProbeDuration / 1000 + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate))
 
             ReDim NARROW_BAND_NOISE(0 To CInt(Int(BMLD_1.BMLDSignalDuration / 1000 * BMLD_1.SamplingRate)))
 
@@ -908,12 +908,12 @@ Public Class SignalsGeneration
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
                     NB_noise_RE2(I) = 0
                 Next
-                For I = NARROW_BAND_NOISE.Length To CInt(NARROW_BAND_NOISE.Length + Int(BMLD_1.BMLDisi * BMLD_1.SamplingRate) - 1)
+                For I = NARROW_BAND_NOISE.Length To CInt(NARROW_BAND_NOISE.Length + Int(BMLD_1.BMLDisi / 1000 * BMLD_1.SamplingRate) - 1)
                     NB_noise_LE2(I) = 0
                     NB_noise_RE2(I) = 0
                 Next
                 ' The second masker's start is recomputed from the token length plus the gap.
-                maskerend_longerthantarget = CInt(NARROW_BAND_NOISE.Length + Int(BMLD_1.BMLDisi * BMLD_1.SamplingRate))
+                maskerend_longerthantarget = CInt(NARROW_BAND_NOISE.Length + Int(BMLD_1.BMLDisi / 1000 * BMLD_1.SamplingRate))
 
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = maskerend_longerthantarget + 1 To maskerend_longerthantarget + NARROW_BAND_NOISE.Length - 1
