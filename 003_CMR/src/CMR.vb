@@ -93,7 +93,7 @@ Public Class CMR
     ''' that moment (0) and does not follow later changes.
     ''' </summary>
     Public Shared SignalDuration As Double = SignalDuration_MS / 1000
-    Public Shared isi_MS As Double = 300.0 / 1000 ' 300 ms 
+    Public Shared isi_MS As Double = 300.0 ' 300 ms 
     Public Shared isi As Double = isi_MS / 1000.0
     Public Shared Subject As String = "MrExample"
     Public Shared OSName As String = ""
@@ -447,10 +447,11 @@ Public Class CMR
         MyBufferDescription.ControlPositionNotify = True
         MyBufferDescription.ControlVolume = True
         MyBufferDescription.CanGetCurrentPosition = True
+        Dim myTestBuffer As SecondaryBuffer = Nothing
         Try
             ' Any exception here, including a missing or unplayable sound_24bit.wav, is taken to
             ' mean a 16-bit card.
-            Dim myTestBuffer As New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", MyBufferDescription, MyDevice)
+            myTestBuffer = New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", MyBufferDescription, MyDevice)
             ' DirectSound volume is in hundredths of a decibel, so -9999 is almost full
             ' attenuation and the test playback is near silent.
             myTestBuffer.Volume = -9999
@@ -468,6 +469,12 @@ Public Class CMR
             ResolutionString(0) = "16"
             SoundCardResolution = 16
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionString)
+        Finally
+            If myTestBuffer IsNot Nothing Then
+                myTestBuffer.Stop()
+                myTestBuffer.Dispose()
+            End If
+            MyDevice.Dispose()
         End Try
 
     End Sub
