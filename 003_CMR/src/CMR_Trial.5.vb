@@ -187,6 +187,7 @@ Partial Public Class CMR_Trial
     Private Sub ModulatorBandwidthTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ModulatorBandwidthTextBox.MouseLeave
         Dim BNNMod As Double
 
+        HelpLabel.Text = ""
 
         Try
             BNNMod = Convert.ToDouble(DalroLix.CheckForComas(Me.ModulatorBandwidthTextBox.Text))
