@@ -184,7 +184,7 @@ Public Class LNN
     End Function
 
     Public Function LNN_GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
-        Dim SamplingFrequencyNyquist As Double = SamplingRate / 2
+        Dim SamplingFrequencyNyquist As Double = SpmlingRate / 2
         ' An out-of-range cutoff only shows a message; generation continues.
         If ((LFrequency < 1) Or (HFrequency >= SamplingFrequencyNyquist)) Then
             MsgBox("Low cutoff frequency should be greater than 0 Hz and high cutoff frequency should be less than " & Convert.ToString(SamplingFrequencyNyquist - 1) & " Hz.", 0, "CMR warning message")
