@@ -762,17 +762,17 @@ Public Class SignalGeneration
                     WaveFileNarrowBandNoise_CH2(i) = 0
                 Next
 
-                For i = NarrowBandNoise.Length To NarrowBandNoise.Length + Int(CMR.isi * CMR.SamplingRate) - 1
+                For i = NarrowBandNoise.Length To InterVal1EndSample
                     'zero signal during interval 1
                     CouplerNarrowBandNoise(i) = 0
                     WaveFileNarrowBandNoise_CH2(i) = 0
                 Next
 
-                ' In this branch the second interval starts right after the first masker plus the
-                ' inter-stimulus gap, with no probe slot. The second masker therefore begins
-                ' DeltaT + ProbeDuration earlier than when XXX is 1, and the spare samples at the
-                ' end of the buffer are filled with zeros.
-                InterVal1EndSample = NarrowBandNoise.Length + Int(CMR.isi * CMR.SamplingRate)
+                ' In this branch the second interval starts at the same sample as when XXX is 1,
+                ' after the first masker, an empty probe slot and the inter-stimulus gap. The
+                ' trailing zero of the probe block is not copied if it would fall past the end of
+                ' the buffer, and any spare samples at the end are filled with zeros.
+                InterVal1EndSample = Int((CMR.SignalDuration + CMR.DeltaT / 1000 + CMR.ProbeDuration / 1000 + CMR.isi) * CMR.SamplingRate)
                 NarrowBandNoise = NarrowBandNoiseAM(0, 0)
                 'interval2, NB masking noise
                 For i = InterVal1EndSample + 1 To InterVal1EndSample + NarrowBandNoise.Length - 1
@@ -780,7 +780,7 @@ Public Class SignalGeneration
                     WaveFileNarrowBandNoise_CH2(i) = 0
                 Next
 
-                For i = (InterVal1EndSample + NarrowBandNoise.Length) To (InterVal1EndSample + NarrowBandNoise.Length + CouplerProbeAndGap.Length - 1)
+                For i = (InterVal1EndSample + NarrowBandNoise.Length) To Math.Min(InterVal1EndSample + NarrowBandNoise.Length + CouplerProbeAndGap.Length - 1, CouplerNarrowBandNoise.Length - 1)
                     CouplerNarrowBandNoise(i) = CouplerProbeAndGap(i - InterVal1EndSample - NarrowBandNoise.Length)
                     WaveFileNarrowBandNoise_CH2(i) = 0
                 Next
