@@ -112,10 +112,11 @@ Partial Public Class FMDepthDiscriminationTrial
 
                 If invalidcharacter Then
                     MsgBox(TextToVerify.Chars(count) & "  -  invalid character in the name", , MainStartup.Msg)
-                    ' This drops the last character. Setting Text raises TextChanged again, so the
-                    ' shortened text is checked again, and trimming repeats until no invalid code
+                    ' This drops the invalid character. Setting Text raises TextChanged again, so the
+                    ' shortened text is checked again, and removal repeats until no invalid code
                     ' is left.
-                    SubjectTextBox.Text = TextToVerify.Substring(0, TextToVerify.Length - 1)
+                    SubjectTextBox.Text = TextToVerify.Remove(count, 1)
+                    Exit For
                 Else : MainStartup.Subject = TextToVerify
                 End If
             Next
