@@ -631,6 +631,7 @@ Public Class FreqSelMain
             FileWriter24(0) = "24"
             SoundCardResolution = 24
             File.WriteAllLines(TempDirectory & "\Resolution.txt", FileWriter24)
+            Buffer24.Dispose()
             '
         Catch
             ReDim FileWriter16(1)
@@ -639,6 +640,8 @@ Public Class FreqSelMain
             ' If TempDirectory does not exist, this write throws outside the Try.
             File.WriteAllLines(TempDirectory & "\Resolution.txt", FileWriter16)
             '
+        Finally
+            Device24.Dispose()
         End Try
         '
     End Sub
