@@ -43,18 +43,19 @@ Partial Public Class PattersonMethodTrial
         Try
             Dim name As String = SubjectTextBox.Text
             Dim i As Integer
-            ' Only character codes 48–57, 65–90, 97–123 and 32 (space) pass. The help text
+            ' Only character codes 48–57, 65–90, 97–122 and 32 (space) pass. The help text
             ' explains why: the subject name is used to create the input and output files.
             For i = 0 To name.Length - 1
                 If (Convert.ToInt16(name(i)) < 48 Or Convert.ToInt16(name(i)) > 57) _
                   And (Convert.ToInt16(name(i)) < 65 Or Convert.ToInt16(name(i)) > 90) _
-                  And (Convert.ToInt16(name(i)) < 97 Or Convert.ToInt16(name(i)) > 123) _
+                  And (Convert.ToInt16(name(i)) < 97 Or Convert.ToInt16(name(i)) > 122) _
                   And Not (Convert.ToInt16(name(i)) = 32) Then
                     MsgBox(name(i) & "  -  invalid character in the name", , FreqSelMain.Msg)
-                    ' A rejected character drops the last character of the text, not the character
-                    ' found. Assigning Text raises TextChanged again, so the shorter text is
-                    ' checked again before this loop goes on.
-                    SubjectTextBox.Text = name.Substring(0, name.Length - 1)
+                    ' A rejected character is removed from the text where it was found.
+                    ' Assigning Text raises TextChanged again, so the shorter text is
+                    ' checked again and this loop stops.
+                    SubjectTextBox.Text = name.Remove(i, 1)
+                    Exit For
                 Else
                     FreqSelMain.Subject = name
                 End If
