@@ -122,10 +122,10 @@ Partial Public Class PattersonMethodTrial
 
 
             Dim filename As String = FreqSelMain.Subject & ".in"
-            ' The comparison is case-sensitive, so only the exact name "Example.in" is refused. A
+            ' The comparison ignores letter case, so "Example.in" in any casing is refused. A
             ' refusal leaves DataHasBeenSaved False, which keeps StartButton_Click from opening a
             ' response box.
-            If filename = "Example.in" Then
+            If String.Equals(filename, "Example.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & filename & " is protected, ReadOnly file." & vbCrLf & "Choose any other name for subject to run experiment.")
                 FreqSelMain.DataHasBeenSaved = False
             Else
