@@ -7,7 +7,9 @@ Partial Public Class PattersonMethodTrial
         ' Index 1 checks a spectrum level (PSD) and index 0 checks a total level. Nothing is
         ' checked until both the bandwidth box and its level box hold text.
         If NoiseLevelSpecificationComboBox.SelectedIndex = 1 And (LowerBandwidthLevelTextBox.Text <> "") And (LowerBandwidthTextBox.Text <> "") Then
-            FreqSelMain.LowerBandwidth = Convert.ToDouble(LowerBandwidthTextBox.Text)
+            Dim bw As Double
+            If Not Double.TryParse(LowerBandwidthTextBox.Text, bw) Then Exit Sub
+            FreqSelMain.LowerBandwidth = bw
             ' The bandwidth must be above 0 before Log10 is taken. Log10 returns negative infinity
             ' for 0 and NaN for a negative value.
             If FreqSelMain.LowerBandwidth > 0 Then
@@ -32,7 +34,9 @@ Partial Public Class PattersonMethodTrial
 
         If NoiseLevelSpecificationComboBox.SelectedIndex = 0 And (LowerBandwidthLevelTextBox.Text <> "") And (LowerBandwidthTextBox.Text <> "") Then
             Dim ss As Double = FreqSelMain.MaxLevelForNoise
-            FreqSelMain.LowerBandwidth = Convert.ToDouble(LowerBandwidthTextBox.Text)
+            Dim bw As Double
+            If Not Double.TryParse(LowerBandwidthTextBox.Text, bw) Then Exit Sub
+            FreqSelMain.LowerBandwidth = bw
             If FreqSelMain.LowerBandwidth > 0 Then
                 ' In total-level mode the limit does not depend on bandwidth. A violation here
                 ' clears the level box, not the bandwidth box.
@@ -54,7 +58,9 @@ Partial Public Class PattersonMethodTrial
         ' The rules match the lower band. Index 1 limits the spectrum level by bandwidth, index 0
         ' limits the total level, and nothing is checked until both boxes are filled.
         If NoiseLevelSpecificationComboBox.SelectedIndex = 1 And (UpperBandwidthLevelTextBox.Text <> "") And (UpperBandwidthTextBox.Text <> "") Then
-            FreqSelMain.UpperBandwidth = Convert.ToDouble(UpperBandwidthTextBox.Text)
+            Dim bw As Double
+            If Not Double.TryParse(UpperBandwidthTextBox.Text, bw) Then Exit Sub
+            FreqSelMain.UpperBandwidth = bw
 
             If FreqSelMain.UpperBandwidth > 0 Then
                 Dim ss As Double = FreqSelMain.MaxLevelForNoise - (10 * Log10(FreqSelMain.UpperBandwidth))
@@ -71,7 +77,9 @@ Partial Public Class PattersonMethodTrial
         End If
         If NoiseLevelSpecificationComboBox.SelectedIndex = 0 And (UpperBandwidthLevelTextBox.Text <> "") And (UpperBandwidthTextBox.Text <> "") Then
             Dim ss As Double = FreqSelMain.MaxLevelForNoise
-            FreqSelMain.UpperBandwidth = Convert.ToDouble(UpperBandwidthTextBox.Text)
+            Dim bw As Double
+            If Not Double.TryParse(UpperBandwidthTextBox.Text, bw) Then Exit Sub
+            FreqSelMain.UpperBandwidth = bw
             If FreqSelMain.UpperBandwidth > 0 Then
                 If FreqSelMain.UpperBandwidthLevel > ss Then
                     MsgBox("Band is too wide or its total level too high.")
