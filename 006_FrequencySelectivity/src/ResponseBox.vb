@@ -110,6 +110,11 @@ Public Class ResponseBox
         PattersonMethodTrial.Enabled = True
     End Sub
 
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
+    End Sub
+
     Public Sub FiveInitials()
         Dim SIG As New SignalGenerationIntensityDiscrimination
         ' Rnd() is in [0, 1), so this yields 1 or 2 with equal chance.
@@ -137,6 +142,7 @@ Public Class ResponseBox
         StimulusFileName = "#.wav"
         Call System.Windows.Forms.Application.DoEvents()
         If FreqSelMain.SoundCardResolution = 16 Then
+            ReleaseSound()
             SoundDevice = New Device()
             ' DirectSound needs a cooperative level on the device before buffers are created on
             ' it.
@@ -156,6 +162,7 @@ Public Class ResponseBox
         End If
         If FreqSelMain.SoundCardResolution = 24 Then
             System.IO.Directory.SetCurrentDirectory(FreqSelMain.ApplicationRootDirectory)
+            ReleaseSound()
             SoundDevice = New Device()
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim SoundBuffer24 As New BufferDescription()
@@ -502,6 +509,7 @@ Public Class ResponseBox
             ' This branch creates the buffer from the relative name before setting the directory,
             ' so it relies on the current directory already being the root.
             If FreqSelMain.SoundCardResolution = 16 Then
+                ReleaseSound()
                 SoundDevice = New Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim SoundBuffer16 As New BufferDescription()
@@ -520,6 +528,7 @@ Public Class ResponseBox
             If FreqSelMain.SoundCardResolution = 24 Then
                 System.IO.Directory.SetCurrentDirectory(FreqSelMain.ApplicationRootDirectory)
                 Me.Refresh()
+                ReleaseSound()
                 SoundDevice = New Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
 
