@@ -159,6 +159,8 @@ Public Class ResponseBox_3AFC
         Application.DoEvents()
         If FreqSelMain.SoundCardResolution = 16 Then
             'OFFICJALNIE 16 BITOW
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+            SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim desc As New BufferDescription()
@@ -184,6 +186,8 @@ Public Class ResponseBox_3AFC
         If FreqSelMain.SoundCardResolution = 24 Then
 
             System.IO.Directory.SetCurrentDirectory(FreqSelMain.ApplicationRootDirectory)
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+            SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim desc As New BufferDescription()
@@ -585,6 +589,8 @@ Public Class ResponseBox_3AFC
             If FreqSelMain.SoundCardResolution = 16 Then
 
                 'OFFICJALNIE 16 BITOW
+                If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+                SoundDevice.Dispose()
                 SoundDevice = New Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim desc As New BufferDescription()
@@ -609,6 +615,8 @@ Public Class ResponseBox_3AFC
             If FreqSelMain.SoundCardResolution = 24 Then
                 System.IO.Directory.SetCurrentDirectory(FreqSelMain.ApplicationRootDirectory)
                 Me.Refresh()
+                If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+                SoundDevice.Dispose()
                 SoundDevice = New Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim desc As New BufferDescription()
@@ -788,6 +796,7 @@ Public Class ResponseBox_3AFC
                 ResponseBox.CollectHistory()
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 FreqSelMain.InitialPairs = FreqSelMain.InitialPairs - 1
 
 
@@ -828,6 +837,7 @@ Public Class ResponseBox_3AFC
                 ResponseBox.CollectHistory()
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
 
                 If FreqSelMain.SignalInterval = 2 Then
 
@@ -865,6 +875,7 @@ Public Class ResponseBox_3AFC
                 ResponseBox.CollectHistory()
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
 
 
                 If FreqSelMain.SignalInterval = 3 Then
