@@ -43,13 +43,13 @@ Public Class SignalGeneration
                 Next
                 W1 = CalculatePureTone()
                 For Counter = Ind_inDuration + 1 To Stimuli.Length - 1
-                    Stimuli(Counter) = 0
+                    Stimuli(Counter) = W1(Counter - Ind_inDuration - 1)
                     M1(Counter) = 0
                 Next
             Else
                 W1 = CalculatePureTone()
                 For Counter = 1 To W1.Length - 1
-                    Stimuli(Counter) = 0
+                    Stimuli(Counter) = W1(Counter)
                     M1(Counter) = 0
                 Next
                 W1 = CalculateAMSignal()
