@@ -231,14 +231,14 @@ Public Class GAP_MAIN
         Directory.SetCurrentDirectory("Gap_Detection")
         ApplicationRootDirectory = Directory.GetCurrentDirectory
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
 
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_LORRATO\Psychoacoustics\PSYCHOACOUSTICS\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -306,6 +306,7 @@ Public Class GAP_MAIN
                 Pomoc.CheckMutesAndSaveThem()
             Else : MsgBox("It seems that there is no sound card in this computer.  " & CR & "Application will be terminated")
                 Application.Exit()
+                Return
             End If
 
             If Not GetMixerReady.SetMixerForExperiment Then
@@ -509,7 +510,7 @@ Public Class GAP_MAIN
         'SECTION 2. FINDING SOUND CARD OUTPUT SAMPLING RESOLUTION -  16 or 24 bit
         '******************************************************************************************************
         Dim MojDevice As New Device
-        Dim MojDevice_16bit_Buffer As SecondaryBuffer
+        Dim MojDevice_16bit_Buffer As SecondaryBuffer = Nothing
         Dim MojDevice_BufferDescription As BufferDescription
         ' DirectSound needs a window handle for the cooperative level, so this must run on the
         ' form after its handle exists.
@@ -541,6 +542,9 @@ Public Class GAP_MAIN
             SoundCardResolution = 16
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", Pom2)
 
+        Finally
+            If MojDevice_16bit_Buffer IsNot Nothing Then MojDevice_16bit_Buffer.Dispose()
+            MojDevice.Dispose()
         End Try
     End Sub
 
@@ -689,6 +693,7 @@ Public Class GAP_MAIN
         End If
         Directory.SetCurrentDirectory("ExampleSin")
         '" Along with sinewave, details of the masking NBN are saved "
+        ReDim Pomoc(22)
         Pomoc(00) = " Input data to Gap Detection software (Sine waveform)"
         Pomoc(01) = "GD"        ' ExperimentType
         Pomoc(02) = "48000"     ' SamplingRate
