@@ -78,9 +78,8 @@ Partial Public Class SignalGeneration
 
             Gap = Me.CreateGap()
 
-            ' For XXX 1 and 2, one tone is shared by all three intervals, and so is its random
-            ' level. XXX 3 draws a new tone for each interval, as MakeNarrowBandOfNoise does for
-            ' every interval.
+            ' Whatever XXX is, a new tone, and so a new random level, is drawn for each interval,
+            ' as MakeNarrowBandOfNoise does for every interval.
             Signal_Temp = Me.CalculateAMSignal()
 
             If XXX = 1 Then
@@ -88,10 +87,12 @@ Partial Public Class SignalGeneration
                     Signal_Out(i) = Signal_Temp(i) * Gap(i)
                     Signal_MARK(i) = 0
                 Next i
+                Signal_Temp = Me.CalculateAMSignal()
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(Start_MARK + i) = Signal_Temp(i)
                     Signal_MARK(Start_MARK + i) = 0
                 Next i
+                Signal_Temp = Me.CalculateAMSignal()
                 ' The third interval stops one sample short. The buffer length uses Int, while the
                 ' tone length uses CInt, which can round up by one. With 0.25 s, 0.5 s and 40000
                 ' Hz, the buffer ends at 70000 and this loop writes up to 69999.
@@ -106,10 +107,12 @@ Partial Public Class SignalGeneration
                     Signal_Out(i) = Signal_Temp(i)
                     Signal_MARK(i) = 0
                 Next i
+                Signal_Temp = Me.CalculateAMSignal()
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(Start_MARK + i) = Signal_Temp(i) * Gap(i)
                     Signal_MARK(Start_MARK + i) = 0
                 Next i
+                Signal_Temp = Me.CalculateAMSignal()
                 For i = 1 To Signal_Temp.Length - 2
                     Signal_Out(2 * Start_MARK + i) = Signal_Temp(i)
                     Signal_MARK(2 * Start_MARK + i) = 0
@@ -162,7 +165,7 @@ Partial Public Class SignalGeneration
         Dim s(CInt(GAP_MAIN.SignalDuration * GAP_MAIN.SamplingRate)), t(CInt(GAP_MAIN.SignalDuration * GAP_MAIN.SamplingRate)) As Double
         Dim RiseFallTime As Double = 0.02
         Dim Noise As Double
-        RiseFallTime = GAP_MAIN.RiseDecayTime
+        RiseFallTime = GAP_MAIN.RiseDecayTime / 1000
 
         For i = 1 To CInt(GAP_MAIN.SignalDuration * GAP_MAIN.SamplingRate)
             s(i) = Math.Sin(2 * Math.PI * GAP_MAIN.SignalFrequency * i / GAP_MAIN.SamplingRate)
