@@ -59,11 +59,12 @@ Partial Public Class Trial
             Dim textstring As String = SubjectTextBox.Text
             Dim i As Integer
             For i = 0 To textstring.Length - 1
-                If (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("0")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("9"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("A")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("Z"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("a")) Or Convert.ToInt16(textstring.Chars(i)) > 123) And (Convert.ToInt16(textstring.Chars(i)) <> Convert.ToInt16(Microsoft.VisualBasic.Asc(" "))) Then
+                If (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("0")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("9"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("A")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("Z"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("a")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("z"))) And (Convert.ToInt16(textstring.Chars(i)) <> Convert.ToInt16(Microsoft.VisualBasic.Asc(" "))) Then
                     MsgBox(textstring.Chars(i) & "  -  invalid character in the name", , GAP_MAIN.Msg)
                     ' Assigning Text raises TextChanged again, so the handler re-runs on the
                     ' shortened string.
-                    SubjectTextBox.Text = textstring.Substring(0, textstring.Length - 1)
+                    SubjectTextBox.Text = textstring.Remove(i, 1)
+                    Exit For
                 Else : GAP_MAIN.Subject = textstring
                 End If
             Next
@@ -73,6 +74,8 @@ Partial Public Class Trial
         End Try
         If SubjectTextBox.Text <> "" Then
             GAP_MAIN.Subject = SubjectTextBox.Text
+        Else
+            GAP_MAIN.Subject = ""
         End If
 
     End Sub
@@ -207,13 +210,13 @@ Partial Public Class Trial
                 Convert.ToDouble("")
             End If
 
-            If GAP_MAIN.ProbeDuration < 1 Or GAP_MAIN.RiseDecayTime > 300 Then
+            If GAP_MAIN.ProbeDuration < 1 Or GAP_MAIN.ProbeDuration > 300 Then
                 Convert.ToDouble("")
             End If
 
             If (MethodComboBox.SelectedIndex = 1 And MaskingTimingComboBox.SelectedIndex = 1) Then
                 MethodComboBox.SelectedIndex = 0
-                GAP_MAIN.Method = "3 AFC"
+                GAP_MAIN.Method = "2 AFC"
                 MsgBox("For Forward masking the 2 AFC procedure is avaliable only")
             End If
             If (MaskingTimingComboBox.SelectedIndex = 1) Then
@@ -226,8 +229,8 @@ Partial Public Class Trial
                 End If
             End If
             If SignalTypeComboBox.SelectedIndex = 0 Then
-                ' The main band fields are required only when signal type index 0 is selected.
-                If LowCutOffFrequencyTextBox.Text = "" Or HighCutOffFrequencyTextBox.Text = "" Or MAINPSDTextBox.Text = "" Or MAINNoiseLevelTextBox.Text = "" Then Convert.ToDouble("")
+                ' The noise band fields are required only when signal type index 0 is selected.
+                If LowCutOffFrequencyTextBox.Text = "" Or HighCutOffFrequencyTextBox.Text = "" Or MAINPSDTextBox.Text = "" Or MAINNoiseLevelTextBox.Text = "" Or AddPSDTextBox.Text = "" Then Convert.ToDouble("")
             End If
 
             Return True
