@@ -54,7 +54,7 @@ Partial Public Class Trial
                             MsgBox("Number from the range of (" + MinLevelForNoise.ToString + " : " + MaxLevelForNoise.ToString + ") is expected!!", MsgBoxStyle.OkOnly, GAP_MAIN.Msg)
                         Else
                             GAP_MAIN.PSDofMainNoise = PSDofMainNoise
-                            MAINPSDTextBox.Text = GAP_MAIN.PSDofMainNoise.ToString
+                            MAINPSDTextBox.Text = DalroLix.CheckForComas(MAINPSDTextBox.Text)
 
                             ' The derived total level is only updated when the PSD is above -100
                             ' dB.
@@ -86,7 +86,7 @@ Partial Public Class Trial
 
 
     ''' <summary>
-    ''' Hovering unlocks the PSD box only in PSD mode. In the other mode the total level box stays
+    ''' Hovering unlocks the PSD box only in PSD mode. In the other mode the PSD box stays
     ''' locked and the help text is shown in red.
     ''' </summary>
     Private Sub MainPSDTextBox_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -99,7 +99,7 @@ Partial Public Class Trial
             MAINNoiseLevelTextBox.ReadOnly = True
             MAINPSDTextBox.ReadOnly = False
         Else
-            MAINNoiseLevelTextBox.ReadOnly = True
+            MAINPSDTextBox.ReadOnly = True
             HelpLabel.Text = "The PSD of Noiseband box is Read Only now"
             HelpLabel.ForeColor = System.Drawing.Color.Red
         End If
