@@ -9,7 +9,7 @@ Partial Public Class Trial
         LowCutOffFrequencyTextBox.BackColor = SystemColors.Control
         HelpLabel.Text = ""
         Try
-            ' Commas are passed through CheckForComas before parsing. The later conversions of the
+            ' Commas are passed through CheckForComas before parsing. Some later conversions of the
             ' same box read its raw text.
             Dim F As Double = Convert.ToDouble(DalroLix.CheckForComas(LowCutOffFrequencyTextBox.Text))
             ' The accepted range is 0 to SamplingRate/2 - 1 inclusive. For example, a SamplingRate
@@ -32,14 +32,18 @@ Partial Public Class Trial
             ' it.
             If MainNoiseLevelTypeComboBox.SelectedIndex = 0 Then
                 If MAINNoiseLevelTextBox.Text <> "" And LowCutOffFrequencyTextBox.Text <> "" And HighCutOffFrequencyTextBox.Text <> "" Then
-                    GAP_MAIN.MainBandHighCutOffFrequency = Convert.ToDouble(HighCutOffFrequencyTextBox.Text)
-                    GAP_MAIN.MainBandLowCutOffFrequency = Convert.ToDouble(LowCutOffFrequencyTextBox.Text)
+                    GAP_MAIN.MainBandHighCutOffFrequency = Convert.ToDouble(DalroLix.CheckForComas(HighCutOffFrequencyTextBox.Text))
+                    GAP_MAIN.MainBandLowCutOffFrequency = Convert.ToDouble(DalroLix.CheckForComas(LowCutOffFrequencyTextBox.Text))
                     GAP_MAIN.MainNoiseLevel = Convert.ToDouble(MAINNoiseLevelTextBox.Text)
                     ' Derives spectral density from total level: PSD = level - 10*log10(high -
                     ' low), rounded to 0.1 dB. For example, 70 dB over 1000 to 2000 Hz gives 70 -
                     ' 10*log10(1000) = 70 - 30 = 40.0 dB.
-                    GAP_MAIN.PSDofMainNoise = Math.Round(GAP_MAIN.MainNoiseLevel - 10 * Math.Log10(GAP_MAIN.MainBandHighCutOffFrequency - GAP_MAIN.MainBandLowCutOffFrequency), 1)
-                    MAINPSDTextBox.Text = Convert.ToString(GAP_MAIN.PSDofMainNoise)
+                    If GAP_MAIN.MainBandHighCutOffFrequency > GAP_MAIN.MainBandLowCutOffFrequency Then
+                        GAP_MAIN.PSDofMainNoise = Math.Round(GAP_MAIN.MainNoiseLevel - 10 * Math.Log10(GAP_MAIN.MainBandHighCutOffFrequency - GAP_MAIN.MainBandLowCutOffFrequency), 1)
+                        MAINPSDTextBox.Text = Convert.ToString(GAP_MAIN.PSDofMainNoise)
+                    Else
+                        MAINPSDTextBox.Text = ""
+                    End If
                 End If
             End If
             ' Index 1 means the PSD is the entered value and the total level is derived from it.
