@@ -4,7 +4,7 @@ Partial Public Class IntensityDiscriminationTrial
     Private Sub ExperimentTypeTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseLeave
         Try
             Dim ExType As String = ExperimentTypeTextBox.Text
-            Dim Wrong As Boolean = (ExType <> "SS") And (ExType <> "ss") And (ExType <> "HC") And (ExType <> "hc") And (ExType <> "hC") And (ExType <> "Hc") And (ExType <> "sS") And (ExType <> "Ss") And (ExType <> "BN") And (ExType <> "bn") And (ExType <> "bN") And (ExType <> "Bn") And (ExType <> "nB") And (ExType <> "Nb") And (ExType <> "nb".ToUpper)
+            Dim Wrong As Boolean = (ExType <> "SS") And (ExType <> "ss") And (ExType <> "HC") And (ExType <> "hc") And (ExType <> "hC") And (ExType <> "Hc") And (ExType <> "sS") And (ExType <> "Ss") And (ExType <> "BN") And (ExType <> "bn") And (ExType <> "bN") And (ExType <> "Bn") And (ExType <> "nB") And (ExType <> "Nb") And (ExType <> "NB") And (ExType <> "nb")
             ' An accepted type is stored in upper case so that later comparisons against "SS",
             ' "HC", "BN" and "NB" match.
             If Wrong = True Then ExperimentTypeTextBox.Text = "" Else MainStartup.ExperimentType = ExType.ToUpper
@@ -160,6 +160,10 @@ Partial Public Class IntensityDiscriminationTrial
         If MainStartup.ExperimentType <> "" Then
             Try
                 Dim InitialLevel_Difference As Double = Convert.ToDouble(DalroLix.CheckForComas(InitialLevelDifferenceTextBox.Text))
+                If InitialLevel_Difference < 0 Then
+                    InitialLevelDifferenceTextBox.Text = "  " : MsgBox("A positive number expected!", MsgBoxStyle.OkOnly, MainStartup.Msg)
+                    Exit Sub
+                End If
                 If MainStartup.ExperimentType.ToUpper = "SS" Then
                     ' The louder interval sits half the difference above SignalLevel. With
                     ' SignalLevel 70 and a difference of 10, 75 dB is checked against
