@@ -185,6 +185,7 @@ Partial Public Class IntensityDiscriminationTrial
                 RiseDecayTimeTextBox.Text = DalroLix.CheckForComas(RiseDecayTimeTextBox.Text)
             End If
         Catch
+            If RiseDecayTimeTextBox.Text.Trim <> "" And InStr(RiseDecayTimeTextBox.Text, ",") = 0 Then MsgBox("Number (>=0 and <50) expexted!!", MsgBoxStyle.OkOnly, MainStartup.Msg)
             RiseDecayTimeTextBox.Text = ""
         End Try
         ' Together with the hover handler, this keeps the box editable only while the pointer is
