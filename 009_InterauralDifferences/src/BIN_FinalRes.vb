@@ -87,11 +87,11 @@ Public Class BIN_FinalRes
         If Directory.Exists("Output_data") = False Then Directory.CreateDirectory("Output_data")
         Directory.SetCurrentDirectory("Output_data")
         If InitialChoiceIA.PomiarITD = True Then
-            If Directory.Exists("\ITD_data") = False Then Directory.CreateDirectory("ITD_data")
+            If Directory.Exists("ITD_data") = False Then Directory.CreateDirectory("ITD_data")
             Directory.SetCurrentDirectory("ITD_data")
         End If
         If InitialChoiceIA.PomiarILD = True Then
-            If Directory.Exists("\ILD_data") = False Then Directory.CreateDirectory("ILD_data")
+            If Directory.Exists("ILD_data") = False Then Directory.CreateDirectory("ILD_data")
             Directory.SetCurrentDirectory("ILD_data")
         End If
         If Directory.Exists(Convert.ToString(BIN_MAIN.Subject)) = False Then Directory.CreateDirectory(Convert.ToString(BIN_MAIN.Subject))
