@@ -205,7 +205,7 @@ Partial Public Class BIN_MAIN
                     ' brings up its own message.
                     If (Convert.ToInt16(testTextTrans.Chars(JJ)) < 48 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 57) And
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) < 65 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 90) And
-                    (Convert.ToInt16(testTextTrans.Chars(JJ)) < 97 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 123) And
+                    (Convert.ToInt16(testTextTrans.Chars(JJ)) < 97 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 122) And
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) < 280 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 281) And
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) < 260 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 263) And
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) < 321 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 324) And
@@ -216,6 +216,7 @@ Partial Public Class BIN_MAIN
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) < 211 Or Convert.ToInt16(testTextTrans.Chars(JJ)) > 211) And
                     (Convert.ToInt16(testTextTrans.Chars(JJ)) <> 32) Then
                         MsgBox(testTextTrans.Chars(JJ) & "  -  invalid character in the name", MsgBoxStyle.OkOnly, Msg)
+                        SubjectTextBox.Text = ""
                     Else
                         Subject = testTextTrans
                     End If
@@ -337,7 +338,6 @@ Partial Public Class BIN_MAIN
                 SignalLevelInRightEarTextBox.Text = Convert.ToString(SignalLevelInRightEar)
             Else
                 SignalLevelInRightEar = testNumb
-                SignalLevelInLeftEar = testNumb
             End If
         Catch
             SignalLevelInRightEarTextBox.Text = "0"
