@@ -217,6 +217,8 @@ Partial Public Class BIN_MAIN
                 BandwidthIA = B
             End If
         Catch ex As Exception
+            BandwidthIA = 0
+            BandwidthIATextBox.Text = ""
         End Try
         ' The field is editable only while hovered; MouseHover unlocks it and leaving locks it
         ' again.
@@ -571,17 +573,17 @@ Partial Public Class BIN_MAIN
         Try
             II = Convert.ToDouble(InterToneTextBox.Text)
             If II < 10 Or II > 500 Then
-                InterToneTextBox.Text = "0"
+                InterToneTextBox.Text = Inner_isi_MS.ToString
                 MsgBox("Number (>=10 and =<500) expexted!!", MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, Msg)
             Else
                 ' Inner_isi is in seconds, e.g. 250 ms gives 0.25.
                 Inner_isi_MS = II : Inner_isi = Inner_isi_MS / 1000.0
             End If
         Catch ex As Exception
-            InterToneTextBox.Text = "0"
+            InterToneTextBox.Text = Inner_isi_MS.ToString
         End Try
         ' Runs on every path, so a rejected or non-numeric entry leaves Inner_isi_MS and Inner_isi
-        ' at 0.
+        ' at their previous values.
         Inner_isi_MS = Convert.ToDouble(InterToneTextBox.Text)
         Inner_isi = Inner_isi_MS / 1000.0
         InterToneTextBox.ReadOnly = True
