@@ -109,7 +109,7 @@ Public Class InitialChoiceIA
         ' set only when the computer name is LAPTOP64.
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
 
-            If (Strings.Left(IO.Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN") Then
+            If (Strings.Left(IO.Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN") Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
                 TempDirectorySignals = "C:\Users\zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\FreqSel\FreqSel\bin\Debug\IADiff"
             Else
@@ -118,7 +118,7 @@ Public Class InitialChoiceIA
 
             End If
         Else
-            If (Strings.Left(IO.Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN") Then
+            If (Strings.Left(IO.Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN") Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_LORRATO\Psychoacoustics\PSYCHOACOUSTICS\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -412,7 +412,7 @@ Public Class InitialChoiceIA
         Dim Dev As Microsoft.DirectX.DirectSound.Device
         Dev = New Microsoft.DirectX.DirectSound.Device
         Dev.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
-        Dim buffer As Microsoft.DirectX.DirectSound.SecondaryBuffer
+        Dim buffer As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
         Dim bufferDesc As New Microsoft.DirectX.DirectSound.BufferDescription()
         bufferDesc.ControlPositionNotify = True
         bufferDesc.ControlVolume = True
@@ -434,6 +434,8 @@ Public Class InitialChoiceIA
             SoundCardResolution = 16
             System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", MyData)
         End Try
+        If buffer IsNot Nothing Then buffer.Dispose()
+        Dev.Dispose()
     End Sub
 
     ''' <summary>
