@@ -141,6 +141,7 @@ Public Class ResponseBox
         If DalroLix.FindMax(MASK.FinalSignals_FINAL) > 1.0! Then MsgBox("Levels are too high") : StopButton.PerformClick() : GoTo no_signal_generation
 
         'AND HERE HEADPHONES!
+        ReleaseSound()
 
         noisesGeneration = New NoiseGeneration
         If MASK.SoundCardResolution = 16 Then
@@ -698,6 +699,7 @@ no_signal_generation:
 
         'GENERATE SIGNAL
         If MASK.TurnpointNumber < MASK.TotalNofTurnpoints Then
+            ReleaseSound()
             noisesGeneration = New NoiseGeneration
             If MASK.SoundCardResolution = 16 Then
                 If MASK.Ear.ToUpper = "L" Then noisesGeneration.SaveSignalToWaveFile(MASK.FinalSignals_FINAL, MASK.ZEROS_FINAL, "#.wav", MASK.SamplingRate, "B")
@@ -1070,9 +1072,13 @@ no_signal_generation:
         For Each file In filelist
         Next file
 
-        ' N is the count of matching files plus one, not the highest number in use plus one.
-        ' WriteAllLines replaces any file that already has the resulting name.
-        MASK.Nazwa = MASK.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(filelist.Length + 1) & ".out"
+        ' N starts at the count of matching files plus one and is raised past any name already
+        ' in use, so no earlier file is replaced.
+        Dim number As Integer = filelist.Length + 1
+        While System.IO.File.Exists(MASK.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(number) & ".out")
+            number = number + 1
+        End While
+        MASK.Nazwa = MASK.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(number) & ".out"
 
         Dim measure As String
         If Trial.MaskingTypeComboBox.SelectedIndex = 1 Then
@@ -1168,6 +1174,13 @@ no_signal_generation:
         ' against it.
         System.IO.Directory.SetCurrentDirectory(MASK.ApplicationRootDirectory)
 
+    End Sub
+
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        SignalBuffer = Nothing
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+        SoundDevice = Nothing
     End Sub
 
     Sub DisplayFinalResult()
