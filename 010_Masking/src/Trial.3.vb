@@ -74,10 +74,11 @@ Partial Public Class Trial
 
                 ' Accepted character codes are digits (48-57), capitals (65-90), lowercase from
                 ' 97, and space (32). For example, "Ann 2" passes and "Ann-2" is rejected.
-                If (Convert.ToInt16(NameChar(i)) < 48 Or Convert.ToInt16(NameChar(i)) > 57) And (Convert.ToInt16(NameChar(i)) < 65 Or Convert.ToInt16(NameChar(i)) > 90) And (Convert.ToInt16(NameChar(i)) < 97 Or Convert.ToInt16(NameChar(i)) > 123) And Convert.ToInt16(NameChar(i)) <> 32 Then
+                If (Convert.ToInt16(NameChar(i)) < 48 Or Convert.ToInt16(NameChar(i)) > 57) And (Convert.ToInt16(NameChar(i)) < 65 Or Convert.ToInt16(NameChar(i)) > 90) And (Convert.ToInt16(NameChar(i)) < 97 Or Convert.ToInt16(NameChar(i)) > 122) And Convert.ToInt16(NameChar(i)) <> 32 Then
                     MsgBox(CStr(NameChar(i)) + "  -  invalid character in the name", 0, MASK.Msg)
-                    ' The last character is dropped, not the one that failed the check.
-                    SubjectTextBox.Text = NameChar.Substring(0, NameChar.Length - 1)
+                    ' The character that failed the check is dropped.
+                    SubjectTextBox.Text = NameChar.Remove(i, 1)
+                    Exit For
                 Else
                     MASK.Subject = NameChar
                 End If
