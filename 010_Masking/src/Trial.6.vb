@@ -53,6 +53,7 @@ Partial Public Class Trial
         HelpLabel.Text = ""
         Try
             Dim a As Double = Convert.ToDouble(DalroLix.CheckForComas(SIMSignalDurationTextBox.Text))
+            Dim prevSignalDuration As Double = SIMSignalDuration
             If a < 0 Or a > 5000 Then
                 SIMSignalDurationTextBox.Text = ""
                 MsgBox("Number (>=0 and =< 5000) is expected!", , Msg)
@@ -68,11 +69,12 @@ Partial Public Class Trial
                 If 2 * SIMSignalRiseDecayTime > SIMSignalDuration Then
                     MsgBox("Signal duration must be at least as twice" & vbCrLf & "as long as its rise/decay time!")
                     SIMSignalDurationTextBox.Text = ""
+                    SIMSignalDuration = prevSignalDuration
                 End If
             End If
         Catch
             SIMSignalDurationTextBox.Text = ""
-            RiseDecayTimesTextBox.Text = ""
+            SIMSignalRiseDecayTimeTextBox.Text = ""
         End Try
         SIMSignalDurationTextBox.ReadOnly = True
     End Sub
@@ -92,7 +94,7 @@ Partial Public Class Trial
                 r = Convert.ToDouble(DalroLix.CheckForComas(SIMSignalRiseDecayTimeTextBox.Text))
                 ' The rule is 0 <= r <= 50, and r may be at most half the signal duration.
                 If r < 0 Or r > 50 Or 2 * r > dur Then
-                    SIMSignalRiseDecayTimeTextBox.Text = "  "
+                    SIMSignalRiseDecayTimeTextBox.Text = ""
                     ' The limit shown is the smaller of 50 and half the duration, truncated. For
                     ' example, a duration of 75 gives Min(50, 37) = 37, and a duration of 150
                     ' gives 50.
@@ -158,6 +160,7 @@ Partial Public Class Trial
         End Try
         Try   ' checking
             Dim a As Double = Convert.ToDouble(DalroLix.CheckForComas(MaskerDurationTextBox.Text))
+            Dim prevMaskerDuration As Double = MaskerDuration
             Try
                 If a < 0 Or a > 5000 Then
                     MsgBox("Number (> 0 and =<5000) ms expexted.", , Msg)
@@ -172,6 +175,7 @@ Partial Public Class Trial
                     If 2 * RiseDecayTime > MaskerDuration Then
                         MsgBox("Masker duration must be at least as twice" & vbCrLf & "as long as its rise/decay time!")
                         MaskerDurationTextBox.Text = ""
+                        MaskerDuration = prevMaskerDuration
                     End If
                 End If
 
