@@ -540,7 +540,7 @@ Public Class MainStartup
         BuffDes.ControlVolume = True
         BuffDes.CanGetCurrentPosition = True
 
-        Dim SecBuff As SecondaryBuffer
+        Dim SecBuff As SecondaryBuffer = Nothing
         Try
             SecBuff = New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", BuffDes, Dev)
             ' DirectSound volume is in hundredths of a dB from -10000 to 0, so -9999 plays the
@@ -560,6 +560,11 @@ Public Class MainStartup
             UserString(0) = "16"
             SoundCardResolution = 16
             File.WriteAllLines(TempDirectory & "\Resolution.txt", UserString)
+        Finally
+            If Not (SecBuff Is Nothing) Then
+                SecBuff.Dispose()
+            End If
+            Dev.Dispose()
         End Try
     End Sub
 
