@@ -61,7 +61,8 @@ Partial Public Class ModulationTrial
           ' MDI mesage box ------ START
           MsgBox(CStr(mystring.Chars(i)) & "  -  invalid character in the name", , "MDI warning message")
           ' MDI mesage box ------ STOP
-          SubjectTextBox.Text = mystring.Substring(0, mystring.Length - 1)
+          SubjectTextBox.Text = mystring.Remove(i, 1)
+          Exit For
         Else
           MainStartup.Subject = mystring
         End If
@@ -175,6 +176,7 @@ Partial Public Class ModulationTrial
       If ((MainStartup.Method <> "2 AFC") And (MainStartup.Method <> "3 AFC")) Then Convert.ToDouble("")
       If ((MainStartup.Procedure <> "3d1u") And (MainStartup.Procedure <> "2d1u")) Then Convert.ToDouble("")
       If ((MainStartup.NumberOfFlankers < 0) Or (MainStartup.NumberOfFlankers > 4)) Then
+        Convert.ToDouble("")
       End If
       Return True
     Catch ex As Exception
