@@ -374,7 +374,7 @@ Partial Public Class ModulationTrial
                 MsgBox("Number >=0 and =<300 expected!", MsgBoxStyle.OkOnly, "MDI warning message")
                 Exit Sub
             Else
-                MainStartup.InitialDeviation = InitDevDouble
+                If MainStartup.ExperimentType = "FM" Then MainStartup.InitialDeviation = InitDevDouble
                 InitialDeviationTextBox.Text = DalroLix.CheckForComas(InitialDeviationTextBox.Text)
             End If
         Catch
