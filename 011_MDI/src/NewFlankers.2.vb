@@ -83,6 +83,7 @@ Partial Public Class NewFlankers
     Private Sub GoBackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GoBackButton.Click
         Dim FlankerNumber As Integer
 
+        ReDim Preserve FlankerModulationType(MainStartup.NumberOfFlankers)
         For FlankerNumber = 1 To (MainStartup.NumberOfFlankers)
             ' Every active flanker's modulation type is set to "MM" before validation, replacing
             ' anything entered for it.
