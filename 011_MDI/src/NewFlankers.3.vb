@@ -25,9 +25,10 @@ Partial Public Class NewFlankers
             ' characters produce no empty tokens. A token is stored only when a control character
             ' follows it, so the file must end with a line break for its last field to be kept.
             For i = 1 To S.Length - 1
-                If Convert.ToSByte(S(i)) >= 32 Then
+                If AscW(S(i)) >= 32 Then
                     tempStr = tempStr & S(i)
                 ElseIf tempStr <> "" Then
+                    If j > UBound(temp) Then ReDim Preserve temp(j)
                     temp(j) = tempStr
                     j = j + 1
                     tempStr = ""
