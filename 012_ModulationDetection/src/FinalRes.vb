@@ -7,7 +7,8 @@ Public Class FinalRes
         Dim numlock_loc As String = MainStartup.TempDirectory & "\numlock.exe"
         ' Process.Start throws if numlock.exe is absent from TempDirectory, which stops the load
         ' handler here.
-        System.Diagnostics.Process.Start(numlock_loc, "off")
+        Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(numlock_loc, "off")
+        End Using
 
 
         ' Without a trial setup nothing below runs, so every field keeps its designer text and
@@ -109,6 +110,7 @@ Public Class FinalRes
             ModulationTrial.ControlButtonGroupBox.Visible = True
         End If
         numlock_loc = MainStartup.TempDirectory & "\numlock.exe"
-        System.Diagnostics.Process.Start(numlock_loc, "off")
+        Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(numlock_loc, "off")
+        End Using
     End Sub
 End Class
