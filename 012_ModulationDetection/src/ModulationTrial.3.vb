@@ -53,10 +53,9 @@ Partial Public Class ModulationTrial
                 .AMFMPhaseShift = Convert.ToDouble(MainStartup.AMFMPhaseShift)
                 .Deviation = Convert.ToDouble(MainStartup.Deviation)
             End With
-            ' This test sees the experiment type held before the combo box is copied into
-            ' MainStartup further down, so it follows the previously stored type, not the current
-            ' selection.
-            If (MainStartup.ExperimentType.ToUpper <> "NB") And (MainStartup.ExperimentType.ToUpper <> "BN") Then _
+            ' This test reads the current combo box selection, which is copied into MainStartup
+            ' further down.
+            If (ExperimentTypeComboBox.Text.ToUpper <> "NB") And (ExperimentTypeComboBox.Text.ToUpper <> "BN") Then _
                  MainStartup.SignalFrequency = Convert.ToDouble(SignalFrequencyTextBox.Text)
             MainStartup.SignalLevelRoving = Convert.ToDouble(SignalLevelRovingextBox.Text)
             MainStartup.Method = MethodComboBox.Text
@@ -214,7 +213,7 @@ Partial Public Class ModulationTrial
 
             ' The example files are refused by subject name after the subject folder has already
             ' been created. DataHasBeenSaved goes False and nothing is written.
-            If PartialFN = "NBExample.in" Or PartialFN = "BNExample.in" Or PartialFN = "AMExample.in" Or PartialFN = "FMExample.in" Then
+            If PartialFN.ToUpperInvariant = "NBEXAMPLE.IN" Or PartialFN.ToUpperInvariant = "BNEXAMPLE.IN" Or PartialFN.ToUpperInvariant = "AMEXAMPLE.IN" Or PartialFN.ToUpperInvariant = "FMEXAMPLE.IN" Then
                 MsgBox("File " & PartialFN & " is protected, ReadOnly file." & vbCrLf _
                 & "Choose any other name for subject to run experiment.", MsgBoxStyle.SystemModal, "On Top")
                 MainStartup.DataHasBeenSaved = False
@@ -279,6 +278,7 @@ Partial Public Class ModulationTrial
                 MainStartup.AMModulationRate = DummyLoad(13)
                 MainStartup.AMModulationDepth = DummyLoad(14)
                 MainStartup.SignalLevelRoving = DummyLoad(15)
+                MainStartup.AMFMPhaseShift = DummyLoad(16)
                 If MainStartup.ExperimentType.ToUpper = "NB" Then
                     MainStartup.NBCentreFrequency = DummyLoad(17)
                     MainStartup.NBBandwidth = DummyLoad(18)
@@ -383,9 +383,9 @@ Partial Public Class ModulationTrial
                 AMFMPhaseShiftTextBox.Enabled = True
             End If
 
-            ' Only upper-case R and L pass here.
+            ' R and L pass here in either case.
             Select Case MainStartup.Ear
-                Case "r".ToUpper, "l".ToUpper
+                Case "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else : Convert.ToDouble("") ' this produce error
             End Select
         Catch
