@@ -114,6 +114,7 @@ Public Class NoiseGeneration
         Next
         sr.Close()
         fs.Close()
+        Return True
     End Function
     ''' <summary>
     ''' Builds the signal by overlap-add. Each frame is a random-phase spectrum nonzero only in bins
@@ -181,6 +182,7 @@ Public Class NoiseGeneration
                 Next ir
                 ' Real phase values random (uniformly) distributed in a narrow band in 0 -2*pi radians
                 ' Imaginary valued phase antisymmetric in the narrow band
+                If iF1 < 1 Then iF1 = 1
                 For im As Integer = iF1 To iF2
                     ' Bin k sits at index k+1 because index 1 holds DC in the 1-based layout. Its
                     ' partner npts-k sits at index npts-k+1 and gets the negated phase, so the
@@ -191,10 +193,10 @@ Public Class NoiseGeneration
                 Next im
                 ' Conversion from phase values to sin and cos values
                 For ip As Integer = iF1 To iF2
-                    Fi(ip + 1) = Math.Sin(Fi(ip + 1))
-                    Fi(npts - ip + 1) = Math.Sin(Fi(npts - ip + 1))
                     Soutt(ip + 1) = Math.Cos(Fi(ip + 1))
                     Soutt(npts - ip + 1) = Math.Cos(Fi(npts - ip + 1))
+                    Fi(ip + 1) = Math.Sin(Fi(ip + 1))
+                    Fi(npts - ip + 1) = Math.Sin(Fi(npts - ip + 1))
                 Next ip
                 ' Creation of N-long data for computation FFT
                 ' inverse DFT (SOVAC)
@@ -253,16 +255,17 @@ Public Class NoiseGeneration
                 Next ir
                 ' Real phase values random (uniformly) distributed in a narrow band in 0 -2*pi radians
                 ' Imaginary valued phase antisymmetric in the narrow band
+                If iF1 < 1 Then iF1 = 1
                 For im As Integer = iF1 To iF2
                     Fi(im + 1) = 2 * Math.PI * Rnd()
                     Fi(npts - im + 1) = -1 * Fi(im + 1)
                 Next im
                 ' Conversion from phase values to sin and cos values
                 For ip As Integer = iF1 To iF2
-                    Fi(ip + 1) = Math.Sin(Fi(ip + 1))
-                    Fi(npts - ip + 1) = Math.Sin(Fi(npts - ip + 1))
                     Soutt(ip + 1) = Math.Cos(Fi(ip + 1))
                     Soutt(npts - ip + 1) = Math.Cos(Fi(npts - ip + 1))
+                    Fi(ip + 1) = Math.Sin(Fi(ip + 1))
+                    Fi(npts - ip + 1) = Math.Sin(Fi(npts - ip + 1))
                 Next ip
                 ' Creation of N-long data for computation FFT
                 ' inverse DFT (SOVAC)
@@ -475,7 +478,10 @@ Public Class NoiseGeneration
                 sr.Close()
                 fs.Close()
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
+                Return False
             End Try
         End With
         Return True
@@ -521,7 +527,7 @@ Public Class NoiseGeneration
     End Function
     Function GenerateWhiteNoise(ByVal SpmlingRate As Integer, ByVal WhiteNoiseNPTS As Integer) As Double()
 
-        Dim i As Double = CDbl(SamplingRate / 2) '' Nyquist Frequency
+        Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
         Dim LFrequency As Double = 50 ' Cut low frequency
         Dim HFrequency As Double = 20000 ' Cut high frequency
 
@@ -587,9 +593,9 @@ Public Class NoiseGeneration
 
     End Function
     Function GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
-        Dim i As Double = CDbl(SamplingRate / 2) '' Nyquist Frequency
-        ' The message does not stop generation. A LowF that rounds to 0 still writes the mirror at
-        ' NPTS_2+1, beyond the array.
+        Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
+        ' The message does not stop generation. A LowF that rounds to 0 is raised to 1, so the
+        ' mirror index stays within the array.
         If LFrequency < 1 Or HFrequency >= i Then
             MsgBox("Low cutoff frequency should be greater than 1 Hz and high cutoff frequency should be less than " & Convert.ToString(i - 1) & " Hz.", MsgBoxStyle.OkOnly, "AM FM warning message")
         End If
@@ -611,6 +617,7 @@ Public Class NoiseGeneration
         K1 = LFrequency
         K2 = HFrequency
         LowF = CInt(K1 * F_S_2 / i)
+        If LowF < 1 Then LowF = 1
         HighF = CInt(K2 * F_S_2 / i)
 
 
@@ -777,6 +784,8 @@ Public Class NoiseGeneration
                 Return True
 
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
                 Return False
             End Try
@@ -847,6 +856,8 @@ Public Class NoiseGeneration
                 Return True
 
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
                 Return False
             End Try
