@@ -71,9 +71,9 @@ Public Class SignalGeneration
             ' Three slots of Intervel samples each. With the example numbers the bound is 96000
             ' and the third copy ends exactly there. 2 · Intervel plus the tone length must not
             ' exceed this bound.
-            ReDim Signal(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
-            ReDim Fmsilence(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
             Intervel = Int((SignalDuration + isi) * SamplingRate)
+            ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
+            ReDim Fmsilence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim SignalTone(Int(SignalDuration * SamplingRate))
             If XXX = 1 Then
                 SignalTone = CalculateAMSignal()
@@ -334,9 +334,9 @@ Public Class SignalGeneration
         End If
 
         If Method = "3 AFC" Then
-            ReDim Signal(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
-            ReDim Silence(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
             Intervel = Int((SignalDuration + isi) * SamplingRate)
+            ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
+            ReDim Silence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
             If XXX = 1 Then
                 TaskSignal = BroadBandNoiseAM(AMModulationRate, AMDepthCurrent)
@@ -452,9 +452,9 @@ Public Class SignalGeneration
         End If
 
         If Method = "3 AFC" Then
-            ReDim Signal(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
-            ReDim Silence(Int((3 * SignalDuration + 2 * isi) * SamplingRate))
             Intervel = Int((SignalDuration + isi) * SamplingRate)
+            ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
+            ReDim Silence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
             If XXX = 1 Then
                 TaskSignal = NarrowBandNoiseAM(AMModulationRate, AMDepthCurrent)
