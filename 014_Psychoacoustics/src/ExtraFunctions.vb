@@ -286,7 +286,7 @@ Public Class ExtraFunctions
 
         For i = 1 To NumberOfCoefficients
             ' Raised-cosine window over the first N samples tapers the truncated response.
-            FinalCoefficients(i) = doubleSidedSig(i) * 0.5 * (1.0# - Math.Cos(2 * Math.PI * i / (NumberOfCoefficients - 1)))
+            FinalCoefficients(i) = doubleSidedSig(i) * 0.5 * (1.0# - Math.Cos(2 * Math.PI * (i - 1) / (NumberOfCoefficients - 1)))
         Next
         Return FinalCoefficients
     End Function
@@ -479,6 +479,10 @@ Public Class ExtraFunctions
         ' x and y are screen coordinates for CopyFromScreen, not form-relative ones.
         captureGraphics.CopyFromScreen(x, y, 0, 0, Size, CopyPixelOperation.SourceCopy)
         captureBitmap.Save(PathAndFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        captureGraphics.Dispose()
+        captureBitmap.Dispose()
+        myGraphics.Dispose()
+        Return True
 
     End Function
 
