@@ -206,9 +206,9 @@ Public Class Calibration
                    vbCr + vbCr + "Minimum level for a sinewave  = " + System.Convert.ToString(Math.Round(PSYCHOACOUSTICS_Main.MinLevelForSine, 0)) + " dB SPL" + vbCr + vbCr + vbCr + vbLf + MsgStr, MsgBoxStyle.OkOnly, "Psychoacoustics")
             PSYCHOACOUSTICS_Main.SettingsPresent = False
             Me.Hide()
+            PSYCHOACOUSTICS_Main.ExtraLabel.Visible = False
             PSYCHOACOUSTICS_Main.EnableStartingForm()
             PSYCHOACOUSTICS_Main.BringToFront()
-            PSYCHOACOUSTICS_Main.ExtraLabel.Visible = False
             PSYCHOACOUSTICS_Main.Checking = True
             PSYCHOACOUSTICS_Main.Text = "PSYCHOACOUSTICS (" + PSYCHOACOUSTICS_Main.HeadphonesName + ")"
         Else

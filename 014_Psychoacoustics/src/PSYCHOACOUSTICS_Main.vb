@@ -278,6 +278,7 @@ Public Class PSYCHOACOUSTICS_Main
                 MsgBox("It seems that there is no sound card in this computer.  " & vbCrLf & _
                        "Application will be terminated")
                 Application.Exit()
+                Exit Sub
             End If
 
             ' A failed experiment mixer setup disables the test launchers the same way missing
@@ -514,6 +515,8 @@ Public Class PSYCHOACOUSTICS_Main
             SoundCardResolution = 16
             File.WriteAllLines(ApplicationRootDirectory & "\Resolution.txt", answer2)
         End Try
+        If SB IsNot Nothing Then SB.Dispose()
+        d.Dispose()
 
     End Sub
 
@@ -614,7 +617,7 @@ Public Class PSYCHOACOUSTICS_Main
     End Sub
 
     ''' <summary>
-    ''' Re-enables every launcher unconditionally, including those SomeLabelsOff disabled at load.
+    ''' Re-enables every launcher, then disables again those SomeLabelsOff disabled at load.
     ''' </summary>
     Sub EnableStartingForm()
         Me.Visible = True
@@ -638,7 +641,20 @@ Public Class PSYCHOACOUSTICS_Main
         CMRLabel.Enabled = True
         TFSGroupBox.Enabled = True
         FastPTCGroupBox.Enabled = True
+        If ExtraLabel.Visible Then SomeLabelsOff()
     End Sub
+    ''' <summary>
+    ''' Starts a part's program; a missing file gives a message and Nothing, so the caller brings
+    ''' this form back instead of leaving it hidden and disabled.
+    ''' </summary>
+    Private Function StartPart(ByVal MyApp As String, Optional ByVal Arguments As String = "") As Process
+        Try
+            Return Process.Start(MyApp, Arguments)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, Msg)
+            Return Nothing
+        End Try
+    End Function
     ''' <summary>
     ''' The threshold form is shown without waiting, so this form stays hidden until
     ''' EnableStartingForm is called, for example by Powrot.
@@ -679,14 +695,13 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Frequency_Selectivity.exe"
         NotchedNoiseMethodLabel.Enabled = True
-        ' If the program file is missing, Process.Start throws after this form has already been
-        ' hidden and disabled.
-        MyProcess = Process.Start(MyApp, "on")
+        MyProcess = StartPart(MyApp, "on")
         ' Polls HasExited on the UI thread, so this form processes no messages until the child
         ' process ends.
-        Do Until MyProcess.HasExited
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             NotchedNoiseMethodLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         ' Lets queued window messages run before the launchers are enabled again.
         Application.DoEvents()
         EnableStartingForm()
@@ -704,10 +719,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Gap_Detection.exe"
         GapDetectoinLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             GapDetectoinLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -722,10 +738,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Masking.exe"
         MaskingLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             MaskingLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -743,10 +760,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Binaural_Unmasking_BMLD.exe"
         BMLDLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             BMLDLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -761,10 +779,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Modulation_Detection.exe"
         ModulationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             ModulationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -777,10 +796,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Intensity_Discrimination.exe"
         IntensityDiscriminationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             IntensityDiscriminationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Me.Refresh()
         Application.DoEvents()
         EnableStartingForm()
@@ -797,10 +817,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Frequency_Discrimination.exe"
         FrequencyDiscriminationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             FrequencyDiscriminationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -817,10 +838,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Interaural_Differences.exe"
         InterauralDifferencesLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             InterauralDifferencesLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -837,10 +859,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\AM_Depth_Discrimination.exe"
         AMDepthDiscriminationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             AMDepthDiscriminationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -856,10 +879,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\FM_Depth_Discrimination.exe"
         FMDeviationDiscriminationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             FMDeviationDiscriminationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -875,10 +899,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\Modulation_Identification.exe"
         ModulationIdentificationLabel.Enabled = True
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             ModulationIdentificationLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -893,10 +918,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyApp As String
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\MELTENOR.exe"
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             MELTENORLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -911,10 +937,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyApp As String
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\MDI.exe"
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             MDILabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -929,10 +956,11 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyApp As String
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\CMR.exe"
-        MyProcess = Process.Start(MyApp, "on")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "on")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             CMRLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -1191,10 +1219,11 @@ Public Class PSYCHOACOUSTICS_Main
         MyApp = ApplicationRootDirectory & "\SWPTC.exe"
         MyProcess = New Process()
         ' SWPTC.exe is started here with "ERB" instead of "on".
-        MyProcess = Process.Start(MyApp, "ERB")
-        Do Until MyProcess.HasExited
+        MyProcess = StartPart(MyApp, "ERB")
+        Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
             SWPTCLabel.Enabled = False
         Loop
+        If MyProcess IsNot Nothing Then MyProcess.Dispose()
         Application.DoEvents()
         EnableStartingForm()
         Process.GetCurrentProcess()
@@ -1235,10 +1264,11 @@ Public Class PSYCHOACOUSTICS_Main
                 MyApp1 = ApplicationRootDirectory & "\SWPTC.exe"
                 MyProcess1 = New Process()
                 ' The argument string becomes "LPN 1".
-                MyProcess1 = Process.Start(MyApp1, "LPN " & SWPTCComboBox.SelectedIndex)
-                Do Until MyProcess1.HasExited
+                MyProcess1 = StartPart(MyApp1, "LPN " & SWPTCComboBox.SelectedIndex)
+                Do Until MyProcess1 Is Nothing OrElse MyProcess1.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess1 IsNot Nothing Then MyProcess1.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
@@ -1265,10 +1295,11 @@ Public Class PSYCHOACOUSTICS_Main
                 MyApp2 = ApplicationRootDirectory & "\SWPTC.exe"
                 MyProcess2 = New Process()
                 ' The argument string becomes "TEN2".
-                MyProcess2 = Process.Start(MyApp2, "TEN" & SWPTCComboBox.SelectedIndex)
-                Do Until MyProcess2.HasExited
+                MyProcess2 = StartPart(MyApp2, "TEN" & SWPTCComboBox.SelectedIndex)
+                Do Until MyProcess2 Is Nothing OrElse MyProcess2.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess2 IsNot Nothing Then MyProcess2.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
@@ -1289,10 +1320,11 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyProcess4 As Process = Nothing
                 MyApp4 = ApplicationRootDirectory & "\SWPTC_ANALYSIS.exe"
                 MyProcess4 = New Process()
-                MyProcess4 = Process.Start(MyApp4)
-                Do Until MyProcess4.HasExited
+                MyProcess4 = StartPart(MyApp4)
+                Do Until MyProcess4 Is Nothing OrElse MyProcess4.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess4 IsNot Nothing Then MyProcess4.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
@@ -1335,10 +1367,11 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyProcess As Process = Nothing
                 MyApp = ApplicationRootDirectory & "\TFS1.exe"
                 MyProcess = New Process()
-                MyProcess = Process.Start(MyApp)
-                Do Until MyProcess.HasExited
+                MyProcess = StartPart(MyApp)
+                Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess IsNot Nothing Then MyProcess.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
@@ -1357,10 +1390,11 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyProcess2 As Process = Nothing
                 MyApp2 = ApplicationRootDirectory & "\TFS_LF.exe"
                 MyProcess2 = New Process()
-                MyProcess2 = Process.Start(MyApp2)
-                Do Until MyProcess2.HasExited
+                MyProcess2 = StartPart(MyApp2)
+                Do Until MyProcess2 Is Nothing OrElse MyProcess2.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess2 IsNot Nothing Then MyProcess2.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
@@ -1380,10 +1414,11 @@ Public Class PSYCHOACOUSTICS_Main
                 ' split into arguments.
                 MyApp3 = ApplicationRootDirectory & "\TFS AF.exe"
                 MyProcess3 = New Process()
-                MyProcess3 = Process.Start(MyApp3)
-                Do Until MyProcess3.HasExited
+                MyProcess3 = StartPart(MyApp3)
+                Do Until MyProcess3 Is Nothing OrElse MyProcess3.HasExited
                     SWPTCLabel.Enabled = False
                 Loop
+                If MyProcess3 IsNot Nothing Then MyProcess3.Dispose()
                 Application.DoEvents()
                 EnableStartingForm()
                 Process.GetCurrentProcess()
