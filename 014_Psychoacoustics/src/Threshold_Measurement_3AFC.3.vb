@@ -240,7 +240,11 @@ Partial Public Class Threshold_Measurement_3AFC
                     ThirdIntervalButton.Refresh()
                 End While
             End If
-            m = SignalBuffer.WritePosition
+            If SoundCardResolution = 16 Then
+                m = SignalBuffer.WritePosition
+            Else
+                m = SignalBuffer.PlayPosition
+            End If
             ' Waits until the position reaches the buffer end or wraps to 0, then stops the
             ' buffer, which ends the outer loop.
             While (m < SignalBuffer.Caps.BufferBytes And m <> 0)
