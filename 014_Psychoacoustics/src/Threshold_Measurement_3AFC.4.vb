@@ -3,7 +3,11 @@ Imports Microsoft.DirectX.DirectSound
 Partial Public Class Threshold_Measurement_3AFC
     Inherits System.Windows.Forms.Form
 
+    Private ThStopRequested As Boolean = False
+
     Public Sub ThMainExperiment()
+
+        ThStopRequested = False
 
         ' Moves focus from StopButton to the next tab-stop control.
         Me.SelectNextControl(StopButton, True, True, True, True)
@@ -301,6 +305,7 @@ Partial Public Class Threshold_Measurement_3AFC
                 Application.DoEvents()
                 If Response = 1 Or Response = 2 Or Response = 3 Then Exit Do
                 Application.DoEvents()
+                If ThStopRequested Then Exit Sub
             Loop
 
             Me.Refresh()
@@ -513,9 +518,9 @@ Partial Public Class Threshold_Measurement_3AFC
         ABS_Threshold = Math.Round(Threshold, 0)
 
         For A = (Discard + 1) To ThTotalNofTurnpoints
-            ' Deviations are taken from the rounded mean ABS_Threshold, and the sum is divided by
+            ' Deviations are taken from the mean Threshold, and the sum is divided by
             ' n. For example, turnpoints 10, 12, 10, 12 give a mean of 11 and an SD of 1.
-            VariAna = VariAna + ((ThTurnpoints(A) - ABS_Threshold) * (ThTurnpoints(A) - ABS_Threshold))
+            VariAna = VariAna + ((ThTurnpoints(A) - Threshold) * (ThTurnpoints(A) - Threshold))
         Next
 
         SD_ABS_Thershold = Math.Sqrt(VariAna / (ThTotalNofTurnpoints - Discard))
@@ -634,6 +639,7 @@ Partial Public Class Threshold_Measurement_3AFC
         FeedbackComboBox.Enabled = True
         ThTotalNumberOfTurnpointsComboBox.Enabled = True
         StopButton.Visible = False
+        ThStopRequested = True
         ' Stopping resets the level, so the next start begins again from InitialLevel.
         ThSignalLevel = InitialLevel
 
