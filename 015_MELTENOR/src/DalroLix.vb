@@ -56,6 +56,7 @@ Partial Public Class DalroLix
         ' come back in their stored, interleaved order.
         bin = New System.IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read)
         br = New System.IO.BinaryReader(bin)
+        Try
 
         'Read the file header:
         For Lp = 0 To 3
@@ -86,8 +87,10 @@ Partial Public Class DalroLix
         For Lp = 1 To DataLength
             Samples(Lp) = br.ReadInt16
         Next Lp
+        Finally
         br.Close()
         bin.Close()
+        End Try
 
         'Put the sampling rate into the first element of the function result:
         Samples(0) = SampleRate
@@ -232,7 +235,7 @@ Partial Public Class DalroLix
         For Lp = 1 To xxx.Length - 1
             If Math.Abs(xxx(Lp)) > FindMax Then
                 FindMax = Math.Abs(xxx(Lp))
-                MsgBox(FindMax)
+                System.Diagnostics.Debug.WriteLine(FindMax)
             End If
         Next Lp
     End Function   'FindMax
@@ -386,6 +389,9 @@ Partial Public Class DalroLix
         SBAR.Height = Original.Size.Height - 2
         newGraphics.CopyFromScreen(CInt(x * ROEX_DRAW1.sclX), CInt(y * ROEX_DRAW1.sclY), 0, 0, Original.Size, CopyPixelOperation.SourceCopy)
         Original.Save(PathAndFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        newGraphics.Dispose()
+        screenCapture.Dispose()
+        Original.Dispose()
         Return NoError
     End Function
     Public Sub GetJPGName()
@@ -417,7 +423,11 @@ Partial Public Class DalroLix
         For Each File In files
             'Do nothing just go through loop
         Next
-        ROEX_DRAW1.JpegFileName = MELTENOR.Subject & "_" & dateString & dateString1 & dateString2 & "_" & Convert.ToString(files.Length + 1) & ".jpg"
+        Dim Nr As Integer = files.Length + 1
+        Do While System.IO.File.Exists(MELTENOR.Subject & "_" & dateString & dateString1 & dateString2 & "_" & Convert.ToString(Nr) & ".jpg")
+            Nr += 1
+        Loop
+        ROEX_DRAW1.JpegFileName = MELTENOR.Subject & "_" & dateString & dateString1 & dateString2 & "_" & Convert.ToString(Nr) & ".jpg"
     End Sub
 #End Region
 End Class
