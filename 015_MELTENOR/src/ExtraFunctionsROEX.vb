@@ -35,7 +35,7 @@ Public Class ExtraFunctionsROEX
     ''' </summary>
     Public Function WaitForProcessEnd(ByVal ID As Integer) As Boolean
         Dim Processes() As Process = Process.GetProcesses
-        For i As Integer = 1 To Processes.Length - 1 ' note i am explicitly setting i to 1 you may want to set it to another value
+        For i As Integer = 0 To Processes.Length - 1 ' note i am explicitly setting i to 0 you may want to set it to another value
             If Processes(i).Id = ID Then
                 Do Until Processes(i).HasExited = True ' until it ends
                     Debug.WriteLine("CMD  with IP = " & ID & " is still active")
