@@ -36,12 +36,14 @@ Partial Public Class Trial
         TENLevelTextBox.ReadOnly = True
         'error check level
         Try
-            SWPTC_MAIN.TENSPLLevel = Convert.ToDouble(Me.TENLevelTextBox.Text)
+            Dim level As Double = Convert.ToDouble(Me.TENLevelTextBox.Text)
             ' Both bounds are inclusive. With MaxlevelForNoise of 100, values from -10 to 80 are
             ' accepted.
-            If SWPTC_MAIN.TENSPLLevel < -10 Or SWPTC_MAIN.TENSPLLevel > SWPTC_MAIN.MaxlevelForNoise - 20 Then
+            If level < -10 Or level > SWPTC_MAIN.MaxlevelForNoise - 20 Then
                 MsgBox("Number >= -10 and <" & (SWPTC_MAIN.MaxlevelForNoise - 20).ToString() & " expected!", MsgBoxStyle.OkOnly, "SWPTC warning message")
                 TENLevelTextBox.Text = ""
+            Else
+                SWPTC_MAIN.TENSPLLevel = level
             End If
         Catch
             TENLevelTextBox.Text = ""
