@@ -61,11 +61,13 @@ Partial Public Class Trial
         Me.LBNCutOffFrequencyTextBox.ReadOnly = True
 
         Try
-            SWPTC_MAIN.LBNCutOffFrequency = Convert.ToDouble(Me.LBNCutOffFrequencyTextBox.Text)
+            Dim CutOff As Double = Convert.ToDouble(Me.LBNCutOffFrequencyTextBox.Text)
             ' Values from 10 to 4000 pass; both end values are accepted.
-            If SWPTC_MAIN.LBNCutOffFrequency < 10 Or SWPTC_MAIN.LBNCutOffFrequency > 4000 Then
+            If CutOff < 10 Or CutOff > 4000 Then
                 Me.LBNCutOffFrequencyTextBox.Text = ""
                 MsgBox("Number >=10 and <4000 expected!", MsgBoxStyle.OkOnly, "SWPTC warning message")
+            Else
+                SWPTC_MAIN.LBNCutOffFrequency = CutOff
             End If
         Catch
             Me.LBNCutOffFrequencyTextBox.Text = ""
@@ -87,12 +89,14 @@ Partial Public Class Trial
 
         ' Same pattern as the cutoff box: unparsable text is caught and the box is cleared.
         Try
-            SWPTC_MAIN.LBNTotalLevel = Convert.ToDouble(Me.LBNTotalLevelTextBox.Text)
+            Dim TotalLevel As Double = Convert.ToDouble(Me.LBNTotalLevelTextBox.Text)
             ' The accepted window spans 90 dB and ends at MaxlevelForNoise. With a maximum of 100
             ' dB SPL, entries from 10 to 100 pass.
-            If SWPTC_MAIN.LBNTotalLevel < (SWPTC_MAIN.MaxlevelForNoise - 90) Or SWPTC_MAIN.LBNTotalLevel > SWPTC_MAIN.MaxlevelForNoise Then
+            If TotalLevel < (SWPTC_MAIN.MaxlevelForNoise - 90) Or TotalLevel > SWPTC_MAIN.MaxlevelForNoise Then
                 Me.LBNTotalLevelTextBox.Text = ""
                 MsgBox("Number >=" & (SWPTC_MAIN.MaxlevelForNoise - 90).ToString() & " and <" & SWPTC_MAIN.MaxlevelForNoise.ToString() & " expected!", MsgBoxStyle.OkOnly, "SWPTC warning message")
+            Else
+                SWPTC_MAIN.LBNTotalLevel = TotalLevel
             End If
         Catch
             Me.LBNTotalLevelTextBox.Text = ""
