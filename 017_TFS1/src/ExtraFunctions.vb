@@ -277,7 +277,7 @@ Public Class ExtraFunctions
         ' Only the seconds field is read, so timing moves in whole seconds. Past the minute
         ' boundary the wait first spins until Second drops below the start, then on to the
         ' remainder: start 50 and Delay 15 end at second 5.
-        If Delay + currentTime <= 60 Then
+        If Delay + currentTime <= 59 Then
             While ((System.DateTime.Now.Second < currentTime + Delay))
                 For t As Integer = 1 To 10000 Step 1
                 Next t
@@ -438,9 +438,11 @@ Public Class ExtraFunctions
             bw.Close()
             fs.Close()
         Catch
+            bw.Close()
+            fs.Close()
             MsgBox("Level you requested cannot be acheived without increasing" & CR & _
                    "the maximum output voltage from your system", , "TFS TESTS warning message")
-
+            Return False
         End Try
 
         Return True
@@ -565,6 +567,7 @@ Public Class ExtraFunctions
                         ' Scaling by 8388606 keeps a sample of ±1 inside the 24-bit range; Fix
                         ' truncates toward zero.
                         B1 = Fix(SSSS(i) * 8388606)
+                        If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                         If B1 < 0 Then
                             ' Converts to 24-bit two's complement, e.g. -1 becomes 16777215, bytes
                             ' FF FF FF.
@@ -596,6 +599,7 @@ Public Class ExtraFunctions
                         bw.Write(CByte(0))
 
                         A = Fix(TTTT(i) * 8388606)
+                        If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                         If A < 0 Then
                             A = 16777216L - Math.Abs(A)
                         End If
@@ -615,6 +619,7 @@ Public Class ExtraFunctions
             ElseIf filename = System.IO.Directory.GetCurrentDirectory & "\Calibration_Tone_24B.wav" Then
                 For i = 0 To SSSS.Length - 2
                     B1 = Fix(SSSS(i) * 8388606)
+                    If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                     If B1 < 0 Then
                         B1 = 16777216L - Math.Abs(B1)
                     End If
@@ -629,6 +634,7 @@ Public Class ExtraFunctions
                     bw.Write(CByte(B2))
 
                     A = Fix(TTTT(i) * 8388606)
+                    If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                     If A < 0 Then
                         A = 16777216L - Math.Abs(A)
                     End If
@@ -646,6 +652,7 @@ Public Class ExtraFunctions
             Else
                 For i = 0 To SSSS.Length - 2
                     B1 = Fix(SSSS(i) * 8388606)
+                    If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                     If B1 < 0 Then
                         B1 = 16777216L - Math.Abs(B1)
                     End If
@@ -657,6 +664,7 @@ Public Class ExtraFunctions
                     B4 = B1 - 256 * B3 - 65536 * B2
 
                     A = Fix(TTTT(i) * 8388606)
+                    If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                     If A < 0 Then
                         A = 16777216L - Math.Abs(A)
                     End If
@@ -682,6 +690,8 @@ Public Class ExtraFunctions
             fs.Close()
             Return True
         Catch
+            bw.Close()
+            fs.Close()
             MsgBox("Level you requested cannot be acheived without increasing" & CR & _
                    "the maximum output voltage from your system", , "TFS TESTS warning message")
             Return False
