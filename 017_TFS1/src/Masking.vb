@@ -16,7 +16,7 @@ Public Class Masking
         Me.Visible = False
     End Sub
     Private Sub CheckBox1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        TFS1.MaskingInOtherEar = Not TFS1.MaskingInOtherEar
+        TFS1.MaskingInOtherEar = CheckBox1.Checked
 
 
         If TFS1.MaskingInOtherEar = True Then
