@@ -201,6 +201,7 @@ Partial Public Class TFS1
             sig_dur_TFS1 = sig_dur_TFS1_MS / 1000
             isi_MS = CType(ISITextBox.Text, Double)
             isi = isi_MS / 1000
+            If InitialChoice.CF_Factor = True Then isi = 0.5
 
             If MaskingInOtherEar = True Then MaskingTextBox.Visible = True
 
