@@ -74,13 +74,13 @@ Partial Public Class TFS1
                 NoiseConstant = -15.9
             End If
             ' The first 44 bytes are skipped as a header. Each sample is two bytes, low byte
-            ' first. A high byte above 128 counts as negative: bytes 16 and 255 give -1*256+16 =
+            ' first. A high byte of 128 or above counts as negative: bytes 16 and 255 give -1*256+16 =
             ' -240.
             For i = 44 To NoiseFile.Length - 1 Step 2
                 ' i - 44 is always even, so the division is exact: i = 44 gives sample 0, i = 46
                 ' gives sample 1.
                 NoiseSampleOrdinal = ((i - 44) / 2)
-                If (NoiseFile(i + 1) > 128) Then amplitudeOdd = (256 - NoiseFile(i + 1)) * -1 Else amplitudeOdd = NoiseFile(i + 1)
+                If (NoiseFile(i + 1) >= 128) Then amplitudeOdd = (256 - NoiseFile(i + 1)) * -1 Else amplitudeOdd = NoiseFile(i + 1)
                 NoiseSample(NoiseSampleOrdinal) = (256 * amplitudeOdd) + NoiseFile(i)
             Next i
         Else
@@ -264,14 +264,14 @@ Partial Public Class TFS1
                 CentreFrequencyTextBox.Text = ""
             End Try
             CentreFrequency = CentreFrequencyTextBox.Text
-            If CentreFrequency <> "" Then
+            If CentreFrequency <> "" And IsNumeric(FundamentalFrequency) Then
                 ' A CDbl call needs FundamentalFrequency to hold a number when this runs.
                 If CentreFrequency >= 11 * CDbl(FundamentalFrequency) Then
                     Label4.Visible = False
                     Label5.Visible = False
                 End If
             End If
-            If CentreFrequency <> "" Then
+            If CentreFrequency <> "" And IsNumeric(FundamentalFrequency) Then
                 ' The hint label appears when the centre is below 11 times the fundamental. With
                 ' F0 200 the threshold is 2200.
                 If CentreFrequency < 11 * CDbl(FundamentalFrequency) Then
@@ -352,11 +352,10 @@ Partial Public Class TFS1
         End Try
         If IsNumeric(StimulusDurationTextBox.Text) Then
             sig_dur_TFS1_MS = CDbl(StimulusDurationTextBox.Text)
-        Else
-            ' The box is locked again only when it ends up empty or non-numeric.
-            StimulusDurationTextBox.ReadOnly = True
-            StimulusDurationTextBoxTextChanged = False
         End If
+        ' The box is locked again on every leave.
+        StimulusDurationTextBox.ReadOnly = True
+        StimulusDurationTextBoxTextChanged = False
     End Sub
 
     Private Sub ISITextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ISITextBox.MouseLeave
@@ -378,10 +377,9 @@ Partial Public Class TFS1
         End Try
         If IsNumeric(ISITextBox.Text) Then
             isi_MS = CDbl(ISITextBox.Text)
-        Else
-            ISITextBox.ReadOnly = True
-            ISITextBoxTextChanged = False
         End If
+        ISITextBox.ReadOnly = True
+        ISITextBoxTextChanged = False
 
     End Sub
 
@@ -475,8 +473,8 @@ Partial Public Class TFS1
         Dim snd, snd1 As Double
         Dim SND2 As String
         ' An empty fundamental is replaced by 200 before it is used below.
-        If FundamentalFrequency = "" Then FundamentalFrequency = 200
-        SND2 = Math.Round(0.8 * CentreFrequency, 0).ToString
+        If Trim(FundamentalFrequency) = "" Then FundamentalFrequency = 200
+        If IsNumeric(CentreFrequency) Then SND2 = Math.Round(0.8 * CentreFrequency, 0).ToString
 
         Try
             snd1 = Convert.ToDouble(StartingFrequencyDeviationTextBox.Text)
@@ -512,10 +510,10 @@ Partial Public Class TFS1
             End If
         Else
             FundamentalFrequencyTextBoxTextChanged = False
-            StartingFrequencyDeviationTextBoxTextChanged = False
             FundamentalFrequencyTextBox.ReadOnly = True
-            StartingFrequencyDeviationTextBox.ReadOnly = True
         End If
+        StartingFrequencyDeviationTextBoxTextChanged = False
+        StartingFrequencyDeviationTextBox.ReadOnly = True
     End Sub
 
     Private Sub EarTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles EarTextBox.MouseLeave
