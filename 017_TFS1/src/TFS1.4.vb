@@ -13,6 +13,8 @@ Partial Public Class TFS1
     ''' classes to read. CR is the line break placed between field names in the warning message.
     ''' </summary>
     Private Const CR As String = Chr(13) & Chr(10)
+    Private NoiseLevelBeforePractice As Double
+    Private NoiseLevelSavedForPractice As Boolean = False
 
 
     ''' <summary>
@@ -145,7 +147,7 @@ Partial Public Class TFS1
 
             If Not InitialChoice.TFS1PracticeButtonPressed Then
                 Try
-                    If Not (ComponentPhases.ToUpper <> "RANDOM" Or ComponentPhases.ToUpper <> "COSINE" Or ComponentPhases.ToUpper <> "'1,3'") Then
+                    If Not (ComponentPhases.ToUpper = "RANDOM" Or ComponentPhases.ToUpper = "COSINE" Or ComponentPhases.ToUpper = "'1,3'") Then
                         Convert.ToDouble("")
                     End If
                 Catch ex As Exception
@@ -214,6 +216,8 @@ Partial Public Class TFS1
                     Warning_Message = "Input data in the following fields are incorrect:" & CR & Warning_Message
                 End If
                 MsgBox(Warning_Message, MsgBoxStyle.OkOnly, "TFS TESTS  warning message")
+            Else
+                MsgBox(ex.Message, MsgBoxStyle.OkOnly, "TFS TESTS  warning message")
             End If
         End Try
 
@@ -259,6 +263,7 @@ Partial Public Class TFS1
         SaveInputDataButton.Enabled = False
         NoCompsWithinPassbandTextBox.Visible = False
         ' Practice replaces the noise level with InitialChoice.NoiseLevelPer1kERBForPracticing.
+        If Not NoiseLevelSavedForPractice AndAlso Double.TryParse(NoiseLevelPer1kERB.ToString, NoiseLevelBeforePractice) Then NoiseLevelSavedForPractice = True
         NoiseLevelPer1kERB = InitialChoice.NoiseLevelPer1kERBForPracticing
         NoiseLevelTextBox.Text = NoiseLevelPer1kERB.ToString
         SubjectLabel.Location = New System.Drawing.Point(295, 66)
@@ -291,6 +296,10 @@ Partial Public Class TFS1
         LoadInputDataButton.Enabled = True
         SaveInputDataButton.Enabled = True
         NoCompsWithinPassbandTextBox.Visible = True
+        If NoiseLevelSavedForPractice Then
+            NoiseLevelPer1kERB = NoiseLevelBeforePractice
+            NoiseLevelSavedForPractice = False
+        End If
         NoiseLevelTextBox.Text = NoiseLevelPer1kERB.ToString
 
         SubjectLabel.Location = New System.Drawing.Point(226, 28)
