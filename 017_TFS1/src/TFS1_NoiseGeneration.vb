@@ -101,7 +101,7 @@ Public Class TFS1_NoiseGeneration
         Dim ReflectedAndReversedFourierMagnitudeComplex() As Double
         Dim NSquared As Integer = CInt(Int(Log2(NumberOfOutputSamples)))
         'NSquared - the arror coming from using number of points in several power of two fft
-        Dim NCalculated As Integer = CInt(2 ^ (NSquared / 2))
+        Dim NCalculated As Integer = CInt(2 ^ (NSquared - 1))
         'NCalculated - number of points for the main fft
         Dim NyquistFrequency As Integer = CInt(0.5 * SamplingRate)
         'NyquistFrequency - sampling rate divided by two
@@ -278,7 +278,7 @@ Public Class TFS1_NoiseGeneration
             Next
         Else
 
-            For StepCounter = 1 To StepNumber
+            For StepCounter = 1 To StepNumber + 1
                 CounterI = CounterI + 1
                 MiddleFrequency = 0.5 * (HFrequency + LFrequency)
                 BandwidthMIN = MiddleFrequency - 0.5 * Bandwidth
@@ -676,7 +676,7 @@ Public Class TFS1_NoiseGeneration
         FourierMagnitudeMIN = CInt(Int(BandwidthMIN * (NoiseLengthInPoints) / (NyquistFrequency)))
         FourierMagnitudeMAX = CInt(Int(BandwidthMAX * (NoiseLengthInPoints) / NyquistFrequency))
         NumberOfCoefficients = FourierMagnitudeMAX - FourierMagnitudeMIN + 1
-        ReDim xn(0 To FourierMagnitudeMAX - FourierMagnitudeMIN + 1)
+        ReDim xn(0 To FourierMagnitudeMAX - FourierMagnitudeMIN + 2)
 
         For I = 1 To npts
             NoaiseBand(I) = 0.0 : band2_semi_bandwidth(I) = 0.0
@@ -710,11 +710,13 @@ Public Class TFS1_NoiseGeneration
                        "Some bands will overlap !!!" & vbCrLf & _
                        "Application will exit now")
                 Application.Exit()
+                End
             End If
             If BandwidthMAX > NyquistFrequency Then
                 MsgBox("The highest frequency in the signal is higher than Nyquist frequency" & vbCrLf & _
                        "Application will exit now")
                 Application.Exit()
+                End
             End If
             FourierMagnitudeMIN = CInt(Int(BandwidthMIN * (NoiseLengthInPoints) / (NyquistFrequency)))
             FourierMagnitudeMAX = CInt(Int(BandwidthMAX * (NoiseLengthInPoints) / (NyquistFrequency)))
@@ -725,7 +727,7 @@ Public Class TFS1_NoiseGeneration
                 ' all FRO bands share one phase pattern, indexed from each band's own
                 ' FourierMagnitudeMIN.
                 If I = 1 Then
-                    For HH = 1 To NumberOfCoefficients
+                    For HH = 1 To NumberOfCoefficients + 1
                         ' Rnd with a negative argument reseeds from that argument and returns the
                         ' same value for the same argument, so these phases repeat on every call
                         ' and run. That is what keeps the FRO noise frozen.
@@ -740,7 +742,7 @@ Public Class TFS1_NoiseGeneration
                     'Front
                     SinusPhase(H + 1) = 1
                     SinusPhase(npts - H + 1) = 1
-                    CoMNoise(H + 1) = (2 * PI * xn(H - FourierMagnitudeMIN))
+                    CoMNoise(H + 1) = (2 * PI * xn(H - FourierMagnitudeMIN + 1))
                     CoMNoise(npts - H + 1) = -1 * (CoMNoise(H + 1))
                 Next
             Else
@@ -783,8 +785,9 @@ Public Class TFS1_NoiseGeneration
             ResponseBox.Shaping()
             Noise_Noise = FiltersAndFFT.Filtering(Noise_Noise, ResponseBox.Coeffs)
             Noise_Noise = ExtraFunctions.Hanning(SamplingRate, Noise_Noise, TFS1.TFS1Ramps)
+        Else
+            Noise_Noise = ExtraFunctions.Hanning(SamplingRate, Noise_Noise, TFS1.TFS1Ramps)
         End If
-        Noise_Noise = ExtraFunctions.Hanning(SamplingRate, Noise_Noise, TFS1.TFS1Ramps)
         ' Uniform level rove of ±RandomLevelRangeForNoiseBands / 2 dB; a range of 10 gives -5 to
         ' +5 dB.
         RandomLevel = InitialChoice.RandomLevelRangeForNoiseBands * (Rnd() - 0.5)
@@ -861,9 +864,9 @@ Public Class TFS1_NoiseGeneration
         'Here, for StepNumber times, comodulated noise is generated, start for..
         For jjj = FourierMagnitudeMIN To FourierMagnitudeMAX
             band2_semi_bandwidth(jjj + 1) = Sin(CoMNoise(jjj + 1))
-            band2_semi_bandwidth(npts - jjj) = Sin(CoMNoise(npts - jjj))
+            band2_semi_bandwidth(npts - jjj + 1) = Sin(CoMNoise(npts - jjj + 1))
             NoaiseBand(jjj + 1) = Cos(CoMNoise(jjj + 1))
-            NoaiseBand(npts - jjj) = Cos(CoMNoise(npts - jjj))
+            NoaiseBand(npts - jjj + 1) = Cos(CoMNoise(npts - jjj + 1))
         Next
         'Re_Im_mg_Phase For the fft
         For jjj = 1 To npts
@@ -894,8 +897,9 @@ Public Class TFS1_NoiseGeneration
         If ResponseBox.StimulusType = "Shaped" Then
             NOI = FiltersAndFFT.Filtering(NOI, ResponseBox.Coeffs)
             NOI = ExtraFunctions.Hanning(SamplingRate, NOI, TFS1.TFS1Ramps)
+        Else
+            NOI = ExtraFunctions.Hanning(SamplingRate, NOI, TFS1.TFS1Ramps)
         End If
-        NOI = ExtraFunctions.Hanning(SamplingRate, NOI, TFS1.TFS1Ramps)
         RandomLevel = InitialChoice.RandomLevelRangeForNoiseBands * (Rnd() - 0.5)
         NOI = ExtraFunctions.Normalize_RMS(NOI, ExtraFunctions.LevelToRMS(RandomLevel + TFS1.SignalLevel - 20 * Log10(InitialChoice.MeasuredVoltage) - 4, InitialChoice.UZero))
         RMS_Energy_of_Noise = ExtraFunctions.LevelToRMS(RandomLevel + TFS1.SignalLevel - 20 * Log10(InitialChoice.MeasuredVoltage) - 4, InitialChoice.UZero)
