@@ -164,6 +164,8 @@ Partial Public Class BIN_MAIN
                            (Convert.ToInt16(ICD.Chars(ppp)) < 211 Or Convert.ToInt16(ICD.Chars(ppp)) > 211) And _
                         (Convert.ToInt16(ICD.Chars(ppp)) <> 32) Then
                         MsgBox(ICD.Chars(ppp) & "  -  invalid character in the name", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
+                        SubjectTextBox.Text = ""
+                        Exit For
                     Else
                         Subject = ICD
                     End If
@@ -307,7 +309,7 @@ Partial Public Class BIN_MAIN
         Catch
             StimulusDurationTextBox.Text = "0"
         End Try
-        sig_dur_TFS_LF = Convert.ToDouble(StimulusDurationTextBox.Text)
+        sig_dur_TFS_LF = Convert.ToDouble(StimulusDurationTextBox.Text) / 1000.0
         StimulusDurationTextBox.ReadOnly = True
 
     End Sub
@@ -332,7 +334,7 @@ Partial Public Class BIN_MAIN
         Catch
             ISITextBox.Text = "0"
         End Try
-        isi = Convert.ToDouble(ISITextBox.Text)
+        isi = Convert.ToDouble(ISITextBox.Text) / 1000.0
         ISITextBox.ReadOnly = True
 
     End Sub
@@ -408,7 +410,7 @@ Partial Public Class BIN_MAIN
 
                 For i = 0 To Flines.Length - 1
                     Dim S1 As String = Flines(i)
-                    KK = 0
+                    KK = -1
                     For j = 0 To S1.Length - 1
                         ' Everything from the first '%' or tab character onward is treated as a
                         ' comment and dropped.
@@ -417,7 +419,7 @@ Partial Public Class BIN_MAIN
                             Exit For
                         End If
                     Next
-                    If KK = 0 Then
+                    If KK = -1 Then
                         TMP = RTrim(S1)
                     Else
                         TMP = ""
@@ -446,6 +448,7 @@ Partial Public Class BIN_MAIN
                     MultiRunExperiment = False
                     MsgBox("Error reading input file", , )
                     StartButton.Enabled = False
+                    Exit Try
                 End If
                 Subject = SSS(1)
                 SubjectTextBox.Text = SSS(1)
@@ -631,9 +634,9 @@ Partial Public Class BIN_MAIN
                 SignalLevelInRightEarTextBox.Text = SSS(q + 4)
                 SignalLevelInRightEar = Convert.ToDouble(SSS(q + 4))
                 StimulusDurationTextBox.Text = SSS(q + 5)
-                sig_dur_TFS_LF = Convert.ToDouble(SSS(q + 5))
+                sig_dur_TFS_LF = Convert.ToDouble(SSS(q + 5)) / 1000.0
                 ISITextBox.Text = SSS(q + 6)
-                isi = Convert.ToDouble(SSS(q + 6))
+                isi = Convert.ToDouble(SSS(q + 6)) / 1000.0
                 StartingPhaseShiftTextBox.Text = SSS(q + 7)
                 StartingPhaseShift = Convert.ToDouble(SSS(q + 7))
                 Me.Refresh()
