@@ -508,10 +508,10 @@ Partial Public Class BMLD_Trial
                         ' log10(bandwidth). For example, 50 dB/Hz over 100 Hz gives 70 dB SPL.
                         RightEarNoiseLevelInNBForRightEar = Round(PSDofNoise + 10 * Log10(BMLD_1.RightEarNBBandwidth), 1)
                         ' The upper limit is MaxLevelForNoise spread over BMLD_1.NBBandwidth. A
-                        ' maximum of 90 dB over 1000 Hz allows at most 60 dB/Hz. Negative spectrum
-                        ' levels are refused.
+                        ' maximum of 90 dB over 1000 Hz allows at most 60 dB/Hz. The lower limit is
+                        ' MinLevelForNoise spread the same way.
                         MaxLevelPSD = Round((BMLD_1.MaxLevelForNoise - 10 * Log10(BMLD_1.NBBandwidth)), 1)
-                        MinLevelPSD = 0
+                        MinLevelPSD = Round((BMLD_1.MinLevelForNoise - 10 * Log10(BMLD_1.NBBandwidth)), 1)
                         If PSDofNoise > MaxLevelPSD Or PSDofNoise < MinLevelPSD Then
                             RightEarPSDTextBox.Text = ""
                             MsgBox("Number less than " & MaxLevelPSD.ToString + " expected!!", , BMLD_1.Msg)
