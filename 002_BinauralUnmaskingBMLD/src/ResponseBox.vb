@@ -168,9 +168,9 @@ Public Class ResponseBox
             End If
         End If
 
-        ' A peak above 1 in Levels_DCJM ends the run through StopButton_Click, and this trial
+        ' A peak above 1 in either channel ends the run through StopButton_Click, and this trial
         ' writes and plays nothing.
-        If DalroLix.FindMax(Levels_DCJM) > 1 Then
+        If DalroLix.FindMax(Levels_DCJM) > 1 OrElse DalroLix.FindMax(Levels_D) > 1 Then
             MsgBox("Levels are too high")
             StopButton.PerformClick()
         Else
@@ -671,7 +671,7 @@ Public Class ResponseBox
                     Next
                 End If
             End If
-            If DalroLix.FindMax(Poziomy_DCJM) > 1 Then
+            If DalroLix.FindMax(Poziomy_DCJM) > 1 OrElse DalroLix.FindMax(Poziomy_D) > 1 Then
                 MsgBox("Levels are too high")
                 StopButton.PerformClick()
                 Exit Sub
