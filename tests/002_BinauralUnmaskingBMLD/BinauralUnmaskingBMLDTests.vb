@@ -276,6 +276,26 @@ Namespace BinauralUnmaskingBMLDTests
                 End Sub, files:={Example("BMLDExampleFORNoise")})
         End Sub
 
+        ''' <summary>2 AFC, simultaneous: a noise-band signal as long as the masker and shifted by 1000 µs in the
+        ''' right ear fits the second interval; the right ear starts 48 samples after the left.</summary>
+        <Fact>
+        Public Sub TwoAFCTimeShiftedSignalFillsTheSecondInterval()
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Bob"
+                    setup.ProbeTypeComboBox.SelectedIndex = 1
+                    setup.MicroSecondsTextBox.Text = "1000"
+                    setup.SignalDurationTextBox.Text = setup.MaskerDurationTextBox.Text
+                    setup.SignalDelayAheadMaskerTextBox.Text = "0"
+                    setup.SaveInDtataButton.PerformClick()
+                    Forms.SignalsGeneration.CalculateBandofNoiseAsSIGNALForBMLD(2)
+                    Dim onset = Function(ear As Integer) Enumerable.Range(0, BMLD_1.NOISE_SIGNAL.GetLength(1)).First(Function(i) BMLD_1.NOISE_SIGNAL(ear, i) <> 0)
+                    Assert.Equal(48, onset(2) - onset(1))
+                End Sub, files:={Example("BMLDExampleSIMNoise")})
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>NmR: the right ear of the played sound holds the typed right-ear masker band (2000/400 Hz), not the
         ''' left-ear one (1000/300 Hz).</summary>
         <Fact>
