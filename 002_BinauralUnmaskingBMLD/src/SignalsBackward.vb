@@ -9,12 +9,12 @@ Public Class SignalsBackward
     End Sub
 
     ''' <summary>
-    ''' Builds the narrow-band-noise probe, places it in the interval numbered by XXXXXX and saves
+    ''' Builds the narrow-band-noise probe, places it in the interval given by Interval and saves
     ''' it. Each interval is laid out as probe (BMLDSignalDuration), then gap
     ''' (SignalDelayAheadMasker), then masker (BMLDMaskerDuration), then BMLDisi before the next
     ''' interval. All durations are in ms.
     ''' </summary>
-    Public Sub CalculateNoiseBandAsSignalForBMLD_BACKWARD(ByVal XXXXXX)
+    Public Sub CalculateNoiseBandAsSignalForBMLD_BACKWARD(ByVal Interval)
 
         Dim TimeI As Integer
         Dim SIG_L(1) As Double
@@ -124,9 +124,9 @@ Public Class SignalsBackward
 
             Dim Gardetia_F As New DalroLix()
 
-            ' XXXXXX = 1 puts the probe at the start of the first interval; any other value puts
+            ' Interval = 1 puts the probe at the start of the first interval; any other value puts
             ' it in the second.
-            If XXXXXX = 1 Then
+            If Interval = 1 Then
                 For TimeI = 1 To temp_Sig_Renamed.Length - 1
 
                     SIG_L(TimeI) = temp_SIG_L(TimeI)
@@ -192,21 +192,21 @@ Public Class SignalsBackward
 
             Dim Gardetia_F As New DalroLix()
 
-            If XXXXXX = 1 Then
+            If Interval = 1 Then
                 For TimeI = 1 To temp_Sig_Renamed.Length - 1
                     SIG_L(TimeI + sigstart) = temp_SIG_L(TimeI)
                     SIG_R(TimeI + sigstart + GapDelay) = temp_SIG_R(TimeI)
                 Next TimeI
             End If
 
-            If XXXXXX = 2 Then
+            If Interval = 2 Then
                 For TimeI = 1 To temp_Sig_Renamed.Length - 1
                     SIG_L(TimeI + interval1start) = temp_SIG_L(TimeI)
                     SIG_R(TimeI + interval1start + GapDelay) = temp_SIG_R(TimeI)
                 Next TimeI
             End If
 
-            If XXXXXX = 3 Then
+            If Interval = 3 Then
                 ' In the third interval the last probe sample is not copied.
                 For TimeI = 1 To temp_Sig_Renamed.Length - 2
                     SIG_L(TimeI + interval2start) = temp_SIG_L(TimeI)
@@ -233,9 +233,9 @@ Public Class SignalsBackward
     End Sub
     ''' <summary>
     ''' Builds the tone probe with its own frequency, phase and level per ear, places it in the
-    ''' interval numbered by XXXXXX and saves it as S#.wav.
+    ''' interval given by Interval and saves it as S#.wav.
     ''' </summary>
-    Public Sub CalculateSineForBMLD_BACKWARD(ByVal XXXXXX)
+    Public Sub CalculateSineForBMLD_BACKWARD(ByVal Interval)
 
         Dim SignalProbeToPlay(1) As Double
         Dim TimeI As Integer
@@ -278,7 +278,7 @@ Public Class SignalsBackward
             SIG_R = DalroLix.Hanning(BMLD_1.SamplingRate, SIG_R, Int(ramp_time_r * 2 * BMLD_1.SamplingRate))
 
 
-            If XXXXXX = 1 Then
+            If Interval = 1 Then
                 For TimeI = 1 To SIG_L.Length - 1
 
                     SignalProbeToPlay(TimeI) = SIG_L(TimeI)
@@ -368,14 +368,14 @@ Public Class SignalsBackward
             SIG_R = DalroLix.Hanning(BMLD_1.SamplingRate, SIG_R, Int(ramp_time_r * 2 * BMLD_1.SamplingRate))
 
 
-            If XXXXXX = 1 Then
+            If Interval = 1 Then
                 For TimeI = 1 To SIG_L.Length - 1
 
                     SignalProbeToPlay(TimeI + start1) = SIG_L(TimeI)
                     SIG_PROBE_R_toplay(TimeI + start1) = SIG_R(TimeI)
                 Next TimeI
             End If
-            If XXXXXX = 2 Then
+            If Interval = 2 Then
                 For TimeI = 1 To SIG_L.Length - 1
 
                     SignalProbeToPlay(TimeI + start2) = SIG_L(TimeI)
@@ -383,7 +383,7 @@ Public Class SignalsBackward
 
                 Next TimeI
             End If
-            If XXXXXX = 3 Then
+            If Interval = 3 Then
                 For TimeI = 1 To SIG_L.Length - 2
 
                     SignalProbeToPlay(TimeI + start3) = SIG_L(TimeI)
@@ -431,7 +431,7 @@ Public Class SignalsBackward
     ''' Builds the masker for every interval, placed after the probe and the delay, and saves it as
     ''' N#.wav.
     ''' </summary>
-    Public Sub BMLDMakeNarrowBandOfNoise_BACKWARD(ByVal XXXXXX)
+    Public Sub BMLDMakeNarrowBandOfNoise_BACKWARD(ByVal Interval)
         'This function generates the masker signal that will be used for BMLD threshold calculation
 
         Dim ARD_Pink As New NoiseGeneration
@@ -469,14 +469,14 @@ Public Class SignalsBackward
             NoiseM2 = SignalsGeneration.NarrowBandNoiseBMLD()
 
 
-            ' In 2 AFC, XXXXXX picks how the ears' maskers relate rather than an interval: 1 gives
+            ' In 2 AFC, Interval picks how the ears' maskers relate rather than an interval: 1 gives
             ' the same band in both ears, 2 separate bands. Any other value leaves the first
             ' interval without masker.
-            If XXXXXX = 1 Or XXXXXX = 2 Then
+            If Interval = 1 Or Interval = 2 Then
                 For TimeI = 1 To NoiseM.Length - 1
                     PinkNoise(TimeI + SignalDelayWithinMasker) = NoiseM(TimeI)
 
-                    If XXXXXX = 2 Then
+                    If Interval = 2 Then
                         PinkNoise2(TimeI + SignalDelayWithinMasker) = NoiseM2(TimeI)
                     Else
                         PinkNoise2(TimeI + SignalDelayWithinMasker) = NoiseM(TimeI)
@@ -493,7 +493,7 @@ Public Class SignalsBackward
             ' to its offset than the first.
             For TimeI = 0 To NoiseM.Length - 2
                 PinkNoise(TimeI + SecondMaskerSwitch) = NoiseM(TimeI)
-                If XXXXXX = 2 Then
+                If Interval = 2 Then
                     PinkNoise2(TimeI + SecondMaskerSwitch) = NoiseM2(TimeI)
                 Else
                     PinkNoise2(TimeI + SecondMaskerSwitch) = NoiseM(TimeI)
@@ -571,9 +571,9 @@ Public Class SignalsBackward
             ReDim mask_1(Int(BMLD_1.BMLDMaskerDuration / 1000 * BMLD_1.SamplingRate))
             ReDim mask_2(Int(BMLD_1.BMLDMaskerDuration / 1000 * BMLD_1.SamplingRate))
 
-            ' In 3 AFC, MaskerType 2 rather than XXXXXX selects separate bands per ear. Every
-            ' interval gets a masker for XXXXXX 1 to 3; other values leave all maskers silent.
-            If XXXXXX = 1 Or XXXXXX = 2 Or XXXXXX = 3 Then
+            ' In 3 AFC, MaskerType 2 rather than Interval selects separate bands per ear. Every
+            ' interval gets a masker for Interval 1 to 3; other values leave all maskers silent.
+            If Interval = 1 Or Interval = 2 Or Interval = 3 Then
                 mask_1 = SignalsGeneration.NarrowBandNoiseBMLD()
                 mask_2 = SignalsGeneration.NarrowBandNoiseBMLD()
 

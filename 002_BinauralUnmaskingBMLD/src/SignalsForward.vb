@@ -9,11 +9,11 @@ Public Class SignalsForward
 
   End Sub
   ''' <summary>
-  ''' Builds the probe-only stereo file S#.wav for one trial. XXXXXX picks the interval that carries
+  ''' Builds the probe-only stereo file S#.wav for one trial. Interval picks the interval that carries
   ''' the probe (1 or 2, or 3 in 3-AFC); the other intervals stay zero. Settings come from shared
   ''' fields and the BMLD_Trial combo boxes.
   ''' </summary>
-  Public Sub CalculateSineForBMLD_FORWARD(ByVal XXXXXX)
+  Public Sub CalculateSineForBMLD_FORWARD(ByVal Interval)
 
     Dim LeftEarSignalForwardAmplitude(1) As Double
     Dim RightEarSignalForwardAmplitude(1) As Double
@@ -97,12 +97,12 @@ Public Class SignalsForward
         ' There is no Int here, so assigning to an Integer rounds to nearest (banker's rounding)
         ' instead of truncating as Signal1Start does. With the figures above, 940 ms gives 41454.
         Signal2AFCStart = (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate
-        If XXXXXX = 1 Then
+        If Interval = 1 Then
           For k = 1 To LeftEarProbeSignalForwardAmplitude.Length - 1
             LeftEarSignalForwardAmplitude(Signal1Start + k) = LeftEarProbeSignalForwardAmplitude(k)
             RightEarSignalForwardAmplitude(Signal1Start + k) = RightEarProbeSignalForwardAmplitude(k)
           Next
-        Else '-----------------------------------------------------------XXXXXX=2
+        Else '-----------------------------------------------------------Interval=2
 
           For k = 1 To LeftEarProbeSignalForwardAmplitude.Length - 1
             LeftEarSignalForwardAmplitude(Signal2AFCStart + k - 1) = LeftEarProbeSignalForwardAmplitude(k)
@@ -194,14 +194,14 @@ Public Class SignalsForward
         Dim Signal1Start, Signal2AFCStart As Integer
         Signal1Start = Int((BMLDMaskerDuration + SignalDelayAheadMasker) / 1000 * SamplingRate)
         Signal2AFCStart = (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate
-        If XXXXXX = 1 Then
+        If Interval = 1 Then
           For k = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal1Start + k) = LeftEarNoiseProbeForwardAmplitude(k)
             ' In interval 1 the right ear lands RightEarSignalDelay samples later than the left.
             ' The 2 × delay headroom in the buffer covers this shift.
             RightEarSignal(Signal1Start + k + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(k)
           Next
-        Else '-----------------------------------------------------------XXXXXX=2
+        Else '-----------------------------------------------------------Interval=2
           For k = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal2AFCStart + k - 1) = LeftEarNoiseProbeForwardAmplitude(k)
             ' In interval 2 the right ear lands RightEarSignalDelay samples later too.
@@ -270,19 +270,19 @@ Public Class SignalsForward
         ' spans: 1670 ms gives 73647.
         SignalT3afcStart = (3 * BMLDMaskerDuration + 3 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + 2 * BMLDisi) / 1000 * SamplingRate
 
-        If XXXXXX = 1 Then
+        If Interval = 1 Then
           For kk = 1 To LeftEarProbeSignalForwardAmplitude.Length - 1
             LeftEarSignalForwardAmplitude(Signal1Start + kk) = LeftEarProbeSignalForwardAmplitude(kk)
             RightEarSignalForwardAmplitude(Signal1Start + kk) = RightEarProbeSignalForwardAmplitude(kk)
           Next
         End If
-        If XXXXXX = 2 Then
+        If Interval = 2 Then
           For kk = 1 To LeftEarProbeSignalForwardAmplitude.Length - 1
             LeftEarSignalForwardAmplitude(Signal2AFCStart + kk) = LeftEarProbeSignalForwardAmplitude(kk)
             RightEarSignalForwardAmplitude(Signal2AFCStart + kk) = RightEarProbeSignalForwardAmplitude(kk)
           Next
         End If
-        If XXXXXX = 3 Then
+        If Interval = 3 Then
           ' The third probe ends exactly at the buffer end (73647 + 882 = 74529). Stopping at
           ' Length - 2 leaves one sample of margin between the rounded start and the truncated
           ' total.
@@ -379,19 +379,19 @@ Public Class SignalsForward
         Signal1Start = Int((BMLDMaskerDuration + SignalDelayAheadMasker) / 1000 * SamplingRate)
         Signal2AFCStart = (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate
         SignalT3afcStart = (3 * BMLDMaskerDuration + 3 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + 2 * BMLDisi) / 1000 * SamplingRate
-        If XXXXXX = 1 Then
+        If Interval = 1 Then
           For kk = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal1Start + kk) = LeftEarNoiseProbeForwardAmplitude(kk)
             RightEarSignal(Signal1Start + kk + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
           Next
         End If
-        If XXXXXX = 2 Then
+        If Interval = 2 Then
           For kk = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 1
             LeftEarProbeSignal(Signal2AFCStart + kk - 1) = LeftEarNoiseProbeForwardAmplitude(kk)
             RightEarSignal(Signal2AFCStart + kk - 1 + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
           Next
         End If
-        If XXXXXX = 3 Then
+        If Interval = 3 Then
           For kk = 1 To LeftEarNoiseProbeForwardAmplitude.Length - 2
             LeftEarProbeSignal(SignalT3afcStart + kk - 1) = LeftEarNoiseProbeForwardAmplitude(kk)
             RightEarSignal(SignalT3afcStart + kk - 1 + RightEarSignalDelay) = RightEarNoiseProbeForwardAmplitude(kk)
@@ -424,11 +424,11 @@ Public Class SignalsForward
 
 
   ''' <summary>
-  ''' Builds the masker-only file N#.wav for one trial. In 2-AFC, XXXXXX must be 1 or 2; otherwise
+  ''' Builds the masker-only file N#.wav for one trial. In 2-AFC, Interval must be 1 or 2; otherwise
   ''' no noise is drawn and the file holds zeros. In 3-AFC it is not read, and all three intervals
   ''' get a masker.
   ''' </summary>
-  Public Sub BMLDMakeNarrowBandOfNoise_FORWARD(ByVal XXXXXX)
+  Public Sub BMLDMakeNarrowBandOfNoise_FORWARD(ByVal Interval)
     Dim NoiseGen As NoiseGeneration = New NoiseGeneration()
     Dim MaskerSignal(1) As Double
     Dim MaskerSignalRight(1) As Double
@@ -462,7 +462,7 @@ Public Class SignalsForward
 
       VV3 = False
 
-      If XXXXXX = 1 Or XXXXXX = 2 Then
+      If Interval = 1 Or Interval = 2 Then
 
         NarrowBandNoiseStimulusBMLD = SignalsGeneration.NarrowBandNoiseBMLD()
         ' The right noise is drawn on every call but used only for masker type 2, which gives each

@@ -72,7 +72,7 @@ Public Class SignalsGeneration
     ''' interval chosen by the argument, copies it into BMLD_1.NOISE_SIGNAL (row 1 left, row 2
     ''' right) and writes S#.wav.
     ''' </summary>
-    Public Sub CalculateBandofNoiseAsSIGNALForBMLD(ByVal XXXXXX)
+    Public Sub CalculateBandofNoiseAsSIGNALForBMLD(ByVal Interval)
         Dim NoiseGeneration As NoiseGeneration
         Dim N_LE, N_RE, N_LE2, N_RE2, imp_resp_le(), imp_resp_re(), signalstart_LE(), SIGNAL_LE(), SIGNAL_RE() As Double
         Dim SIGNAL_RE2(0 To 1), SIGNAL_LE2(0 To 1) As Double
@@ -154,7 +154,7 @@ Public Class SignalsGeneration
 
             ' A value of 1 puts the signal into the first interval, N_LEsample and N_REsample
             ' after its start. Any other value puts it into the second interval.
-            If XXXXXX = 1 Then 'ODD INTERVAL SELECTION
+            If Interval = 1 Then 'ODD INTERVAL SELECTION
                 For I = 1 To SIGNAL_LE.Length - 1
                     SIGNAL_LE2(I + N_LEsample) = SIGNAL_LE(I)
                     SIGNAL_RE2(I + N_REsample) = SIGNAL_RE(I)
@@ -250,7 +250,7 @@ Public Class SignalsGeneration
 
             ' The value 1, 2 or 3 picks the interval that carries the signal; interval k starts at
             ' (k - 1) x SignalDurationPoints. Other values leave the buffer silent.
-            If XXXXXX = 1 Then  'FIRST INTERVAL HAVING SIGNAL
+            If Interval = 1 Then  'FIRST INTERVAL HAVING SIGNAL
                 For I = 1 To SIGNAL_LE.Length - 1
                     SIGNAL_LE2(I + distance_between_maskerstart_and_signalstart_LEsample) = SIGNAL_LE(I)
                     SIGNAL_RE2(I + distance_between_maskerstart_and_signalstart_REsample) = SIGNAL_RE(I)
@@ -265,7 +265,7 @@ Public Class SignalsGeneration
             Next
             End If
 
-            If XXXXXX = 2 Then  'SECOND INTERVAL HAVING SIGNAL
+            If Interval = 2 Then  'SECOND INTERVAL HAVING SIGNAL
                 For I = 1 To SIGNAL_LE.Length - 1
                     SIGNAL_LE2(I) = 0
                     SIGNAL_RE2(I) = 0
@@ -280,7 +280,7 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            If XXXXXX = 3 Then  'THIRD INTERVAL HAVING SIGNAL
+            If Interval = 3 Then  'THIRD INTERVAL HAVING SIGNAL
                 For I = 1 To SIGNAL_LE.Length - 1
                     SIGNAL_LE2(I) = 0
                     SIGNAL_RE2(I) = 0
@@ -322,7 +322,7 @@ Public Class SignalsGeneration
     ''' Builds the tone signal track for a 2 or 3 AFC trial, copies it into BMLD_1.SINE (row 1 left,
     ''' row 2 right) and writes S#.wav.
     ''' </summary>
-    Public Sub CalculateSineForBMLD(ByVal XXXXXX)
+    Public Sub CalculateSineForBMLD(ByVal Interval)
         Dim SINE_RE2(0 To 1), SINE_LE2(0 To 1), SINE_LE_phi, SINE_RE_phi, SINE_RE(), SINE_LE() As Double
         Dim NoiseGeneration As NoiseGeneration
 
@@ -367,7 +367,7 @@ Public Class SignalsGeneration
             ' Both ears use the left onset offset, so the tone gets no interaural delay.
             N_LEsample = CInt(BMLD_1.SignalDelayAheadMasker / 1000 * BMLD_1.SamplingRate)
 
-            If XXXXXX = 1 Then  'ODD INTERVAL SELECTION
+            If Interval = 1 Then  'ODD INTERVAL SELECTION
                 For I = 1 To SINE_LE.Length - 1
                     SINE_LE2(I + N_LEsample) = SINE_LE(I)
                     SINE_RE2(I + N_LEsample) = SINE_RE(I)
@@ -453,7 +453,7 @@ Public Class SignalsGeneration
             distance_between_maskerstart_and_signalstart_LEsample = CInt(BMLD_1.SignalDelayAheadMasker / 1000 * BMLD_1.SamplingRate)
             ' Same interval placement as in the noise signal: 1, 2 or 3 picks the interval; other
             ' values leave silence.
-            If XXXXXX = 1 Then  'FIRST INTERVAL HAVING SIGNAL
+            If Interval = 1 Then  'FIRST INTERVAL HAVING SIGNAL
                 For I = 1 To SINE_LE.Length - 1
                     SINE_LE2(I + distance_between_maskerstart_and_signalstart_LEsample) = SINE_LE(I)
                     SINE_RE2(I + distance_between_maskerstart_and_signalstart_LEsample) = SINE_RE(I)
@@ -469,7 +469,7 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            If XXXXXX = 2 Then  'SECOND INTERVAL HAVING SIGNAL
+            If Interval = 2 Then  'SECOND INTERVAL HAVING SIGNAL
                 For I = 1 To SINE_LE.Length - 1
                     SINE_LE2(I) = 0
                     SINE_RE2(I) = 0
@@ -485,7 +485,7 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            If XXXXXX = 3 Then  'THIRD INTERVAL HAVING SIGNAL
+            If Interval = 3 Then  'THIRD INTERVAL HAVING SIGNAL
                 For I = 1 To SINE_LE.Length - 1
                     SINE_LE2(I) = 0
                     SINE_RE2(I) = 0
@@ -690,7 +690,7 @@ Public Class SignalsGeneration
     ''' Builds the noise-only track. Each interval gets a fresh noise token in the left buffer, and
     ''' the right buffer stays zero. The return value is the left buffer, before any ear swap.
     ''' </summary>
-    Public Function MakeNarrowBandOfNoise(ByVal XXX)
+    Public Function MakeNarrowBandOfNoise(ByVal Interval)
         Dim NoiseGeneration As NoiseGeneration
         Dim NB_noise_LE(), NB_noise_RE(), NB_noise_LE2(0 To 1), NB_noise_RE2(0 To 1), NARROW_BAND_NOISE() As Double
         Dim I, SignalDurationPoints As Integer
@@ -701,8 +701,8 @@ Public Class SignalsGeneration
             SignalDurationPoints = CInt(Int((BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate))
             ReDim NARROW_BAND_NOISE(0 To CInt(Int(BMLD_1.BMLDSignalDuration / 1000 * BMLD_1.SamplingRate)))
 
-            ' Both branches build the same layout, so XXX does not change the result here.
-            If XXX = 1 Then
+            ' Both branches build the same layout, so Interval does not change the result here.
+            If Interval = 1 Then
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = 1 To NARROW_BAND_NOISE.Length - 1
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
@@ -749,7 +749,7 @@ Public Class SignalsGeneration
             ReDim NB_noise_LE(0 To CInt(Int((BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate))), NB_noise_RE(0 To CInt(2 * Int((BMLD_1.BMLDSignalDuration / 1000 + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate)))
             ' As in 2 AFC, values 1 to 3 all give the same three fresh tokens; other values leave
             ' the buffer silent.
-            If XXX = 1 Then     'first interval noise
+            If Interval = 1 Then     'first interval noise
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = 1 To NARROW_BAND_NOISE.Length - 1
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
@@ -766,7 +766,7 @@ Public Class SignalsGeneration
                     NB_noise_RE2(I) = 0
                 Next
             End If
-            If XXX = 2 Then     'second interval noise
+            If Interval = 2 Then     'second interval noise
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = 1 To NARROW_BAND_NOISE.Length - 1
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
@@ -783,7 +783,7 @@ Public Class SignalsGeneration
                     NB_noise_RE2(I) = 0
                 Next
             End If
-            If XXX = 3 Then     ' third interval noise
+            If Interval = 3 Then     ' third interval noise
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = 1 To NARROW_BAND_NOISE.Length - 1
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
@@ -859,7 +859,7 @@ Public Class SignalsGeneration
     ''' initial array and writes no file. The target interval has the masker followed by gap and
     ''' probe; the other interval has the masker alone.
     ''' </summary>
-    Public Function MakeNarrowBandOfNoiseForwardMasking(ByVal XXX) As Double()
+    Public Function MakeNarrowBandOfNoiseForwardMasking(ByVal Interval) As Double()
         Dim NoiseGeneration As NoiseGeneration
         Dim NB_noise_LE(), NB_noise_RE(), NB_noise_LE2(0 To 1), NB_noise_RE2(0 To 1) As Double
         Dim maskerend_longerthantarget As Integer
@@ -879,7 +879,7 @@ Public Class SignalsGeneration
             ' With 1, gap and probe follow the first masker, and the second masker starts after
             ' maskerend_longerthantarget. Any other value puts gap and probe after the second
             ' masker.
-            If XXX = 1 Then '1 oznacza pierwszy interwał z sygnałem ---------------------------------------
+            If Interval = 1 Then '1 oznacza pierwszy interwał z sygnałem ---------------------------------------
                 NARROW_BAND_NOISE = NarrowBandNoiseAM(BMLD_1.AMModulationRate, 0)
                 For I = 1 To NARROW_BAND_NOISE.Length - 1
                     NB_noise_LE2(I) = NARROW_BAND_NOISE(I)
@@ -946,7 +946,7 @@ Public Class SignalsGeneration
     ''' Builds the masker track and copies it into BMLD_1.NOISE, row 1 left and row 2 right, for
     ''' other code to read back. It then writes N#.wav.
     ''' </summary>
-    Public Sub BMLDMakeNarrowBandOfNoise(ByVal XXXXXX)
+    Public Sub BMLDMakeNarrowBandOfNoise(ByVal Interval)
         Dim NoiseGeneration As NoiseGeneration
         Dim NB_noise_LE(), NB_noise_RE(), NB_noise_LE2(0 To 1), NB_noise_RE2(0 To 1), REsigna_delay_by_Nbnoiseduration_causedbyfilter() As Double
         Dim signal_card16bit, REsigna_delay As Boolean
@@ -964,7 +964,7 @@ Public Class SignalsGeneration
             REsigna_delay = False
             ' In 2 AFC, 1 and 2 give the same layout: the masker fills both intervals, and only
             ' the signal track marks the target. Other values leave NOISE silent.
-            If XXXXXX = 1 Or XXXXXX = 2 Then
+            If Interval = 1 Or Interval = 2 Then
 
                 maskerstart_LE = NarrowBandNoiseBMLD()
                 maskerstart_RE = NarrowBandNoiseBMLD()
@@ -1051,7 +1051,7 @@ Public Class SignalsGeneration
             residual_RE_forsignal3(0 To CInt(2 * Int((BMLD_1.BMLDMaskerDuration / 1000 + BMLD_1.BMLDisi / 1000) * BMLD_1.SamplingRate)))
             ' In 3 AFC, one token is repeated in all three intervals, identical in both ears, so
             ' 1, 2 and 3 give the same result.
-            If XXXXXX = 1 Then   'target interval 1
+            If Interval = 1 Then   'target interval 1
                 INCre_LE = NarrowBandNoiseBMLD()
 
                 For I = 1 To INCre_LE.Length - 1
@@ -1071,7 +1071,7 @@ Public Class SignalsGeneration
             End If
 
 
-            If XXXXXX = 2 Then   'interval with noise only
+            If Interval = 2 Then   'interval with noise only
                 INCre_LE = NarrowBandNoiseBMLD()
 
                 For I = 1 To INCre_LE.Length - 1
@@ -1088,7 +1088,7 @@ Public Class SignalsGeneration
                 Next
             End If
 
-            If XXXXXX = 3 Then    'interval with noise only
+            If Interval = 3 Then    'interval with noise only
                 INCre_LE = NarrowBandNoiseBMLD()
 
                 For I = 1 To INCre_LE.Length - 1
