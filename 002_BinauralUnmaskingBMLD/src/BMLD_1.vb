@@ -209,7 +209,7 @@ Public Class BMLD_1
     ''' </summary>
     Public Sub POCZ_BMLD()
         ApplicationRootDirectory = Directory.GetCurrentDirectory()
-        Dim AA As DalroLix
+        Dim DalroLixInstance As DalroLix
         Dim CalibString As String
         Dim VoltageString As String
         Dim HeadphonesString As String
@@ -276,7 +276,7 @@ Public Class BMLD_1
                 HeadphonesEmits = HeadphonesString
             End If
 
-            AA = New DalroLix
+            DalroLixInstance = New DalroLix
             ' This changes the current directory several times and leaves it at
             ' ApplicationRootDirectory.
             InputFileCreation()  ' Places " Input_Data" file into System.IO.Directory.SetCurrentDirectory("Input_data") /subject
@@ -298,10 +298,10 @@ Public Class BMLD_1
 
             ' This stays ahead of the level calculation below, since all limits derive from the
             ' maximum.
-            AA.CalcUZero()
+            DalroLixInstance.CalcUZero()
             ' CalcUZero is called first, so the reference is set before the maximum is derived.
             ' Math.Floor keeps the maximum at or below the computed level. Example: 99.6 gives 99.
-            MaxLevelForSine = Math.Floor(AA.LevelCalc(MeasuredVoltage))
+            MaxLevelForSine = Math.Floor(DalroLixInstance.LevelCalc(MeasuredVoltage))
 
             ' SoundCardResolution comes from the probe above, and anything other than 24 takes the
             ' 16-bit branch. For 16 bits the true floor of 96 dB matches 20*log10(2^16), about
@@ -325,7 +325,7 @@ Public Class BMLD_1
 
             ' This sets the maximum again from the same floored level, so it matches the limits
             ' above and UZeroDigital. Example: 99.6 gives 99.
-            MaxLevelForSine = Math.Floor(AA.LevelCalc(MeasuredVoltage))
+            MaxLevelForSine = Math.Floor(DalroLixInstance.LevelCalc(MeasuredVoltage))
 
             BMLDExperimentType = 1
 

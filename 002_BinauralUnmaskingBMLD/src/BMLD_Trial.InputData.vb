@@ -20,7 +20,7 @@ Partial Public Class BMLD_Trial
     ''' </summary>
     Private Function BMLDInputDataValidation() As Boolean
 
-        Dim OlE As DalroLix
+        Dim DalroLixInstance As DalroLix
         Dim stemp, stemp1, stemp2, Message As String
         Try
             ' Generic text, shown when a conversion below fails. The specific checks replace it
@@ -45,8 +45,8 @@ Partial Public Class BMLD_Trial
                 BMLD_1.HeadphonesEmits = stemp2
             End If
 
-            OlE = New DalroLix
-            OlE.CalcUZero()
+            DalroLixInstance = New DalroLix
+            DalroLixInstance.CalcUZero()
 
 
             BMLD_1.HeadphonesEmits = Convert.ToDouble(BMLD_1.HeadphonesEmits)
