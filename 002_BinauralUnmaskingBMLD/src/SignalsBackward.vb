@@ -122,8 +122,6 @@ Public Class SignalsBackward
             ij = Int((BMLD_1.BMLDSignalDuration + BMLD_1.SignalDelayAheadMasker + BMLD_1.BMLDMaskerDuration + BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate)
 
 
-            Dim Gardetia_F As New DalroLix()
-
             ' Interval = 1 puts the probe at the start of the first interval; any other value puts
             ' it in the second.
             If Interval = 1 Then
@@ -189,8 +187,6 @@ Public Class SignalsBackward
             ' offsets used in the masker code.
             Dim interval1start As Integer = (BMLD_1.BMLDSignalDuration + BMLD_1.SignalDelayAheadMasker + BMLD_1.BMLDMaskerDuration + BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate
             Dim interval2start As Integer = (2 * BMLD_1.BMLDSignalDuration + 2 * BMLD_1.SignalDelayAheadMasker + 2 * BMLD_1.BMLDMaskerDuration + 2 * BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate
-
-            Dim Gardetia_F As New DalroLix()
 
             If Interval = 1 Then
                 For TimeI = 1 To temp_Sig_Renamed.Length - 1
@@ -261,7 +257,6 @@ Public Class SignalsBackward
 
             ReDim BMLD_1.SINE(2, Start_time_r)
             ij = Int((BMLD_1.BMLDSignalDuration + BMLD_1.SignalDelayAheadMasker + BMLD_1.BMLDMaskerDuration + BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate)
-            Dim Gardetia_F As New DalroLix()
             ramp_time_r = BMLD_1.BMLDRamp / 1000
             For TimeI = 1 To SignalLengthInSamples
                 ' TimeI starts at 1, so the first sample is already one sampling period past the
@@ -353,7 +348,6 @@ Public Class SignalsBackward
             Dim start2 As Integer = (BMLD_1.BMLDSignalDuration + BMLD_1.SignalDelayAheadMasker + BMLD_1.BMLDMaskerDuration + BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate
             Dim start3 As Integer = (2 * BMLD_1.BMLDSignalDuration + 2 * BMLD_1.SignalDelayAheadMasker + 2 * BMLD_1.BMLDMaskerDuration + 2 * BMLD_1.BMLDisi) / 1000 * BMLD_1.SamplingRate
 
-            Dim Gardetia_F As New DalroLix()
             ramp_time_r = BMLD_1.BMLDRamp / 1000
             For TimeI = 1 To SignalLengthInSamples
                 SIG_L(TimeI) = Math.Sin(2 * Math.PI * BMLD_1.LeftEarSignalFrequency * TimeI / BMLD_1.SamplingRate + Phase_Radian_L)

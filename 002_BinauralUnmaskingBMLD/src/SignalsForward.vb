@@ -70,9 +70,7 @@ Public Class SignalsForward
 
     If Method = "2 AFC" Then
       NumberOfSamples2AFC = Int((BMLDMaskerDuration + SignalDelayAheadMasker + BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)
-      Dim INSIGNIS As DalroLix
       Dim TIME As Double
-      INSIGNIS = New DalroLix()
       TIME = BMLDRamp / 1000
 
       If BMLD_Trial.ToneOrNoisebandAsSignalComboBox.SelectedIndex = 0 Then
@@ -336,9 +334,7 @@ Public Class SignalsForward
 
         NumberOfSamplesPerInterval = Int((BMLDMaskerDuration + SignalDelayAheadMasker + BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)
 
-        Dim INSIGNIS3AFC_Forward As DalroLix
         Dim TIME As Double
-        INSIGNIS3AFC_Forward = New DalroLix()
         TIME = BMLDRamp / 1000
 
         ReDim LeftEarProbeSignal(3 * RightEarSignalDelay + Int((3 * (BMLDMaskerDuration + SignalDelayAheadMasker + BMLDSignalDuration) / 1000 + 2 * BMLDisi / 1000) * SamplingRate))
