@@ -49,10 +49,6 @@ Partial Public Class BMLD_Trial
             DalroLixInstance.CalcUZero()
 
 
-            BMLD_1.HeadphonesEmits = Convert.ToDouble(BMLD_1.HeadphonesEmits)
-            BMLD_1.Voltage = Convert.ToDouble(BMLD_1.Voltage)
-            BMLD_1.MeasuredVoltage = Convert.ToDouble(BMLD_1.MeasuredVoltage)
-            BMLD_1.SamplingRate = Convert.ToDouble(BMLD_1.SamplingRate)
             BMLD_1.Subject = SubjectTextBox.Text
             BMLD_1.LeftEarSignalFrequency = Convert.ToDouble(LeftEarSignalFrequencyTextBox.Text)
             BMLD_1.LeftEarInitialSignalLevel = Convert.ToDouble(LeftEarSignalLevelTextBox.Text)

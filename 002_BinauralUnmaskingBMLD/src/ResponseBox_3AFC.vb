@@ -137,8 +137,6 @@ Public Class ResponseBox_3AFC
 
         If CDbl(BMLD_1.MaskingType) = 0 Then
 
-            BMLD_1.BMLDisi = BMLD_1.BMLDisi : BMLD_1.BMLDSignalDuration = BMLD_1.BMLDSignalDuration
-
             Noiseoutput2 = New Double(CInt(Int(((3 * BMLD_1.BMLDMaskerDuration / 1000) + (2 * BMLD_1.BMLDisi / 1000)) * BMLD_1.SamplingRate))) {}
             MaskerSource = New Double(CInt(Int(((3 * BMLD_1.BMLDMaskerDuration / 1000) + (2 * BMLD_1.BMLDisi / 1000)) * BMLD_1.SamplingRate))) {}
 
@@ -897,9 +895,6 @@ Public Class ResponseBox_3AFC
             Dim Noiseoutput2(Noiseoutput.Length) As Double
 
             If CDbl(BMLD_1.MaskingType) = 0 Then
-                BMLD_1.BMLDisi = BMLD_1.BMLDisi
-                BMLD_1.BMLDSignalDuration = BMLD_1.BMLDSignalDuration
-
                 Noiseoutput2 = New Double(CInt(Int(((3 * BMLD_1.BMLDMaskerDuration / 1000) + (2 * BMLD_1.BMLDisi / 1000)) * BMLD_1.SamplingRate))) {}
                 Noiseoutput = New Double(CInt(Int(((3 * BMLD_1.BMLDMaskerDuration / 1000) + (2 * BMLD_1.BMLDisi / 1000)) * BMLD_1.SamplingRate))) {}
 
