@@ -395,11 +395,11 @@ Public Class ModulationTypeDiscriminationSignalGeneration
         ' Two periods beyond the signal duration leave room for a random starting offset of up to
         ' one period, which the caller adds to every read index.
         Dim nPeriods As Integer = Math.Round(MainStartup.SignalDuration * MainStartup.ModulationRate) + 2
-        ' The array is sized from ModulationRate but filled from AMSinglePeriodModulatorLength, so
-        ' 2 × (ModDisTransitionDuration + ModDisSteadyStateDuration) must equal 1000 /
-        ' ModulationRate ms. At 4 Hz that is 250 ms, e.g. 50 + 75. A longer trapezoid runs past
-        ' the end of the array; a shorter one leaves zeros at the tail.
-        ReDim MainStartup.AMTrapezoidalModulator(nPeriods * (1 / MainStartup.ModulationRate) * MainStartup.SamplingRate)
+        ' The array is filled from AMSinglePeriodModulatorLength, whose pieces are rounded to whole
+        ' samples, so a trapezoid can be a few samples longer than 1 / ModulationRate (4364
+        ' against 4363.6 at 11 Hz and 48000 Hz). The array takes the longer of the two, so a
+        ' longer trapezoid stays inside it and a shorter one leaves zeros at the tail.
+        ReDim MainStartup.AMTrapezoidalModulator(Math.Max(nPeriods * (1 / MainStartup.ModulationRate) * MainStartup.SamplingRate, nPeriods * MainStartup.AMSinglePeriodModulatorLength))
         For j = 1 To nPeriods
             For i = 1 To AMSinglePeriodModulator.Length - 1
                 MainStartup.AMTrapezoidalModulator(i + ((AMSinglePeriodModulator.Length - 1) * (j - 1))) = AMSinglePeriodModulator(i)
