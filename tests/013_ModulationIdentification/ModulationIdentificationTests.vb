@@ -104,6 +104,34 @@ Namespace ModulationIdentificationTests
         End Sub
 
         <Fact>
+        Public Sub RateWhoseTrapezoidOutlastsItsPeriodStillMakesAPair()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       form.SubjectTextBox.Text = "NN"
+                       form.SignalDurationTextBox.Text = "500"
+                       form.ISITextBox.Text = "500"
+                       form.ModulationRateTextBox.Text = "11"
+                       form.SteadyStateDurationTextBox.Text = "25"
+                       Assert.True(form.InputDataValidation())
+                       ' 500 / 11 - 25 ms transitions round to a trapezoid of 4364 samples, 1 / 11 s is 4363.6.
+                       Dim pair = New ModulationTypeDiscriminationSignalGeneration().ModulationTypeDiscriminationSignalPreparation(1)
+                       Assert.Equal(72001, pair.Length)
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SampleTooLoudForSixteenBitsIsRefusedAndTheFileCanBeWrittenAgain()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Dim writer As New NoiseGeneration
+                       Assert.False(writer.SaveSignalToWaveFile({0, 2.0, 0}, {0, 0, 0}, "#.wav", MainStartup.SamplingRate, "B"))
+                       Assert.True(writer.SaveSignalToWaveFile({0, 0.5, 0}, {0, 0, 0}, "#.wav", MainStartup.SamplingRate, "B"))
+                   End Sub)
+            Assert.Single(UI.Messages)
+            Assert.Contains("cannot be acheived", UI.Messages(0))
+        End Sub
+
+        <Fact>
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
                        OpenSetup()
