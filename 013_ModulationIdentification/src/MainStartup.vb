@@ -60,10 +60,6 @@ Public Class MainStartup
         If SoundCardFinding() = True Then
             Sound_Card_Resolution_Check_Up()
 
-            Dim Dummy_ As String
-            Dim Dummy__ As String
-            Dim Dummy___ As String
-
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
             End If
@@ -71,16 +67,13 @@ Public Class MainStartup
             ' A missing file leaves the value at 0. The text is converted implicitly to Double, so
             ' text that is not a number throws here.
             If System.IO.File.Exists(TempDirectory & "\calib.txt") = True Then
-                Dummy_ = System.IO.File.ReadAllText(TempDirectory & "\calib.txt")
-                MeasuredVoltage = Dummy_
+                MeasuredVoltage = System.IO.File.ReadAllText(TempDirectory & "\calib.txt")
             End If
             If System.IO.File.Exists(TempDirectory & "\voltage.txt") = True Then
-                Dummy__ = System.IO.File.ReadAllText(TempDirectory & "\voltage.txt")
-                Voltage = Dummy__
+                Voltage = System.IO.File.ReadAllText(TempDirectory & "\voltage.txt")
             End If
             If System.IO.File.Exists(TempDirectory & "\Headphones.txt") = True Then
-                Dummy___ = System.IO.File.ReadAllText(TempDirectory & "\Headphones.txt")
-                HeadphonesEmits = Dummy___
+                HeadphonesEmits = System.IO.File.ReadAllText(TempDirectory & "\Headphones.txt")
             End If
 
             Dim yyy As New DalroLix
@@ -225,25 +218,18 @@ Public Class MainStartup
         If SoundCardFinding() = True Then
             Sound_Card_Resolution_Check_Up()
 
-            Dim Dummy_ As String
-            Dim Dummy__ As String
-            Dim Dummy___ As String
-
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
             End If
 
             If System.IO.File.Exists(IO.Directory.GetCurrentDirectory() & "\calib.txt") = True Then
-                Dummy_ = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\calib.txt")
-                MeasuredVoltage = Dummy_
+                MeasuredVoltage = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\calib.txt")
             End If
             If System.IO.File.Exists(IO.Directory.GetCurrentDirectory() & "\voltage.txt") = True Then
-                Dummy__ = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\voltage.txt")
-                Voltage = Dummy__
+                Voltage = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\voltage.txt")
             End If
             If System.IO.File.Exists(IO.Directory.GetCurrentDirectory() & "\Headphones.txt") = True Then
-                Dummy___ = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\Headphones.txt")
-                HeadphonesEmits = Dummy___
+                HeadphonesEmits = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\Headphones.txt")
             End If
 
             Dim yyy As New DalroLix
