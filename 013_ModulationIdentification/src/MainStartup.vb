@@ -76,7 +76,7 @@ Public Class MainStartup
                 HeadphonesEmits = System.IO.File.ReadAllText(TempDirectory & "\Headphones.txt")
             End If
 
-            Dim yyy As New DalroLix
+            Dim LevelCalculator As New DalroLix
             With ModulationTypeDiscriminationTrial
                 .InputFileCreation()
             End With
@@ -101,7 +101,7 @@ Public Class MainStartup
                 Application.Exit()
             End If
 
-            With yyy
+            With LevelCalculator
                 .CalcUZero()
                 ' Level in dB of the measured calibration voltage, rounded down. For example, a
                 ' voltage 100 times UZero gives 40. A voltage of 0 from a missing calib.txt gives
@@ -140,7 +140,7 @@ Public Class MainStartup
     ''' Unlike POCZ, this reads the calibration files from the current directory as it stands, while
     ''' the resolution probe uses TempDirectory.
     ''' </summary>
-    Public Sub SWPTC_MAIN_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Public Sub MainStartup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ApplicationRootDirectory = System.IO.Directory.GetCurrentDirectory()
         TempDirectory = If(Environment.GetEnvironmentVariable("PSYCHOACOUSTICS"), "C:\Users\Public\PSYCHOACOUSTICS")
@@ -175,8 +175,8 @@ Public Class MainStartup
                 ' Converting an empty string to Double always throws a FormatException. Any first
                 ' or second argument other than "2" or "3" therefore jumps to the usage message in
                 ' the Catch.
-                If My.Application.CommandLineArgs(0) <> "2" And My.Application.CommandLineArgs(0) <> "3" Then Dim wwwwwww As Double = System.Convert.ToDouble("")
-                If My.Application.CommandLineArgs(1) <> "2" And My.Application.CommandLineArgs(1) <> "3" Then Dim qqqqqqqq As Double = System.Convert.ToDouble("")
+                If My.Application.CommandLineArgs(0) <> "2" And My.Application.CommandLineArgs(0) <> "3" Then Dim WrongMethod As Double = System.Convert.ToDouble("")
+                If My.Application.CommandLineArgs(1) <> "2" And My.Application.CommandLineArgs(1) <> "3" Then Dim WrongProcedure As Double = System.Convert.ToDouble("")
             Catch Exception As Exception
                 MsgBox("Wrong command line input argument; it shold be: 'MODIDFD_AMC.exe X Y'" & CR _
                        & "where X (= 2 or 3) referes to 2AFC or 3AFC method respectively while" & CR _
@@ -206,12 +206,12 @@ Public Class MainStartup
         ' settings.
         If NumberOfInputArguments > 2 Then
             Me.Text = "FM / AM detection thresholds:    DIAGNOSTIC MODE"
-            Dim Dummy_ As String = "                     NumberOfInputArguments = " & NumberOfInputArguments.ToString() _
+            Dim ParsedArguments As String = "                     NumberOfInputArguments = " & NumberOfInputArguments.ToString() _
                    & CR & "       Absolut threshold measurement Method = " & AbsThMethod _
                    & CR & "Absolut threshold measurement Decision Role = " & AbsThProcedure _
                    & CR & "                      Running software mode = " & My.Application.CommandLineArgs(2)
 
-            MsgBox(Dummy_)
+            MsgBox(ParsedArguments)
 
         End If
 
@@ -232,7 +232,7 @@ Public Class MainStartup
                 HeadphonesEmits = System.IO.File.ReadAllText(IO.Directory.GetCurrentDirectory() & "\Headphones.txt")
             End If
 
-            Dim yyy As New DalroLix
+            Dim LevelCalculator As New DalroLix
 
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerNumber = 0
@@ -251,7 +251,7 @@ Public Class MainStartup
                 Application.Exit()
             End If
 
-            With yyy
+            With LevelCalculator
                 .CalcUZero()
                 ' This uses the form's own LevelCalc, which divides by UZero, so CalcUZero has to
                 ' run first.
