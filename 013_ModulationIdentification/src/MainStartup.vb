@@ -478,9 +478,9 @@ Public Class MainStartup
             If MixerControl.mixerGetNumDevs() > 0 Then
 
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, 4, System.Convert.ToInt32(Dummy(0)))
-                MixerControl.SetOutVolume(MixerNumber, 4104, System.Convert.ToInt32(Dummy(1)))
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(Dummy(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(Dummy(1)))
+                MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
 
                 RestoreVolumeSettings = True
@@ -510,9 +510,9 @@ Public Class MainStartup
             If MixerControl.mixerGetNumDevs() > 0 Then
 
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, 4, System.Convert.ToInt32(Dummy(0)))
-                MixerControl.SetOutVolume(MixerNumber, 4104, System.Convert.ToInt32(Dummy(1)))
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(Dummy(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(Dummy(1)))
+                MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 RestoreVolumeSettings_LimitedForWin7 = True
             Else

@@ -43,9 +43,8 @@ Public Class Win7Mixer
         Dim MixerNames As String = ""
         Dim MixeLine As Integer = 0
         For i = 0 To endPoints.Count - 1
-            ' CoreAudio state 1 is DEVICE_STATE_ACTIVE, so only active endpoints are recorded,
-            ' though all states were enumerated.
-            If CInt(endPoints.Item(i).State) = 1 Then
+            ' Only active endpoints are recorded, though all states were enumerated.
+            If endPoints.Item(i).State = CoreAudioApi.EDeviceState.Active Then
                 ' LineIndex is the position in the full all-states list, so it only works as an
                 ' index into an enumeration with the same flow and state filter.
                 MixerLines(MixeLine).LineIndex = i
