@@ -245,47 +245,47 @@ Public Class ModulationTypeDiscriminationSignalGeneration
 
         For w = 1 To nPeriods
 
-            Dim DOWN_RampFromZeroToPi As Double()
-            Dim LongOneDOWN_RampFromZeroToPi As Double()
-            Dim UP_RampFromZeroToPi As Double()
-            Dim HalfUP_RampFromZeroToPi As Double()
+            Dim RiseTime As Double()
+            Dim UpperSteadyState As Double()
+            Dim FallTime As Double()
+            Dim LowerSteadyState As Double()
             Dim SinglePeriodLength
 
-            ReDim DOWN_RampFromZeroToPi((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
-            ReDim LongOneDOWN_RampFromZeroToPi((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
-            ReDim UP_RampFromZeroToPi(((MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
-            ReDim HalfUP_RampFromZeroToPi((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
-            SinglePeriodLength = DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length + HalfUP_RampFromZeroToPi.Length + DOWN_RampFromZeroToPi.Length - 5
+            ReDim RiseTime((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
+            ReDim UpperSteadyState((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
+            ReDim FallTime(((MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
+            ReDim LowerSteadyState((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
+            SinglePeriodLength = RiseTime.Length + UpperSteadyState.Length + FallTime.Length + LowerSteadyState.Length + RiseTime.Length - 5
 
-            For i = 1 To DOWN_RampFromZeroToPi.Length - 1
+            For i = 1 To RiseTime.Length - 1
                 ' The term deviation/f × (1 − cos(2πft)) with f = 1/(2 × transition) is the
                 ' integral of a half-sine frequency rise. Over half a transition it moves the
                 ' frequency from SignalFrequency up to SignalFrequency + deviation.
-                DOWN_RampFromZeroToPi(i) = ModTrapesoidalPhase + (2 * Math.PI * MainStartup.SignalFrequency * i / MainStartup.SamplingRate + FM_CurrentDeviation / ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * (1 - Math.Cos(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate)))
-                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = DOWN_RampFromZeroToPi(i)
+                RiseTime(i) = ModTrapesoidalPhase + (2 * Math.PI * MainStartup.SignalFrequency * i / MainStartup.SamplingRate + FM_CurrentDeviation / ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * (1 - Math.Cos(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate)))
+                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = RiseTime(i)
             Next
 
             ' Each segment starts from the last phase of the one before, so the carrier phase
             ' stays continuous across joins.
-            Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(DOWN_RampFromZeroToPi.Length - 1 + ((w - 1) * SinglePeriodLength))
-            For i = DOWN_RampFromZeroToPi.Length To (DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length - 1)
-                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = Phase_At_Beginning_Of_Period + 2 * Math.PI * (MainStartup.SignalFrequency + FM_CurrentDeviation) * (i - DOWN_RampFromZeroToPi.Length + 1) / MainStartup.SamplingRate
+            Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(RiseTime.Length - 1 + ((w - 1) * SinglePeriodLength))
+            For i = RiseTime.Length To (RiseTime.Length + UpperSteadyState.Length - 1)
+                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = Phase_At_Beginning_Of_Period + 2 * Math.PI * (MainStartup.SignalFrequency + FM_CurrentDeviation) * (i - RiseTime.Length + 1) / MainStartup.SamplingRate
             Next
 
-            Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length - 1 + ((w - 1) * SinglePeriodLength))
-            For i = (DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length - 1) To (DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length - 2)
-                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = 2 * Math.PI * MainStartup.SignalFrequency * (1 + i - DOWN_RampFromZeroToPi.Length - LongOneDOWN_RampFromZeroToPi.Length) / MainStartup.SamplingRate + Phase_At_Beginning_Of_Period - FM_CurrentDeviation / ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * Math.Cos(Math.PI / 2 + 2 * Math.PI * ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * (1 + i - DOWN_RampFromZeroToPi.Length - LongOneDOWN_RampFromZeroToPi.Length) / MainStartup.SamplingRate)
+            Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(RiseTime.Length + UpperSteadyState.Length - 1 + ((w - 1) * SinglePeriodLength))
+            For i = (RiseTime.Length + UpperSteadyState.Length - 1) To (RiseTime.Length + UpperSteadyState.Length + FallTime.Length - 2)
+                MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = 2 * Math.PI * MainStartup.SignalFrequency * (1 + i - RiseTime.Length - UpperSteadyState.Length) / MainStartup.SamplingRate + Phase_At_Beginning_Of_Period - FM_CurrentDeviation / ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * Math.Cos(Math.PI / 2 + 2 * Math.PI * ((1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0))) * (1 + i - RiseTime.Length - UpperSteadyState.Length) / MainStartup.SamplingRate)
             Next
 
-            k = DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length - 2
-            e = DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length + HalfUP_RampFromZeroToPi.Length - 3
+            k = RiseTime.Length + UpperSteadyState.Length + FallTime.Length - 2
+            e = RiseTime.Length + UpperSteadyState.Length + FallTime.Length + LowerSteadyState.Length - 3
             Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(k - 1 + ((w - 1) * SinglePeriodLength))
             For i = k To e
                 MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = Phase_At_Beginning_Of_Period + 2 * Math.PI * (MainStartup.SignalFrequency - FM_CurrentDeviation) * (i - k + 1) / MainStartup.SamplingRate
             Next
 
-            k = DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length + HalfUP_RampFromZeroToPi.Length - 3
-            e = DOWN_RampFromZeroToPi.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length + HalfUP_RampFromZeroToPi.Length + DOWN_RampFromZeroToPi.Length - 5
+            k = RiseTime.Length + UpperSteadyState.Length + FallTime.Length + LowerSteadyState.Length - 3
+            e = RiseTime.Length + UpperSteadyState.Length + FallTime.Length + LowerSteadyState.Length + RiseTime.Length - 5
             Phase_At_Beginning_Of_Period = MainStartup.FM_TrapesoidalModulator(k - 1 + ((w - 1) * SinglePeriodLength))
             For i = k To e
                 MainStartup.FM_TrapesoidalModulator(i + ((w - 1) * SinglePeriodLength)) = Phase_At_Beginning_Of_Period + 2 * Math.PI * MainStartup.SignalFrequency * (i - k + 1) / MainStartup.SamplingRate + FM_CurrentDeviation / (1 / (2 * MainStartup.ModDisTransitionDuration / 1000)) * -Math.Cos(3 * Math.PI / 2 + 2 * Math.PI * (1 / (2 * MainStartup.ModDisTransitionDuration / 1000)) * (i - k + 1) / MainStartup.SamplingRate)
@@ -338,58 +338,58 @@ Public Class ModulationTypeDiscriminationSignalGeneration
     Public Sub CalculateTrapezoidalModulatorForModDis()
         Dim i, j As Integer
 
-        Dim DOWN_RampFromZeroToPi As Double()
+        Dim RiseTime As Double()
         ' Sine at frequency 1/(2 × transition) over half a transition reaches phase π/2, so this
         ' ramp goes from 0 to 0.99. The later pieces continue the same sine, so one period runs 0
         ' → +0.99, hold, → −0.99, hold, → 0.
-        ReDim DOWN_RampFromZeroToPi((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
-        For i = 1 To DOWN_RampFromZeroToPi.Length - 1
-            DOWN_RampFromZeroToPi(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate)
+        ReDim RiseTime((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
+        For i = 1 To RiseTime.Length - 1
+            RiseTime(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate)
         Next
 
-        Dim HalfY As Double()
-        ReDim HalfY((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
-        For i = 1 To HalfY.Length - 1
-            HalfY(i) = 0.99
+        Dim SteadyState As Double()
+        ReDim SteadyState((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
+        For i = 1 To SteadyState.Length - 1
+            SteadyState(i) = 0.99
         Next
 
-        Dim LongOneDOWN_RampFromZeroToPi As Double()
-        ReDim LongOneDOWN_RampFromZeroToPi(((MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
-        For i = 1 To LongOneDOWN_RampFromZeroToPi.Length - 1
-            LongOneDOWN_RampFromZeroToPi(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate + Math.PI / 2)
+        Dim FallTime As Double()
+        ReDim FallTime(((MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
+        For i = 1 To FallTime.Length - 1
+            FallTime(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate + Math.PI / 2)
         Next
 
-        Dim UP_RampFromZeroToPi As Double()
-        ReDim UP_RampFromZeroToPi((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
-        For i = 1 To DOWN_RampFromZeroToPi.Length - 1
-            UP_RampFromZeroToPi(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate + 3 * Math.PI / 2)
+        Dim Trough As Double()
+        ReDim Trough((0.5 * (MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
+        For i = 1 To RiseTime.Length - 1
+            Trough(i) = 0.99 * Math.Sin(2 * Math.PI * (1.0 / (2.0 * MainStartup.ModDisTransitionDuration / 1000.0)) * i / MainStartup.SamplingRate + 3 * Math.PI / 2)
         Next
 
         ' Each of the five pieces leaves index 0 unused, so subtracting 5 gives the true period in
         ' samples, (2 × transition + 2 × steady state) × SamplingRate. At 48000 Hz with 50 ms and
         ' 75 ms: 1201 + 3601 + 2401 + 3601 + 1201 − 5 = 12000 samples, 0.25 s.
-        MainStartup.AMSinglePeriodModulatorLength = DOWN_RampFromZeroToPi.Length + HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length + HalfY.Length + UP_RampFromZeroToPi.Length - 5
+        MainStartup.AMSinglePeriodModulatorLength = RiseTime.Length + SteadyState.Length + FallTime.Length + SteadyState.Length + Trough.Length - 5
         Dim AMSinglePeriodModulator As Double()
         ReDim AMSinglePeriodModulator(MainStartup.AMSinglePeriodModulatorLength)
 
-        For i = 1 To DOWN_RampFromZeroToPi.Length - 1
-            AMSinglePeriodModulator(i) = DOWN_RampFromZeroToPi(i)
+        For i = 1 To RiseTime.Length - 1
+            AMSinglePeriodModulator(i) = RiseTime(i)
         Next
 
-        For i = DOWN_RampFromZeroToPi.Length To DOWN_RampFromZeroToPi.Length + HalfY.Length - 2
-            AMSinglePeriodModulator(i) = HalfY(i - DOWN_RampFromZeroToPi.Length + 1)
+        For i = RiseTime.Length To RiseTime.Length + SteadyState.Length - 2
+            AMSinglePeriodModulator(i) = SteadyState(i - RiseTime.Length + 1)
         Next
 
-        For i = DOWN_RampFromZeroToPi.Length + HalfY.Length - 1 To (DOWN_RampFromZeroToPi.Length + HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length - 3)
-            AMSinglePeriodModulator(i) = LongOneDOWN_RampFromZeroToPi(i - DOWN_RampFromZeroToPi.Length - HalfY.Length + 2)
+        For i = RiseTime.Length + SteadyState.Length - 1 To (RiseTime.Length + SteadyState.Length + FallTime.Length - 3)
+            AMSinglePeriodModulator(i) = FallTime(i - RiseTime.Length - SteadyState.Length + 2)
         Next
 
-        For i = DOWN_RampFromZeroToPi.Length + HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length - 2 To (DOWN_RampFromZeroToPi.Length + 2 * HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length - 4)
-            AMSinglePeriodModulator(i) = -1 * HalfY(i - DOWN_RampFromZeroToPi.Length - HalfY.Length - LongOneDOWN_RampFromZeroToPi.Length + 3)
+        For i = RiseTime.Length + SteadyState.Length + FallTime.Length - 2 To (RiseTime.Length + 2 * SteadyState.Length + FallTime.Length - 4)
+            AMSinglePeriodModulator(i) = -1 * SteadyState(i - RiseTime.Length - SteadyState.Length - FallTime.Length + 3)
         Next
 
-        For i = DOWN_RampFromZeroToPi.Length + 2 * HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length - 3 To (DOWN_RampFromZeroToPi.Length + 2 * HalfY.Length + LongOneDOWN_RampFromZeroToPi.Length + UP_RampFromZeroToPi.Length - 5)
-            AMSinglePeriodModulator(i) = UP_RampFromZeroToPi(i - DOWN_RampFromZeroToPi.Length - 2 * HalfY.Length - LongOneDOWN_RampFromZeroToPi.Length + 4)
+        For i = RiseTime.Length + 2 * SteadyState.Length + FallTime.Length - 3 To (RiseTime.Length + 2 * SteadyState.Length + FallTime.Length + Trough.Length - 5)
+            AMSinglePeriodModulator(i) = Trough(i - RiseTime.Length - 2 * SteadyState.Length - FallTime.Length + 4)
         Next
 
         ' Two periods beyond the signal duration leave room for a random starting offset of up to
