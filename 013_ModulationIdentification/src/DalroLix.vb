@@ -158,8 +158,8 @@ Partial Public Class DalroLix
     Public Sub CalcUZero()
         MainStartup.UZero = MainStartup.Voltage * 10 ^ (-MainStartup.HeadphonesEmits / 20)
     End Sub
-    Public Function LevelCalc(ByVal ZZZ As Double) As Double
-        LevelCalc = 20 * Math.Log10(ZZZ / MainStartup.UZero)
+    Public Function LevelCalc(ByVal Amplitude As Double) As Double
+        LevelCalc = 20 * Math.Log10(Amplitude / MainStartup.UZero)
     End Function
 #End Region
 End Class

@@ -297,8 +297,8 @@ Public Class MainStartup
     ''' Level in dB relative to UZero. A value 10 times UZero gives 20, and a value equal to UZero
     ''' gives 0. Math.Log10 returns negative infinity for 0 and NaN for negative input.
     ''' </summary>
-    Public Function LevelCalc(ByVal ZZZ As Double) As Double
-        LevelCalc = 20 * Math.Log10(ZZZ / UZero)
+    Public Function LevelCalc(ByVal Amplitude As Double) As Double
+        LevelCalc = 20 * Math.Log10(Amplitude / UZero)
     End Function
 
     ''' <summary>

@@ -16,7 +16,7 @@ Public Class NoiseGeneration
     ''' <summary>
     ''' Set True when BekNoise finishes, then overwritten by the result of CreateNoiseInfoFile.
     ''' </summary>
-    Dim ZZZ As Boolean = False
+    Dim NoiseReady As Boolean = False
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
@@ -144,7 +144,7 @@ Public Class NoiseGeneration
         DF = Log2(HFrequency / LFrequency) / idpts
         Me.Show()
 
-        Debug.WriteLine(ZZZ)
+        Debug.WriteLine(NoiseReady)
         NoiseCalculation.Visible = True
         NoiseCalculation.Minimum = 1
         NoiseCalculation.Maximum = idpts
@@ -311,7 +311,7 @@ Public Class NoiseGeneration
             Next
         End If
 
-        ZZZ = True
+        NoiseReady = True
         Return NiTdat
     End Function
     ''' <summary>
@@ -491,10 +491,10 @@ Public Class NoiseGeneration
     ''' step returned True.
     ''' </summary>
     Public Sub halas(ByVal SamplingRate, ByVal LFrequency, ByVal HFrequency, ByVal NoiseDuration, ByVal Bandwidth, ByVal CentreFDirection)
-        Dim Lataras(NoiseDuration * SamplingRate) As Double
+        Dim SweptNoise(NoiseDuration * SamplingRate) As Double
         Dim Noise As String = "Noise"
-        Lataras = BekNoise(SamplingRate, LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection)
-        ZZZ = CreateNoiseInfoFile(LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection, Noise)
+        SweptNoise = BekNoise(SamplingRate, LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection)
+        NoiseReady = CreateNoiseInfoFile(LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection, Noise)
         NoiseCalculation.Text = " . . .  and  saving  noise  file.  Please  wait . . ."
         ' All work runs on the calling thread, so these Refresh calls are what repaint the window
         ' between steps.
@@ -502,11 +502,11 @@ Public Class NoiseGeneration
         ValidateChildren()
         NoiseCalculation.Refresh()
 
-        If NoiseCalculation.Text = " . . .  and  saving  noise  file.  Please  wait . . ." And ZZZ Then
+        If NoiseCalculation.Text = " . . .  and  saving  noise  file.  Please  wait . . ." And NoiseReady Then
             Me.Refresh()
             ValidateChildren()
             NoiseCalculation.Refresh()
-            SaveNoiseFile(Lataras, LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection, Noise)
+            SaveNoiseFile(SweptNoise, LFrequency, HFrequency, NoiseDuration, Bandwidth, CentreFDirection, Noise)
         End If
         ' The form is hidden rather than closed, so it is not disposed here.
         Me.Visible = False
@@ -541,7 +541,7 @@ Public Class NoiseGeneration
         Dim K2 As Double
         Dim LowF As Integer
         Dim HighF As Integer
-        Dim tempryniai(2 * NPTS_2), tempschnube(2 * NPTS_2) As Double
+        Dim InterleavedSpectrum(2 * NPTS_2), InverseTransform(2 * NPTS_2) As Double
 
         Dim SSSS2(NPTS_2) As Double
 
@@ -572,13 +572,13 @@ Public Class NoiseGeneration
         Next
         For j As Integer = 1 To NPTS_2
 
-            tempryniai((2 * j) - 1) = z(j)
-            tempryniai(2 * j) = Pix(j)
+            InterleavedSpectrum((2 * j) - 1) = z(j)
+            InterleavedSpectrum(2 * j) = Pix(j)
         Next
-        tempschnube = fft(tempryniai, NPTS_2, -1)
+        InverseTransform = fft(InterleavedSpectrum, NPTS_2, -1)
         For j As Integer = 1 To NPTS_2
 
-            SSSS2(j) = tempschnube(((2 * j) - 1))
+            SSSS2(j) = InverseTransform(((2 * j) - 1))
         Next
         ' The first 5000 samples of the transform are skipped. The output is not normalised; its
         ' level grows with the number of nonzero bins.
@@ -609,7 +609,7 @@ Public Class NoiseGeneration
         Dim K2 As Double
         Dim LowF As Integer
         Dim HighF As Integer
-        Dim tempryniai(2 * NPTS_2), tempschnube(2 * NPTS_2) As Double
+        Dim InterleavedSpectrum(2 * NPTS_2), InverseTransform(2 * NPTS_2) As Double
 
         Dim SSSS2(NPTS_2) As Double
 
@@ -639,12 +639,12 @@ Public Class NoiseGeneration
         Next
 
         For j As Integer = 1 To NPTS_2
-            tempryniai(((2 * j) - 1)) = z(j)
-            tempryniai(2 * j) = Pix(j)
+            InterleavedSpectrum(((2 * j) - 1)) = z(j)
+            InterleavedSpectrum(2 * j) = Pix(j)
         Next
-        tempschnube = fft(tempryniai, NPTS_2, -1)
+        InverseTransform = fft(InterleavedSpectrum, NPTS_2, -1)
         For j As Integer = 1 To NPTS_2
-            SSSS2(j) = tempschnube((2 * j) - 1)
+            SSSS2(j) = InverseTransform((2 * j) - 1)
         Next
         For k As Integer = 5001 To BandOfNoiseNPTS + 5000
             BandOfNoiseOut(k - 5000) = SSSS2(k)
