@@ -87,12 +87,12 @@ Public Class AM_DD_SignalGeneration
     End Sub
 
     ''' <summary>
-    ''' XXX = 2 puts the baseline depth in the first interval and the larger depth in the second;
+    ''' LargerDepthInterval = 2 puts the baseline depth in the first interval and the larger depth in the second;
     ''' any other value reverses the order. While InitialPairs &gt; 0 the larger depth is
     ''' MaxLineAMModulationDepth, and afterwards it is TestowaModulacja. Unless Method is "2 AFC",
     ''' nothing is generated or saved and a two-element zero array is returned.
     ''' </summary>
-    Public Function AM_DD_MakeSignal(ByVal XXX) As Double()
+    Public Function AM_DD_MakeSignal(ByVal LargerDepthInterval) As Double()
         Dim ChosenSignal(1) As Double
         CalculateTrapezoidalModulatorForAM()
         Dim NoiseGeneration As New NoiseGeneration()
@@ -128,7 +128,7 @@ Public Class AM_DD_SignalGeneration
             End If
 
             If MainStartup.InitialPairs > 0 Then
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         k = Convert.ToInt16(AMSinglePeriodModulatorLength * Rnd())
                         For i = 1 To SignalDuration * SamplingRate
@@ -179,7 +179,7 @@ Public Class AM_DD_SignalGeneration
                     Next i
                 End If
             Else
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         k = Convert.ToInt16(AMSinglePeriodModulatorLength * Rnd())
                         For i = 1 To SignalDuration * SamplingRate
@@ -396,7 +396,7 @@ Public Class AM_DD_SignalGeneration
     ''' noise, ChosenSignal is silence, and SignalPair is returned. Outside "2 AFC" this returns a
     ''' two-element zero array and saves nothing.
     ''' </summary>
-    Public Function AM_DD_MakeBroadBandStimuli(ByVal XXX)
+    Public Function AM_DD_MakeBroadBandStimuli(ByVal LargerDepthInterval)
         Dim NoiseGeneration As New NoiseGeneration()
         Dim SignalPair(1) As Double
         Dim ChosenSignal(1) As Double
@@ -418,7 +418,7 @@ Public Class AM_DD_SignalGeneration
                 starting_phase1 = PI * Rnd()
             End If
             If MainStartup.InitialPairs > 0 Then
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         starting_phase1 = 2 * PI * Rnd()
                     End If
@@ -456,7 +456,7 @@ Public Class AM_DD_SignalGeneration
                     Next i
                 End If
             Else
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         starting_phase1 = 2 * PI * Rnd()
                     End If
@@ -522,7 +522,7 @@ Public Class AM_DD_SignalGeneration
     ''' Same structure as AM_DD_MakeBroadBandStimuli, using band-limited noise from
     ''' AM_DD_MakeNoiseBandSignal.
     ''' </summary>
-    Public Function AM_DD_MakeNarrowBandOfNoise(ByVal XXX)
+    Public Function AM_DD_MakeNarrowBandOfNoise(ByVal LargerDepthInterval)
         Dim NoiseGeneration As New NoiseGeneration()
         Dim SignalPair(1) As Double
         Dim ChosenSignal(1) As Double
@@ -544,7 +544,7 @@ Public Class AM_DD_SignalGeneration
                 starting_phase1 = PI * Rnd()
             End If
             If MainStartup.InitialPairs > 0 Then
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         starting_phase1 = 2 * PI * Rnd()
                     End If
@@ -582,7 +582,7 @@ Public Class AM_DD_SignalGeneration
                     Next i
                 End If
             Else
-                If XXX = 2 Then
+                If LargerDepthInterval = 2 Then
                     If ModulatorStartingPhases = 2 Then
                         starting_phase1 = 2 * PI * Rnd()
                     End If

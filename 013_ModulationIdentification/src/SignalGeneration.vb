@@ -6,7 +6,7 @@ Imports Modulation_Identification.MainStartup
 Public Class SignalGeneration
 
 #Region "Function MakeSignal" 'Funtion MakeSignal -->> Generate the final signal (with AM or FM modulation)
-    Function MakeSignal(ByVal XXX) As Double()
+    Function MakeSignal(ByVal ModulatedInterval) As Double()
         ' If Method is neither "2 AFC" nor "3 AFC", this two-element zero array is returned and no
         ' file is written.
         Dim Signal() As Double = New Double(1) {}
@@ -14,7 +14,7 @@ Public Class SignalGeneration
         Dim objNo As New NoiseGeneration
         Dim SignalTone() As Double, ii As Integer
         Dim Intervel As Integer, Intervel1 As Integer, Fmsilence() As Double
-        ' XXX is the interval, counted from 1, that gets the modulated sound. In 2 AFC any value
+        ' ModulatedInterval is the interval, counted from 1, that gets the modulated sound. In 2 AFC any value
         ' other than 1 puts it in the second interval.
         If Method = "2 AFC" Then
             ' Upper bound, so the buffer has one sample more than the span. Example: duration 0.5
@@ -26,7 +26,7 @@ Public Class SignalGeneration
             ReDim Fmsilence(Int((2 * SignalDuration + isi) * SamplingRate))
             Intervel1 = Int((SignalDuration + isi) * SamplingRate)
             ReDim SignalTone(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 SignalTone = CalculateAMSignal()
                 For ii = 1 To SignalTone.Length - 1
                     Signal(ii) = SignalTone(ii)
@@ -75,7 +75,7 @@ Public Class SignalGeneration
             ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim Fmsilence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim SignalTone(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 SignalTone = CalculateAMSignal()
                 For ii = 1 To SignalTone.Length - 1
                     Signal(ii) = SignalTone(ii)
@@ -94,7 +94,7 @@ Public Class SignalGeneration
                     Fmsilence(ii) = 0
                 Next
             End If
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
                 SignalTone = CalculatePureTone()
                 For ii = 1 To SignalTone.Length - 1
                     Signal(ii) = SignalTone(ii)
@@ -111,8 +111,8 @@ Public Class SignalGeneration
                     Fmsilence(ii) = 0
                 Next
             End If
-            ' A value of XXX outside 1 to 3 leaves Signal all zeros but still writes the file.
-            If XXX = 3 Then
+            ' A value of ModulatedInterval outside 1 to 3 leaves Signal all zeros but still writes the file.
+            If ModulatedInterval = 3 Then
                 SignalTone = CalculatePureTone()
                 For ii = 1 To SignalTone.Length - 1
                     Signal(ii) = SignalTone(ii)
@@ -286,7 +286,7 @@ Public Class SignalGeneration
     ''' Same interval layout, ear routing and file writing as MakeSignal, with broadband noise in
     ''' place of tones. The modulated interval uses depth AMDepthCurrent and the others use depth 0.
     ''' </summary>
-    Function MakeBroadBandStimuli(ByVal XXX)
+    Function MakeBroadBandStimuli(ByVal ModulatedInterval)
         Dim obj As New NoiseGeneration
         Dim Signal(1) As Double
         Dim Silence(1) As Double
@@ -298,7 +298,7 @@ Public Class SignalGeneration
             ReDim Silence(Int((2 * SignalDuration + isi) * SamplingRate))
             Intervel = Int((SignalDuration + isi) * SamplingRate)
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 TaskSignal = BroadBandNoiseAM(AMModulationRate, AMDepthCurrent)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -338,7 +338,7 @@ Public Class SignalGeneration
             ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim Silence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 TaskSignal = BroadBandNoiseAM(AMModulationRate, AMDepthCurrent)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -355,7 +355,7 @@ Public Class SignalGeneration
                     Silence(ii) = 0
                 Next
             End If
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
                 TaskSignal = BroadBandNoiseAM(AMModulationRate, 0)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -372,7 +372,7 @@ Public Class SignalGeneration
                     Silence(ii) = 0
                 Next
             End If
-            If XXX = 3 Then
+            If ModulatedInterval = 3 Then
                 TaskSignal = BroadBandNoiseAM(AMModulationRate, 0)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -406,7 +406,7 @@ Public Class SignalGeneration
     ''' <summary>
     ''' Same layout as MakeBroadBandStimuli, using NarrowBandNoiseAM for every interval.
     ''' </summary>
-    Function MakeNarrowBandOfNoise(ByVal XXX)
+    Function MakeNarrowBandOfNoise(ByVal ModulatedInterval)
         Dim obj As New NoiseGeneration
         Dim Signal(1) As Double
         Dim Silence(1) As Double
@@ -418,7 +418,7 @@ Public Class SignalGeneration
             ReDim Silence(Int((2 * SignalDuration + isi) * SamplingRate))
             Intervel = Int((SignalDuration + isi) * SamplingRate)
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 TaskSignal = NarrowBandNoiseAM(AMModulationRate, AMDepthCurrent)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -456,7 +456,7 @@ Public Class SignalGeneration
             ReDim Signal(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim Silence(Math.Max(Int((3 * SignalDuration + 2 * isi) * SamplingRate), 2 * Intervel + CInt(SignalDuration * SamplingRate)))
             ReDim TaskSignal(Int(SignalDuration * SamplingRate))
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 TaskSignal = NarrowBandNoiseAM(AMModulationRate, AMDepthCurrent)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -473,7 +473,7 @@ Public Class SignalGeneration
                     Silence(ii) = 0
                 Next
             End If
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
                 TaskSignal = NarrowBandNoiseAM(AMModulationRate, 0)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
@@ -490,7 +490,7 @@ Public Class SignalGeneration
                     Silence(ii) = 0
                 Next
             End If
-            If XXX = 3 Then
+            If ModulatedInterval = 3 Then
                 TaskSignal = NarrowBandNoiseAM(AMModulationRate, 0)
                 For ii = 1 To TaskSignal.Length - 1
                     Signal(ii) = TaskSignal(ii)
