@@ -285,7 +285,7 @@ Public Class MainStartup
         AboutBox1.LabelVersion.Text = Application.ProductName & "   ver. " & Application.ProductVersion
         AboutBox1.LabelCopyright.Text = ""
         ' Current month and year as M/YYYY, with no zero padding on the month.
-        AboutBox1.LabelCompanyName.Text = System.Convert.ToString(System.DateTime.Now.Month.ToString) & "/" & System.Convert.ToString(System.DateTime.Now.Year)
+        AboutBox1.LabelCompanyName.Text = System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString
         AboutBox1.TextBoxDescription.Text = "This is a program for measuring  AM, FM or MM detection threshold as well as intensity" & CR _
                            & "and/or frequency discrimination threshold for sinusoids and different bands of noise carrier." & CR _
                            & "It may be also used for the determination of AM and FM psychometric functions" & CR _

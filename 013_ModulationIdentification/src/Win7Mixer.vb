@@ -48,7 +48,7 @@ Public Class Win7Mixer
                 ' LineIndex is the position in the full all-states list, so it only works as an
                 ' index into an enumeration with the same flow and state filter.
                 MixerLines(MixeLine).LineIndex = i
-                MixerLines(MixeLine).LineName = Convert.ToString(endPoints.Item(i).FriendlyName)
+                MixerLines(MixeLine).LineName = endPoints.Item(i).FriendlyName
                 MixerNames = MixerNames & MixerLines(MixeLine).LineName & "    " & MixerLines(MixeLine).LineIndex & vbCrLf
                 MixeLine += 1
             End If
@@ -148,7 +148,7 @@ Public Class Win7Mixer
         Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
         Dim MixerStatus As String = ""
         For i = 0 To endPoints.Count - 1
-            MixerStatus = MixerStatus & CUInt(endPoints.Item(i).State) & "   " & System.Convert.ToString(endPoints.Item(i).FriendlyName) & _
+            MixerStatus = MixerStatus & CUInt(endPoints.Item(i).State) & "   " & endPoints.Item(i).FriendlyName & _
                            "    " & i & vbCrLf
         Next
         MsgBox(MixerStatus)
