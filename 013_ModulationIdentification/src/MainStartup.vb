@@ -470,16 +470,16 @@ Public Class MainStartup
 
     Public Function RestoreVolumeSettings() As Boolean
         Dim FilePath As String = TempDirectory & "\VOL_SLIDERS.TXT"
-        Dim Dummy() As String
+        Dim SliderLevels() As String
 
         If System.IO.File.Exists(FilePath) = True Then
-            Dummy = System.IO.File.ReadAllLines(FilePath)
+            SliderLevels = System.IO.File.ReadAllLines(FilePath)
 
             If MixerControl.mixerGetNumDevs() > 0 Then
 
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(Dummy(0)))
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(Dummy(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(SliderLevels(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(SliderLevels(1)))
                 MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
 
@@ -503,15 +503,15 @@ Public Class MainStartup
     ''' </summary>
     Public Function RestoreVolumeSettings_LimitedForWin7() As Boolean
         Dim FilePath As String = TempDirectory & "\VOL_SLIDERS.TXT"
-        Dim Dummy() As String
+        Dim SliderLevels() As String
 
         If System.IO.File.Exists(FilePath) = True Then
-            Dummy = System.IO.File.ReadAllLines(FilePath)
+            SliderLevels = System.IO.File.ReadAllLines(FilePath)
             If MixerControl.mixerGetNumDevs() > 0 Then
 
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(Dummy(0)))
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(Dummy(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, System.Convert.ToInt32(SliderLevels(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, System.Convert.ToInt32(SliderLevels(1)))
                 MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 RestoreVolumeSettings_LimitedForWin7 = True

@@ -27,39 +27,39 @@ Public Class ModulationTypeDiscriminationTrial
     Function InputDataValidation() As Boolean
         Dim AMDepthBoxes() As TextBox = {AMDepth1TextBox, AMDepth2TextBox, AMDepth3TextBox, AMDepth4TextBox, AMDepth5TextBox}
         Dim FMDeviationBoxes() As TextBox = {FMDeviation1TextBox, FMDeviation2TextBox, FMDeviation3TextBox, FMDeviation4TextBox, FMDeviation5TextBox}
-        Dim Dummy As String = ""
+        Dim Field As String = ""
         Try
-            Dummy = "Subject"
+            Field = "Subject"
             MainStartup.Subject = SubjectTextBox.Text.Trim
             If MainStartup.Subject = "" Then Throw New ArgumentException("Enter the subject's name.")
             MainStartup.Ear = EarComboBox.Text
-            Dummy = "Carrier frequency"
+            Field = "Carrier frequency"
             MainStartup.SignalFrequency = Convert.ToDouble(DalroLix.CheckForComas(SignalFrequencyTextBox.Text))
             If MainStartup.SignalFrequency < 20 Or MainStartup.SignalFrequency > 20000 Then Throw New ArgumentException("It should be between 20 and 20000 Hz.")
-            Dummy = "Level roving"
+            Field = "Level roving"
             MainStartup.SignalLevelRoving = Convert.ToDouble(DalroLix.CheckForComas(RLRTextBox.Text))
             If MainStartup.SignalLevelRoving < 0 Or MainStartup.SignalLevelRoving > 10 Then Throw New ArgumentException("It should be between 0 and 10 dB.")
-            Dummy = "Level"
+            Field = "Level"
             MainStartup.SignalLevel = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelTextBox.Text))
             If MainStartup.SignalLevel + MainStartup.SignalLevelRoving / 2 > MainStartup.MaxLevelForSine Or MainStartup.SignalLevel - MainStartup.SignalLevelRoving / 2 < MainStartup.MinLevelForSine Then
                 Throw New ArgumentException("With the roving it should stay between " & MainStartup.MinLevelForSine & " and " & MainStartup.MaxLevelForSine & " dB.")
             End If
-            Dummy = "Duration"
+            Field = "Duration"
             MainStartup.SignalDuration_MS = Convert.ToDouble(DalroLix.CheckForComas(SignalDurationTextBox.Text))
             If MainStartup.SignalDuration_MS < 100 Or MainStartup.SignalDuration_MS > 5000 Then Throw New ArgumentException("It should be between 100 and 5000 ms.")
             MainStartup.SignalDuration = MainStartup.SignalDuration_MS / 1000
-            Dummy = "ISI"
+            Field = "ISI"
             MainStartup.isi_MS = Convert.ToDouble(DalroLix.CheckForComas(ISITextBox.Text))
             If MainStartup.isi_MS < 0 Or MainStartup.isi_MS > 2000 Then Throw New ArgumentException("It should be between 0 and 2000 ms.")
             MainStartup.isi = MainStartup.isi_MS / 1000
-            Dummy = "Rise/fall time"
+            Field = "Rise/fall time"
             MainStartup.RiseFallTime = Convert.ToDouble(DalroLix.CheckForComas(RiseFallTextBox.Text))
             If MainStartup.RiseFallTime <= 0 Or MainStartup.RiseFallTime > MainStartup.SignalDuration_MS / 2 Then Throw New ArgumentException("It should be above 0 and at most half the duration.")
-            Dummy = "Modulation rate"
+            Field = "Modulation rate"
             MainStartup.ModulationRate = Convert.ToDouble(DalroLix.CheckForComas(ModulationRateTextBox.Text))
             If MainStartup.ModulationRate <= 0 Or MainStartup.ModulationRate > 100 Then Throw New ArgumentException("It should be above 0 and at most 100 Hz.")
             ' One period is two transitions and two steady states: 2 x (T + S) = 1000 / rate ms.
-            Dummy = "Steady state duration"
+            Field = "Steady state duration"
             MainStartup.ModDisSteadyStateDuration = Convert.ToDouble(DalroLix.CheckForComas(SteadyStateDurationTextBox.Text))
             MainStartup.ModDisTransitionDuration = 500 / MainStartup.ModulationRate - MainStartup.ModDisSteadyStateDuration
             TransitionDurationTextBox.Text = MainStartup.ModDisTransitionDuration.ToString
@@ -67,16 +67,16 @@ Public Class ModulationTypeDiscriminationTrial
             MainStartup.ModulatorStartingPhases = ModulatorStartingPhasesComboBox.SelectedIndex
             MainStartup.NumberOfPairs = NumberofPairsComboBox.SelectedIndex
             For i As Integer = 0 To 4
-                Dummy = "AM depth for d' = " & MainStartup.PredefinedDPrimes(i)
+                Field = "AM depth for d' = " & MainStartup.PredefinedDPrimes(i)
                 MainStartup.AMDepthsForDprime(i) = Convert.ToDouble(DalroLix.CheckForComas(AMDepthBoxes(i).Text))
                 If MainStartup.AMDepthsForDprime(i) > 0 Then Throw New ArgumentException("It should be at most 0 dB.")
-                Dummy = "FM deviation for d' = " & MainStartup.PredefinedDPrimes(i)
+                Field = "FM deviation for d' = " & MainStartup.PredefinedDPrimes(i)
                 MainStartup.FMDepthsForDprime(i) = Convert.ToDouble(DalroLix.CheckForComas(FMDeviationBoxes(i).Text))
                 If MainStartup.FMDepthsForDprime(i) <= 0 Or MainStartup.FMDepthsForDprime(i) >= MainStartup.SignalFrequency Then Throw New ArgumentException("It should be above 0 and below the carrier frequency.")
             Next
             InputDataValidation = True
         Catch ex As Exception
-            MsgBox("Wrong value of " & Dummy & ". " & ex.Message, , MainStartup.Msg)
+            MsgBox("Wrong value of " & Field & ". " & ex.Message, , MainStartup.Msg)
             InputDataValidation = False
         End Try
     End Function
@@ -123,9 +123,9 @@ Public Class ModulationTypeDiscriminationTrial
             Next
             For Cols As Integer = 5 To 2 Step -1
                 Dim k As Integer = CInt(Int(Cols * Rnd())) + 1
-                Dim Dummy As Integer = MainStartup.SignalsOrder(Row * 5 + Cols)
+                Dim Swapped As Integer = MainStartup.SignalsOrder(Row * 5 + Cols)
                 MainStartup.SignalsOrder(Row * 5 + Cols) = MainStartup.SignalsOrder(Row * 5 + k)
-                MainStartup.SignalsOrder(Row * 5 + k) = Dummy
+                MainStartup.SignalsOrder(Row * 5 + k) = Swapped
             Next
         Next
     End Sub
