@@ -4,111 +4,111 @@ Public Class GetMixerReady
 
 
     ''' <summary>
-    ''' Fills the shared table that every other method walks, so it must run first, and NNGG needs
+    ''' Fills the shared table that every other method walks, so it must run first, and MixerTable needs
     ''' at least 26 elements. Indices matter: 4 (speakers) and 17 (wave out) are addressed directly
     ''' when levels are set.
     ''' </summary>
     Public Sub InitializeMixerSection()
 
-        MainStartup.NNGG(0).Name = "MIXERLINE_COMPONENTTYPE_DST_FIRST"
-        MainStartup.NNGG(0).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_FIRST
+        MainStartup.MixerTable(0).Name = "MIXERLINE_COMPONENTTYPE_DST_FIRST"
+        MainStartup.MixerTable(0).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_FIRST
 
-        MainStartup.NNGG(1).Name = "MIXERLINE_COMPONENTTYPE_DST_DIGITAL"
-        MainStartup.NNGG(1).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_DIGITAL
+        MainStartup.MixerTable(1).Name = "MIXERLINE_COMPONENTTYPE_DST_DIGITAL"
+        MainStartup.MixerTable(1).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_DIGITAL
 
-        MainStartup.NNGG(2).Name = "MIXERLINE_COMPONENTTYPE_DST_LINE"
-        MainStartup.NNGG(2).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_LINE
+        MainStartup.MixerTable(2).Name = "MIXERLINE_COMPONENTTYPE_DST_LINE"
+        MainStartup.MixerTable(2).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_LINE
 
-        MainStartup.NNGG(3).Name = "MIXERLINE_COMPONENTTYPE_DST_MONITOR"
-        MainStartup.NNGG(3).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_MONITOR
+        MainStartup.MixerTable(3).Name = "MIXERLINE_COMPONENTTYPE_DST_MONITOR"
+        MainStartup.MixerTable(3).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_MONITOR
 
-        MainStartup.NNGG(4).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
-        MainStartup.NNGG(4).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
+        MainStartup.MixerTable(4).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
+        MainStartup.MixerTable(4).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
 
-        MainStartup.NNGG(5).Name = "MIXERLINE_COMPONENTTYPE_DST_HEADPHONES"
-        MainStartup.NNGG(5).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_HEADPHONES
+        MainStartup.MixerTable(5).Name = "MIXERLINE_COMPONENTTYPE_DST_HEADPHONES"
+        MainStartup.MixerTable(5).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_HEADPHONES
 
-        MainStartup.NNGG(6).Name = "MIXERLINE_COMPONENTTYPE_DST_TELEPHONE"
-        MainStartup.NNGG(6).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_TELEPHONE
+        MainStartup.MixerTable(6).Name = "MIXERLINE_COMPONENTTYPE_DST_TELEPHONE"
+        MainStartup.MixerTable(6).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_TELEPHONE
 
-        MainStartup.NNGG(7).Name = "MIXERLINE_COMPONENTTYPE_DST_WAVEIN"
-        MainStartup.NNGG(7).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_WAVEIN
+        MainStartup.MixerTable(7).Name = "MIXERLINE_COMPONENTTYPE_DST_WAVEIN"
+        MainStartup.MixerTable(7).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_WAVEIN
 
-        MainStartup.NNGG(8).Name = "MIXERLINE_COMPONENTTYPE_DST_VOICEIN"
-        MainStartup.NNGG(8).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_VOICEIN
+        MainStartup.MixerTable(8).Name = "MIXERLINE_COMPONENTTYPE_DST_VOICEIN"
+        MainStartup.MixerTable(8).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_VOICEIN
 
-        MainStartup.NNGG(9).Name = "MIXERLINE_COMPONENTTYPE_SRC_FIRST"
-        MainStartup.NNGG(9).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_FIRST
+        MainStartup.MixerTable(9).Name = "MIXERLINE_COMPONENTTYPE_SRC_FIRST"
+        MainStartup.MixerTable(9).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_FIRST
 
-        MainStartup.NNGG(10).Name = "MIXERLINE_COMPONENTTYPE_SRC_DIGITAL"
-        MainStartup.NNGG(10).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_DIGITAL
+        MainStartup.MixerTable(10).Name = "MIXERLINE_COMPONENTTYPE_SRC_DIGITAL"
+        MainStartup.MixerTable(10).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_DIGITAL
 
-        MainStartup.NNGG(11).Name = "MIXERLINE_COMPONENTTYPE_SRC_LINE"
-        MainStartup.NNGG(11).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_LINE
+        MainStartup.MixerTable(11).Name = "MIXERLINE_COMPONENTTYPE_SRC_LINE"
+        MainStartup.MixerTable(11).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_LINE
 
-        MainStartup.NNGG(12).Name = "MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE"
-        MainStartup.NNGG(12).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE
+        MainStartup.MixerTable(12).Name = "MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE"
+        MainStartup.MixerTable(12).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE
 
-        MainStartup.NNGG(13).Name = "MIXERLINE_COMPONNTTYPE_SRC_SYNTHESIZER"
-        MainStartup.NNGG(13).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_SYNTHESIZER
+        MainStartup.MixerTable(13).Name = "MIXERLINE_COMPONNTTYPE_SRC_SYNTHESIZER"
+        MainStartup.MixerTable(13).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_SYNTHESIZER
 
-        MainStartup.NNGG(14).Name = "MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC"
-        MainStartup.NNGG(14).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC
+        MainStartup.MixerTable(14).Name = "MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC"
+        MainStartup.MixerTable(14).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC
 
-        MainStartup.NNGG(15).Name = "MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE"
-        MainStartup.NNGG(15).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE
+        MainStartup.MixerTable(15).Name = "MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE"
+        MainStartup.MixerTable(15).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE
 
-        MainStartup.NNGG(16).Name = "MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER"
-        MainStartup.NNGG(16).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER
+        MainStartup.MixerTable(16).Name = "MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER"
+        MainStartup.MixerTable(16).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER
 
-        MainStartup.NNGG(17).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
-        MainStartup.NNGG(17).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
+        MainStartup.MixerTable(17).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
+        MainStartup.MixerTable(17).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
 
-        MainStartup.NNGG(18).Name = "MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY"
-        MainStartup.NNGG(18).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY
+        MainStartup.MixerTable(18).Name = "MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY"
+        MainStartup.MixerTable(18).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY
 
-        MainStartup.NNGG(19).Name = "MIXERLINE_COMPONENTTYPE_SRC_ANALOG"
-        MainStartup.NNGG(19).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_ANALOG
+        MainStartup.MixerTable(19).Name = "MIXERLINE_COMPONENTTYPE_SRC_ANALOG"
+        MainStartup.MixerTable(19).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_ANALOG
         'Important  note: These controls don't have ControlType
 
         For i As Integer = 0 To 19
             ' Only entries 0–19 take the volume control type here. Entries 20–25 get their own
             ' control types below and must stay after this loop.
-            MainStartup.NNGG(i).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME
+            MainStartup.MixerTable(i).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME
         Next
 
 
         ' Entries 20–25 repeat line types already in the table with different control types, so
         ' neither Value nor Name is unique. Search by index, not by name or line type.
-        MainStartup.NNGG(20).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
-        MainStartup.NNGG(20).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
-        MainStartup.NNGG(20).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_BASS
+        MainStartup.MixerTable(20).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
+        MainStartup.MixerTable(20).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
+        MainStartup.MixerTable(20).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_BASS
 
 
-        MainStartup.NNGG(21).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
-        MainStartup.NNGG(21).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
-        MainStartup.NNGG(21).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE
+        MainStartup.MixerTable(21).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
+        MainStartup.MixerTable(21).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
+        MainStartup.MixerTable(21).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE
 
 
-        MainStartup.NNGG(22).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
-        MainStartup.NNGG(22).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
+        MainStartup.MixerTable(22).Name = "MIXERLINE_COMPONENTTYPE_DST_SPEAKERS"
+        MainStartup.MixerTable(22).Value = MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS
         ' This number is passed to the mixer as a control type exactly as written. Entries 22 and
         ' 25 and the reads that fill them must keep the same value.
-        MainStartup.NNGG(22).ControlType = 1342373892
+        MainStartup.MixerTable(22).ControlType = 1342373892
 
 
-        MainStartup.NNGG(23).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
-        MainStartup.NNGG(23).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
-        MainStartup.NNGG(23).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_BASS
+        MainStartup.MixerTable(23).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
+        MainStartup.MixerTable(23).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
+        MainStartup.MixerTable(23).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_BASS
 
 
-        MainStartup.NNGG(24).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
-        MainStartup.NNGG(24).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
-        MainStartup.NNGG(24).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE
+        MainStartup.MixerTable(24).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
+        MainStartup.MixerTable(24).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
+        MainStartup.MixerTable(24).ControlType = MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE
 
-        MainStartup.NNGG(25).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
-        MainStartup.NNGG(25).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
-        MainStartup.NNGG(25).ControlType = 1342373892
+        MainStartup.MixerTable(25).Name = "MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT"
+        MainStartup.MixerTable(25).Value = MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT
+        MainStartup.MixerTable(25).ControlType = 1342373892
 
     End Sub
 
@@ -129,36 +129,36 @@ Public Class GetMixerReady
 
 
             'information should be updated because it may have been changed by other experiments.
-            MainStartup.NNGG(0).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_FIRST, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(1).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_DIGITAL, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(2).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_LINE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(3).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_MONITOR, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(4).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(5).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_HEADPHONES, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(6).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_TELEPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(7).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_WAVEIN, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(8).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_VOICEIN, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(9).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_FIRST, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(10).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_DIGITAL, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(11).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_LINE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(12).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(13).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_SYNTHESIZER, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(14).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(15).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(16).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(17).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(18).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
-            MainStartup.NNGG(19).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_ANALOG, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(0).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_FIRST, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(1).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_DIGITAL, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(2).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_LINE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(3).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_MONITOR, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(4).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(5).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_HEADPHONES, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(6).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_TELEPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(7).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_WAVEIN, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(8).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_VOICEIN, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(9).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_FIRST, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(10).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_DIGITAL, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(11).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_LINE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(12).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_MICROPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(13).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_SYNTHESIZER, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(14).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_COMPACTDISC, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(15).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_TELEPHONE, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(16).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_PCSPEAKER, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(17).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(18).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_AUXILIARY, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
+            MainStartup.MixerTable(19).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_ANALOG, MixerControl.MIXERCONTROL_CONTROLTYPE_VOLUME)
 
             ' The reads for entries 20–25 must use the same line and control type pairs as
             ' InitializeMixerSection so that restoring writes each gain back to the control it
             ' came from.
-            MainStartup.NNGG(20).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_BASS)
-            MainStartup.NNGG(21).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE)
-            MainStartup.NNGG(22).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, 1342373892)
-            MainStartup.NNGG(23).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_BASS)
-            MainStartup.NNGG(24).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE)
-            MainStartup.NNGG(25).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, 1342373892)
+            MainStartup.MixerTable(20).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_BASS)
+            MainStartup.MixerTable(21).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE)
+            MainStartup.MixerTable(22).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, 1342373892)
+            MainStartup.MixerTable(23).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_BASS)
+            MainStartup.MixerTable(24).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, MixerControl.MIXERCONTROL_CONTROLTYPE_TREBLE)
+            MainStartup.MixerTable(25).Gain = mx.GetOutAnyVolume(MainStartup.MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, 1342373892)
 
 
 
@@ -177,14 +177,14 @@ Public Class GetMixerReady
             'Open Mixer
             MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
 
-            For k As Integer = 0 To MainStartup.NNGG.Length - 1
+            For k As Integer = 0 To MainStartup.MixerTable.Length - 1
                 ' A gain of -1 or above 65536 excludes the entry. The same filter guards zeroing,
                 ' muting and restoring, so an entry skipped here is never touched by those passes.
-                If MainStartup.NNGG(k).Gain <> -1 And MainStartup.NNGG(k).Gain <= 65536 Then
+                If MainStartup.MixerTable(k).Gain <> -1 And MainStartup.MixerTable(k).Gain <= 65536 Then
                     ' IsMuteFunction takes only the line type. Entries 20–22 therefore record the
                     ' same mute state as entry 4, and entries 23–25 the same as entry 17.
-                    MainStartup.NNGG(k).Mute = MixerControl.IsMuteFunction(MainStartup.NNGG(k).Value)
-                    Debug.WriteLine(MainStartup.NNGG(k).Name & "      " & MainStartup.NNGG(k).Gain & "      " & MainStartup.NNGG(k).Mute)
+                    MainStartup.MixerTable(k).Mute = MixerControl.IsMuteFunction(MainStartup.MixerTable(k).Value)
+                    Debug.WriteLine(MainStartup.MixerTable(k).Name & "      " & MainStartup.MixerTable(k).Gain & "      " & MainStartup.MixerTable(k).Mute)
                 End If
             Next
 
@@ -207,9 +207,9 @@ Public Class GetMixerReady
             'Open Mixer
             MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
 
-            For k As Integer = 0 To MainStartup.NNGG.Length - 1
-                If MainStartup.NNGG(k).Gain <> -1 And MainStartup.NNGG(k).Gain <= 65536 Then
-                    MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MainStartup.NNGG(k).ControlType, 0)
+            For k As Integer = 0 To MainStartup.MixerTable.Length - 1
+                If MainStartup.MixerTable(k).Gain <> -1 And MainStartup.MixerTable(k).Gain <= 65536 Then
+                    MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(k).Value, MainStartup.MixerTable(k).ControlType, 0)
                 End If
             Next
 
@@ -228,14 +228,14 @@ Public Class GetMixerReady
             'Open Mixer
             MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
 
-            For k As Integer = 0 To MainStartup.NNGG.Length - 1
-                If MainStartup.NNGG(k).Gain <> -1 And MainStartup.NNGG(k).Gain <= 65536 Then
+            For k As Integer = 0 To MainStartup.MixerTable.Length - 1
+                If MainStartup.MixerTable(k).Gain <> -1 And MainStartup.MixerTable(k).Gain <= 65536 Then
 
                     Dim index As Integer
                     Mcontrol = New MixerControl.MIXERCONTROL
                     ' Fills Mcontrol with the mute control of this line. SetVolumeControl then
                     ' writes to whichever control was found.
-                    MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
+                    MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
                     MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 1)
 
                 End If
@@ -266,19 +266,19 @@ Public Class GetMixerReady
             MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
             ' Both raised lines get the same fixed level during calibration. For example, 40000 is
             ' about 61% of 65535.
-            Dim Hop As Integer = 40000
+            Dim CalibrationVolume As Integer = 40000
 
             If MixerControl.mixerGetNumDevs() > 0 Then
 
                 Dim index As Integer
                 ' The speaker line uses SetOutLineUnMute, while wave out below writes 0 straight
                 ' to its mute control. Keep the two paths paired with their lines.
-                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MainStartup.NNGG(4).ControlType, Hop)
-                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                MixerControl.SetOutLineUnMute(MainStartup.MixerNumber, MainStartup.NNGG(4).Value)
+                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value, MainStartup.MixerTable(4).ControlType, CalibrationVolume)
+                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
+                MixerControl.SetOutLineUnMute(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value)
 
-                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MainStartup.NNGG(17).ControlType, Hop)
-                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
+                MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(17).Value, MainStartup.MixerTable(17).ControlType, CalibrationVolume)
+                MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(17).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
                 MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
                 MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
 
@@ -340,20 +340,20 @@ Public Class GetMixerReady
                         ' Every table entry is raised to 65000 first, with no gain filter.
                         ' Speakers and wave out are then overwritten with the saved levels, so
                         ' only those two end at calibrated values.
-                        For cc As Integer = 0 To MainStartup.NNGG.Length - 1
-                            MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(cc).Value, MainStartup.NNGG(4).ControlType, 65000)
+                        For cc As Integer = 0 To MainStartup.MixerTable.Length - 1
+                            MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(cc).Value, MainStartup.MixerTable(4).ControlType, 65000)
                         Next
 
 
                         ' Same sequence as in SetMixerForCalibration, but with the stored levels
                         ' in place of the fixed calibration level, so experiments play at the
                         ' calibrated loudness.
-                        MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MainStartup.NNGG(4).ControlType, CInt(lines(0)))
-                        MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(4).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                        MixerControl.SetOutLineUnMute(MainStartup.MixerNumber, MainStartup.NNGG(4).Value)
+                        MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value, MainStartup.MixerTable(4).ControlType, CInt(lines(0)))
+                        MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
+                        MixerControl.SetOutLineUnMute(MainStartup.MixerNumber, MainStartup.MixerTable(4).Value)
 
-                        MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MainStartup.NNGG(17).ControlType, CInt(lines(1)))
-                        MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(17).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
+                        MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(17).Value, MainStartup.MixerTable(17).ControlType, CInt(lines(1)))
+                        MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(17).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
                         MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
                         MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
 
@@ -405,26 +405,26 @@ Public Class GetMixerReady
             'Open Mixer
             MixerControl.mixerOpen(MainStartup.MixerNumber, 0, 0, 0, 0)
 
-            Dim DidUpdate As Integer
+            Dim MuteValue As Integer
             Dim Mcontrol As MixerControl.MIXERCONTROL
             Mcontrol = New MixerControl.MIXERCONTROL
 
-            For k As Integer = 0 To MainStartup.NNGG.Length - 1
-                If MainStartup.NNGG(k).Gain <> -1 And MainStartup.NNGG(k).Gain <= 65536 Then
+            For k As Integer = 0 To MainStartup.MixerTable.Length - 1
+                If MainStartup.MixerTable(k).Gain <> -1 And MainStartup.MixerTable(k).Gain <= 65536 Then
                     ' Gain is restored before mute, so each line ends with its original level and
                     ' mute state together.
-                    MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MainStartup.NNGG(k).ControlType, MainStartup.NNGG(k).Gain)
+                    MixerControl.SetOutAnyVolume(MainStartup.MixerNumber, MainStartup.MixerTable(k).Value, MainStartup.MixerTable(k).ControlType, MainStartup.MixerTable(k).Gain)
                     ' A recorded mute of True writes 1 to the mute control, and False writes 0.
                     ' Entries sharing a line write that line's mute once for each entry.
-                    If MainStartup.NNGG(k).Mute = True Then
-                        DidUpdate = 1
+                    If MainStartup.MixerTable(k).Mute = True Then
+                        MuteValue = 1
                     End If
-                    If MainStartup.NNGG(k).Mute = False Then
-                        DidUpdate = 0
+                    If MainStartup.MixerTable(k).Mute = False Then
+                        MuteValue = 0
                     End If
                     Dim junk As Integer
-                    MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, junk)
-                    MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, DidUpdate)
+                    MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.MixerTable(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, junk)
+                    MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, MuteValue)
                 End If
             Next
 

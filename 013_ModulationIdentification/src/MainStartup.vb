@@ -674,7 +674,7 @@ Public Class MainStartup
     ''' <summary>
     ''' 26 entries, 0 to 25.
     ''' </summary>
-    Public Shared NNGG(25) As NamesAndGainsInMixer
+    Public Shared MixerTable(25) As NamesAndGainsInMixer
     Public Shared CommponentsNumbers As Double()
     Public Shared NBCentreFrequency As Double
     Public Shared NBBandwidth As Double
