@@ -525,9 +525,9 @@ Public Class NoiseGeneration
         While (DateTime.Now.Ticks < current_time)
         End While
     End Function
-    Function GenerateWhiteNoise(ByVal SpmlingRate As Integer, ByVal WhiteNoiseNPTS As Integer) As Double()
+    Function GenerateWhiteNoise(ByVal SamplingRate As Integer, ByVal WhiteNoiseNPTS As Integer) As Double()
 
-        Dim i As Double = SpmlingRate / 2 '' Nyquist Frequency
+        Dim NyquistFrequency As Double = SamplingRate / 2
         Dim LFrequency As Double = 50 ' Cut low frequency
         Dim HFrequency As Double = 20000 ' Cut high frequency
 
@@ -550,8 +550,8 @@ Public Class NoiseGeneration
         K2 = HFrequency
         ' HighF must not exceed NPTS_2 - 1, or the mirror index drops below 1. With a 20000 Hz
         ' upper edge that needs a Nyquist frequency above 10000 Hz.
-        LowF = CInt(K1 * F_S_2 / i)
-        HighF = CInt(K2 * F_S_2 / i)
+        LowF = CInt(K1 * F_S_2 / NyquistFrequency)
+        HighF = CInt(K2 * F_S_2 / NyquistFrequency)
 
 
         For j As Integer = 1 To NPTS_2
@@ -592,12 +592,12 @@ Public Class NoiseGeneration
         Return WhiteNoiseOut
 
     End Function
-    Function GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
-        Dim i As Double = SpmlingRate / 2 '' Nyquist Frequency
+    Function GenerateBandNoise(ByVal SamplingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
+        Dim NyquistFrequency As Double = SamplingRate / 2
         ' The message does not stop generation. A LowF that rounds to 0 is raised to 1, so the
         ' mirror index stays within the array.
-        If LFrequency < 1 Or HFrequency >= i Then
-            MsgBox("Low cutoff frequency should be greater than 1 Hz and high cutoff frequency should be less than " & Convert.ToString(i - 1) & " Hz.", MsgBoxStyle.OkOnly, "AM FM warning message")
+        If LFrequency < 1 Or HFrequency >= NyquistFrequency Then
+            MsgBox("Low cutoff frequency should be greater than 1 Hz and high cutoff frequency should be less than " & Convert.ToString(NyquistFrequency - 1) & " Hz.", MsgBoxStyle.OkOnly, "AM FM warning message")
         End If
 
 
@@ -616,9 +616,9 @@ Public Class NoiseGeneration
 
         K1 = LFrequency
         K2 = HFrequency
-        LowF = CInt(K1 * F_S_2 / i)
+        LowF = CInt(K1 * F_S_2 / NyquistFrequency)
         If LowF < 1 Then LowF = 1
-        HighF = CInt(K2 * F_S_2 / i)
+        HighF = CInt(K2 * F_S_2 / NyquistFrequency)
 
 
         For j As Integer = 1 To NPTS_2
