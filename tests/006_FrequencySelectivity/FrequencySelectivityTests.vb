@@ -137,6 +137,24 @@ Namespace FrequencySelectivityTests
                    End Sub)
         End Sub
 
+        ''' <summary>With the band levels filled, a bandwidth typed from its decimal point (".5") is taken key by key
+        ''' without an error, and as the whole value on leaving the box.</summary>
+        <Fact>
+        Public Sub BandwidthTypedFromItsDecimalPointIsTaken()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       UI.Enter(form.LowerBandwidthLevelTextBox, "60")
+                       UI.Enter(form.UpperBandwidthLevelTextBox, "60")
+                       For Each box In {form.LowerBandwidthTextBox, form.UpperBandwidthTextBox}
+                           box.Text = "."
+                           UI.Enter(box, ".5")
+                       Next
+                       Assert.Equal(0.5, FreqSelMain.LowerBandwidth)
+                       Assert.Equal(0.5, FreqSelMain.UpperBandwidth)
+                   End Sub)
+            Assert.Empty(UI.Messages)
+        End Sub
+
         ''' <summary>FinalCalculation averages the last 8 of 10 turnpoints and of 12, and the last 6 of 8.</summary>
         <Fact>
         Public Sub FinalCalculationOmitsTheFirstTwoOrFour()
