@@ -155,6 +155,28 @@ Namespace FrequencySelectivityTests
             Assert.Empty(UI.Messages)
         End Sub
 
+        ''' <summary>3AFC: while a keypad answer flashes, a click on button 3 gives no second answer to the trial.</summary>
+        <Fact>
+        Public Sub KeypadAnswerIn3AfcTakesNoSecondAnswer()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       EnterRun(form, "NN3afc")
+                       form.MethodComboBox.SelectedIndex = 1
+                       form.StartButton.PerformClick()
+                       Dim box = Application.OpenForms.OfType(Of ResponseBox_3AFC)().Single()
+                       Assert.True(UI.WaitFor(Function() box.ResponseButton3.Enabled))
+                       box.KeyboardButton.PerformClick()
+                       Dim clickDuringFlash As New Timer With {.Interval = 100}
+                       AddHandler clickDuringFlash.Tick, Sub()
+                                                             clickDuringFlash.Stop()
+                                                             box.ResponseButton3.PerformClick()
+                                                         End Sub
+                       clickDuringFlash.Start()
+                       UI.Raise(box.KeyboardButton, "KeyDown", New KeyEventArgs(Keys.NumPad1))
+                       Assert.Equal(2, FreqSelMain.InitialPairs)
+                   End Sub)
+        End Sub
+
         ''' <summary>FinalCalculation averages the last 8 of 10 turnpoints and of 12, and the last 6 of 8.</summary>
         <Fact>
         Public Sub FinalCalculationOmitsTheFirstTwoOrFour()
