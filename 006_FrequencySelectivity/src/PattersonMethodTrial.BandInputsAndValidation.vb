@@ -160,7 +160,7 @@ Partial Public Class PattersonMethodTrial
         End Try
     End Sub
 
-    Private Sub UpperBanswidthLevelTextBox_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles UpperBandwidthLevelTextBox.MouseClick
+    Private Sub UpperBandwidthLevelTextBox_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles UpperBandwidthLevelTextBox.MouseClick
         If NoiseLevelSpecificationComboBox.SelectedIndex >= 0 Then
             UpperBandwidthLevelTextBox.ReadOnly = False
             If NoiseLevelSpecificationComboBox.SelectedIndex = 0 Then
@@ -174,7 +174,7 @@ Partial Public Class PattersonMethodTrial
         End If
     End Sub
 
-    Private Sub UpperBanswidthLevelTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpperBandwidthLevelTextBox.MouseHover
+    Private Sub UpperBandwidthLevelTextBox_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpperBandwidthLevelTextBox.MouseHover
         If NoiseLevelSpecificationComboBox.SelectedIndex >= 0 Then
             UpperBandwidthLevelTextBox.ReadOnly = False
             If NoiseLevelSpecificationComboBox.SelectedIndex = 0 Then
@@ -261,7 +261,7 @@ Partial Public Class PattersonMethodTrial
             vbNewLine & "or longer than 5000 ms."
     End Sub
 
-    Private Sub StimulusDurationTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseLeave
+    Private Sub SignalDurationTextBox_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignalDurationTextBox.MouseLeave
         Try
             Dim Holder As Double = Convert.ToDouble(DalroLix.CheckForComas(SignalDurationTextBox.Text))
             ' Accepts 1 through 5000 ms inclusive.

@@ -417,7 +417,7 @@ Partial Public Class PattersonMethodTrial
     ''' <summary>
     ''' Closing by any route clears the setup-present flag and re-enables the starting form.
     ''' </summary>
-    Private Sub IntDisTrialFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub PattersonMethodTrialFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
         FreqSelMain.IntensityDiscriminationTrialSetupPresent = False
         FreqSelMain.EnableStartingForm()

@@ -138,7 +138,7 @@ Public Class ResponseBox
         ' The stimulus is opened by the relative name "#.wav", so the current directory must be
         ' the application root when the buffer is created.
         System.IO.Directory.SetCurrentDirectory(FreqSelMain.ApplicationRootDirectory)
-        Call SIG.MakeStimuliForPattesonMethod(FreqSelMain.SignalInterval)
+        Call SIG.MakeStimuliForPattersonMethod(FreqSelMain.SignalInterval)
         StimulusFileName = "#.wav"
         Call System.Windows.Forms.Application.DoEvents()
         If FreqSelMain.SoundCardResolution = 16 Then
@@ -502,7 +502,7 @@ Public Class ResponseBox
         If FreqSelMain.TurnpointNumber < FreqSelMain.TotalNofTurnpoints Then
             FreqSelMain.SignalInterval = Int(2 * Rnd() + 1)
 
-            SIG2.MakeStimuliForPattesonMethod(FreqSelMain.SignalInterval)
+            SIG2.MakeStimuliForPattersonMethod(FreqSelMain.SignalInterval)
             StimulusFileName = "#.wav"
 
             System.Windows.Forms.Application.DoEvents()

@@ -154,7 +154,7 @@ Public Class ResponseBox_3AFC
         FreqSelMain.SignalInterval = Int(3 * Rnd() + 1)
         ' The stimulus file has to be written with the signal in SignalInterval before the buffer
         ' below loads it. Reordering these steps would play the previous trial's sound.
-        Pulse2.MakeStimuliForPattesonMethod(FreqSelMain.SignalInterval)
+        Pulse2.MakeStimuliForPattersonMethod(FreqSelMain.SignalInterval)
         Dim FileName As String = "#.wav"
         Application.DoEvents()
         If FreqSelMain.SoundCardResolution = 16 Then
@@ -581,7 +581,7 @@ Public Class ResponseBox_3AFC
         If FreqSelMain.TurnpointNumber < FreqSelMain.TotalNofTurnpoints Then
 
             FreqSelMain.SignalInterval = Int(3 * Rnd() + 1)
-            Pulse2.MakeStimuliForPattesonMethod(FreqSelMain.SignalInterval)
+            Pulse2.MakeStimuliForPattersonMethod(FreqSelMain.SignalInterval)
 
 
             Dim FileName As String = "#.wav"

@@ -7,7 +7,7 @@ Public Class SignalGenerationIntensityDiscrimination
     ''' other value the second. In 3 AFC only 1, 2 or 3 adds a tone. The trial is saved to a wave
     ''' file and also returned.
     ''' </summary>
-    Public Function MakeStimuliForPattesonMethod(ByVal XXX) As Double()
+    Public Function MakeStimuliForPattersonMethod(ByVal XXX) As Double()
 
         Dim ExtraFunctions As New NoiseGeneration
         Dim Stimuli(1) As Double
