@@ -7,10 +7,10 @@ Imports System.IO
 Public Class SignalGeneration
 
     ''' <summary>
-    ''' Builds one tone trial with the AM/FM target in interval XXX and returns the single-channel
+    ''' Builds one tone trial with the AM/FM target in interval TargetInterval and returns the single-channel
     ''' array that is also written to the file.
     ''' </summary>
-    Function MakeSignal(ByVal XXX) As Double()
+    Function MakeSignal(ByVal TargetInterval) As Double()
         ' If Method is neither "2 AFC" nor "3 AFC", this two-element zero array is what gets
         ' returned.
         Dim Stimuli(1) As Double
@@ -31,11 +31,11 @@ Public Class SignalGeneration
             ' of nn + 1 samples.
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            Console.WriteLine("Signal interval = " & XXX)
+            Console.WriteLine("Signal interval = " & TargetInterval)
 
-            ' XXX is the target interval; any value other than 1 puts the AM signal in the second
+            ' Any TargetInterval other than 1 puts the AM signal in the second
             ' interval.
-            If XXX = 1 Then
+            If TargetInterval = 1 Then
                 W1 = CalculateAMSignal()
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -86,7 +86,7 @@ Public Class SignalGeneration
             End If
 
         End If
-        ' With "3 AFC", an XXX of 1, 2 or 3 picks the target interval; any other value leaves
+        ' With "3 AFC", a TargetInterval of 1, 2 or 3 picks the target interval; any other value leaves
         ' Stimuli all zero.
         If FreqSelMain.Method = "3 AFC" Then
             Dim Counter As Integer
@@ -101,7 +101,7 @@ Public Class SignalGeneration
 
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            If XXX = 1 Then
+            If TargetInterval = 1 Then
                 ' Each interval calls its generator anew, so each one gets its own roving level
                 ' from Rnd.
                 W1 = CalculateAMSignal()
@@ -121,7 +121,7 @@ Public Class SignalGeneration
                 Next
             End If
 
-            If XXX = 2 Then
+            If TargetInterval = 2 Then
                 W1 = CalculatePureTone()
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -138,7 +138,7 @@ Public Class SignalGeneration
                     M1(Counter) = 0
                 Next
             End If
-            If XXX = 3 Then
+            If TargetInterval = 3 Then
                 W1 = CalculatePureTone()
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -317,7 +317,7 @@ Public Class SignalGeneration
     ''' Same layout as MakeSignal, but with broadband noise. The target interval is AM noise at
     ''' AMDepthCurrent, and the others are fresh noise with index 0.
     ''' </summary>
-    Function MakeBroadBandStimuli(ByVal XXX)
+    Function MakeBroadBandStimuli(ByVal TargetInterval)
         Dim p1 As New NoiseGeneration
         Dim Stimuli(1), M1(1) As Double
 
@@ -331,8 +331,8 @@ Public Class SignalGeneration
 
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            ' For 2 AFC, any XXX other than 1 puts the modulated noise in the second interval.
-            If XXX = 1 Then
+            ' For 2 AFC, any TargetInterval other than 1 puts the modulated noise in the second interval.
+            If TargetInterval = 1 Then
                 W1 = BroadBandNoiseAM(FreqSelMain.AMModulationRate, FreqSelMain.AMDepthCurrent)
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -385,7 +385,7 @@ Public Class SignalGeneration
 
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            If XXX = 1 Then
+            If TargetInterval = 1 Then
                 W1 = BroadBandNoiseAM(FreqSelMain.AMModulationRate, FreqSelMain.AMDepthCurrent)
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -403,7 +403,7 @@ Public Class SignalGeneration
                 Next
             End If
 
-            If XXX = 2 Then
+            If TargetInterval = 2 Then
                 W1 = BroadBandNoiseAM(FreqSelMain.AMModulationRate, 0)
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -420,7 +420,7 @@ Public Class SignalGeneration
                     M1(Counter) = 0
                 Next
             End If
-            If XXX = 3 Then
+            If TargetInterval = 3 Then
                 W1 = BroadBandNoiseAM(FreqSelMain.AMModulationRate, 0)
                 For Counter = 1 To W1.Length - 1
                     Stimuli(Counter) = W1(Counter)
@@ -464,7 +464,7 @@ Public Class SignalGeneration
     ''' Same as MakeBroadBandStimuli, with narrowband noise from NarrowBandNoiseAM in every
     ''' interval.
     ''' </summary>
-    Function MakeNarrowBandOfNoise(ByVal XXX)
+    Function MakeNarrowBandOfNoise(ByVal TargetInterval)
         Dim p1 As New NoiseGeneration
         Dim Stimuli(1), M1(1) As Double
 
@@ -478,7 +478,7 @@ Public Class SignalGeneration
 
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            If XXX = 1 Then
+            If TargetInterval = 1 Then
                 W1 = NarrowBandNoiseAM(FreqSelMain.AMModulationRate, FreqSelMain.AMDepthCurrent)
                 For counter = 1 To W1.Length - 1
                     Stimuli(counter) = W1(counter)
@@ -531,7 +531,7 @@ Public Class SignalGeneration
 
             ReDim W1(Int(FreqSelMain.SignalDuration / 1000 * FreqSelMain.SamplingRate))
 
-            If XXX = 1 Then
+            If TargetInterval = 1 Then
                 W1 = NarrowBandNoiseAM(FreqSelMain.AMModulationRate, FreqSelMain.AMDepthCurrent)
                 For counter = 1 To W1.Length - 1
                     Stimuli(counter) = W1(counter)
@@ -549,7 +549,7 @@ Public Class SignalGeneration
                 Next
             End If
 
-            If XXX = 2 Then
+            If TargetInterval = 2 Then
                 W1 = NarrowBandNoiseAM(FreqSelMain.AMModulationRate, 0)
                 For counter = 1 To W1.Length - 1
                     Stimuli(counter) = W1(counter)
@@ -566,7 +566,7 @@ Public Class SignalGeneration
                     M1(counter) = 0
                 Next
             End If
-            If XXX = 3 Then
+            If TargetInterval = 3 Then
                 W1 = NarrowBandNoiseAM(FreqSelMain.AMModulationRate, 0)
                 For counter = 1 To W1.Length - 1
                     Stimuli(counter) = W1(counter)

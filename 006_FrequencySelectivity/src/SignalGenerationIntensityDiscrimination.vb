@@ -3,11 +3,11 @@ Public Class SignalGenerationIntensityDiscrimination
 
 
     ''' <summary>
-    ''' XXX picks the interval that carries the tone. In 2 AFC, 1 means the first interval and any
+    ''' ToneInterval picks the interval that carries the tone. In 2 AFC, 1 means the first interval and any
     ''' other value the second. In 3 AFC only 1, 2 or 3 adds a tone. The trial is saved to a wave
     ''' file and also returned.
     ''' </summary>
-    Public Function MakeStimuliForPattersonMethod(ByVal XXX) As Double()
+    Public Function MakeStimuliForPattersonMethod(ByVal ToneInterval) As Double()
 
         Dim ExtraFunctions As New NoiseGeneration
         Dim Stimuli(1) As Double
@@ -30,7 +30,7 @@ Public Class SignalGenerationIntensityDiscrimination
             SilpauseIndexStart = Int(((FreqSelMain.MaskerDuration / 1000) + (FreqSelMain.isi / 1000)) * FreqSelMain.SamplingRate)
             Dim TempNotchedNoise(Int((FreqSelMain.MaskerDuration / 1000) * FreqSelMain.SamplingRate)) As Double
 
-            If XXX = 1 Then ' 1
+            If ToneInterval = 1 Then ' 1
                 ' Each interval calls MakeNotchedNoise again, so every interval gets its own
                 ' noise.
                 TempNotchedNoise = MakeNotchedNoise()
@@ -89,7 +89,7 @@ Public Class SignalGenerationIntensityDiscrimination
             SilpauseIndexStart = Int(((FreqSelMain.MaskerDuration / 1000) + (FreqSelMain.isi / 1000)) * FreqSelMain.SamplingRate)
             Dim TempNotchedNoise(Int((FreqSelMain.MaskerDuration / 1000) * FreqSelMain.SamplingRate)) As Double
 
-            If XXX = 1 Then ' + - -
+            If ToneInterval = 1 Then ' + - -
                 TempNotchedNoise = MakeNotchedNoise()
                 For i = 1 To TempNotchedNoise.Length - 1
                     Stimuli(i) = TempNotchedNoise(i) + LoudPureTone(i)
@@ -111,8 +111,8 @@ Public Class SignalGenerationIntensityDiscrimination
                 Next
 
             End If
-            ' An XXX outside 1 to 3 leaves all three intervals silent here.
-            If XXX = 2 Then ' - + -
+            ' A ToneInterval outside 1 to 3 leaves all three intervals silent here.
+            If ToneInterval = 2 Then ' - + -
                 TempNotchedNoise = MakeNotchedNoise()
                 For i = 1 To TempNotchedNoise.Length - 1
                     Stimuli(i) = TempNotchedNoise(i)
@@ -132,7 +132,7 @@ Public Class SignalGenerationIntensityDiscrimination
                 Next
 
             End If
-            If XXX = 3 Then ' - - +
+            If ToneInterval = 3 Then ' - - +
                 TempNotchedNoise = MakeNotchedNoise()
                 For i = 1 To TempNotchedNoise.Length - 1
                     Stimuli(i) = TempNotchedNoise(i)
