@@ -547,7 +547,7 @@ Public Class FreqSelMain
         '
         If MyDevices.Count > 2 Then
             '
-            For DeviceNumber = CInt(1) To MyDevices.Count - 1
+            For DeviceNumber = 1 To MyDevices.Count - 1
                 '
                 MyString &= DeviceNumber.ToString & ". " & MyDevices(DeviceNumber).Description & CR
                 Console.WriteLine(MyDevices(DeviceNumber).DriverGuid.ToString & CR & MyDevices(DeviceNumber).Description)
@@ -569,7 +569,7 @@ Public Class FreqSelMain
                 '                                         ' the priority of the sound cards in the control panel in Windows
                 '
                 MsgBox("There are " & (MyDevices.Count - 1).ToString & " sound cards in the system" & CR & _
-                      "The " & CStr(MyDevices(1).Description) & " will be used")
+                      "The " & MyDevices(1).Description & " will be used")
                 '
                 SoundCardName = MyDevices(1).Description
                 '

@@ -317,9 +317,9 @@ Partial Public Class PattersonMethodTrial
             SetCurrentDirectory(ApplicationRootDirectory)
             If System.IO.File.Exists(TempDirectory & "\calib.txt") Then
                 Dim LineRead As String = System.IO.File.ReadAllText(TempDirectory & "\calib.txt")
-                ' The file text is stored unparsed. It is converted further down, and non-numeric
-                ' contents fail validation there. If the file is absent, the previous value stays
-                ' and is checked against zero below.
+                ' The file text is converted to Double on assignment, and non-numeric contents
+                ' fail validation there. If the file is absent, the previous value stays and is
+                ' checked against zero below.
                 MeasuredVoltage = LineRead
 
             End If
@@ -349,10 +349,6 @@ Partial Public Class PattersonMethodTrial
             If SignalFrequencyTextBox.Text = "" Or SignalLevelTextBox.Text = "" Or LowerGTextBox.Text = "" Or UpperGTextBox.Text = "" Or LowerBandwidthTextBox.Text = "" Or UpperBandwidthTextBox.Text = "" Or LowerBandwidthLevelTextBox.Text = "" Or UpperBandwidthLevelTextBox.Text = "" Or SignalDurationTextBox.Text = "" Or ISITextBox.Text = "" Then
                 Convert.ToDouble("")
             Else
-                HeadphonesEmits = Convert.ToDouble(HeadphonesEmits)
-                Voltage = Convert.ToDouble(Voltage)
-                MeasuredVoltage = Convert.ToDouble(MeasuredVoltage)
-                SamplingRate = Convert.ToDouble(SamplingRate)
                 ' Values are re-parsed from the box text and overwrite those stored by the
                 ' MouseLeave handlers, so only what the boxes show counts here.
                 SignalFrequency = Convert.ToDouble(SignalFrequencyTextBox.Text)

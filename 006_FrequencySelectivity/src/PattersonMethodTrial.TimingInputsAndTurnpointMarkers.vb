@@ -361,8 +361,7 @@ Partial Public Class PattersonMethodTrial
                 ' in this range is stored in FreqSelMain.Asynchrony.
                 If DumDouble < 0 Or DumDouble > FreqSelMain.MaskerDuration Then
                     AsynchronyTextBox.Text = "  "
-                    Dim DumStr As Double = FreqSelMain.MaskerDuration - FreqSelMain.SignalDuration
-                    MsgBox("Number (>=0 and =< " & Convert.ToString(DumStr) & ") ms expected!!", , FreqSelMain.Msg)
+                    MsgBox("Number (>=0 and =< " & Convert.ToString(DumDif) & ") ms expected!!", , FreqSelMain.Msg)
                 Else
                     FreqSelMain.Asynchrony = DumDouble
                     AsynchronyTextBox.Text = DalroLix.CheckForComas(AsynchronyTextBox.Text)
