@@ -104,7 +104,7 @@ Partial Public Class Trial
             HelpLabel.Text = "The PSD box is Read Only now."
             HelpLabel.ForeColor = System.Drawing.Color.Red
 
-            AddNoiseLevelTextBox.ReadOnly = True
+            AddPSDTextBox.ReadOnly = True
         End If
 
 
@@ -120,7 +120,7 @@ Partial Public Class Trial
             MAINPSDTextBox.ReadOnly = False
         Else
             HelpLabel.Text = "The PSD box is Read Only now."
-            MAINNoiseLevelTextBox.ReadOnly = True
+            MAINPSDTextBox.ReadOnly = True
 
             HelpLabel.ForeColor = System.Drawing.Color.Red
         End If
