@@ -252,6 +252,7 @@ Public Class GAP_MAIN
         ' Must run after DalroLix.DecimalPointShapeChange and before SoundCardFinding, which branches
         ' on the OSName set here.
         OperatingSystemDetection()
+        If OSName = "" Then Return
         DalroLix.TurnOffSystemSounds()
 
 
