@@ -196,13 +196,13 @@ Public Class MainStartup
         ' PSYCHOACOUSTICS folder. calib.txt, voltage.txt, Headphones.txt and sound_24bit.wav are
         ' read from that folder, and Resolution.txt is written there.
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug" '   temporary, for my laptop
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\Psychoacoustics\Psychoacoustics\Psycho\bin\Debug" '   temporary, for my laptop
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -215,6 +215,7 @@ Public Class MainStartup
         ' Must run before SoundCardFinding, whose handling of more than one device depends on
         ' OSName.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
         ' SoundCardResolution has to be known before MinLevelForSine is derived from it below. A
         ' failed sound card check skips the calibration files and levels.
@@ -246,9 +247,8 @@ Public Class MainStartup
                 STARTY.CheckMutesAndSaveThem()
             Else
                 MsgBox("It seems that there is no sound card in this computer.  " & vbCrLf & "Application will be terminated")
-                ' Application.Exit does not leave this method, so the level setup below still runs
-                ' before the forms close.
                 Application.Exit()
+                Exit Sub
             End If
 
             '   Set the UZeroDigital, MaxLevelForSine, MaxLevelForSine, MaxLevelForNoise parameters
@@ -267,9 +267,6 @@ Public Class MainStartup
             ' sine lowered by MaxLevelForSine dB. For example, 100 dB gives 0.7071 × 10^-5 ≈
             ' 7.07e-6.
             MaxLevelForNoise = MaxLevelForSine - 12.0# : UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' The values derived above keep the floored level; only MaxLevelForSine itself takes
-            ' the rounded one. For example, 97.6 dB gives 97 for the derivations and 98 here.
-            MaxLevelForSine = Math.Round(olFunction.LevelCalc(MeasuredVoltage), 0)
         Else
             Application.Exit()
         End If
@@ -284,6 +281,7 @@ Public Class MainStartup
 
         ' Must run before SoundCardFinding, which branches on OSName.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
 
         PredefinedDPrimes(0) = "1.0" : PredefinedDPrimes(1) = "1.5" : PredefinedDPrimes(2) = "2.0" : PredefinedDPrimes(3) = "2.5" : PredefinedDPrimes(4) = "3.0"
@@ -346,13 +344,12 @@ Public Class MainStartup
                 STARTY.CheckMutesAndSaveThem()
             Else
                 MsgBox("It seems that there is no sound card in this computer.  " & vbCrLf & "Application will be terminated", , Msg)
-                ' Application.Exit does not end this method; the level setup below still runs.
                 Application.Exit()
+                Exit Sub
             End If
 
             '   Set the UZeroDigital, MaxLevelForSine, MaxLevelForSine, MaxLevelForNoise parameters
             olFunction.CalcUZero()
-            ' Unlike POCZ, this path leaves MaxLevelForSine floored.
             MaxLevelForSine = Math.Floor(LevelCalc(MeasuredVoltage))
             If SoundCardResolution = 24 Then
                 MinLevelForSine = MaxLevelForSine - 100.0# : MinLevelForSine_TRUE = MaxLevelForSine - 138.0#
@@ -478,7 +475,7 @@ Public Class MainStartup
     Public Sub Sound_Card_Resolution_Check_Up()    '   checks the bit resoltion of the sound adapter
         Dim [ENUM] As Device = New Device()
         Dim BUF As BufferDescription
-        Dim SecBuffer1 As SecondaryBuffer
+        Dim SecBuffer1 As SecondaryBuffer = Nothing
         ' Needs the form's window handle; reading Handle creates it if it does not exist yet.
         [ENUM].SetCooperativeLevel(Handle, CooperativeLevel.Priority)
         BUF = New Microsoft.DirectX.DirectSound.BufferDescription
@@ -499,6 +496,9 @@ Public Class MainStartup
             Dim WriteData(1) As String
             WriteData(0) = "16" : SoundCardResolution = 16
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", WriteData)
+        Finally
+            If SecBuffer1 IsNot Nothing Then SecBuffer1.Dispose()
+            [ENUM].Dispose()
         End Try
 
     End Sub
