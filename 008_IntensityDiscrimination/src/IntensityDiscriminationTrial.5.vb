@@ -46,16 +46,17 @@ Partial Public Class IntensityDiscriminationTrial
             Dim SubjectPom As String
             SubjectPom = SubjectTextBox.Text
 
-            ' Accepted codes are 48-57 (digits), 65-90 (upper case), 97-123 and 32 (space); "Jan
+            ' Accepted codes are 48-57 (digits), 65-90 (upper case), 97-122 and 32 (space); "Jan
             ' 2" passes, while in "Jan!" the '!' (33) is rejected.
             For i As Integer = 0 To SubjectPom.Length - 1
 
-                If (Convert.ToInt16(SubjectPom.Chars(i)) < 48 Or Convert.ToInt16(SubjectPom.Chars(i)) > 57) And (Convert.ToInt16(SubjectPom.Chars(i)) < 65 Or Convert.ToInt16(SubjectPom.Chars(i)) > 90) And (Convert.ToInt16(SubjectPom.Chars(i)) < 97 Or Convert.ToInt16(SubjectPom.Chars(i)) > 123) And Not (Convert.ToInt16(SubjectPom.Chars(i)) = 32) Then
+                If (Convert.ToInt16(SubjectPom.Chars(i)) < 48 Or Convert.ToInt16(SubjectPom.Chars(i)) > 57) And (Convert.ToInt16(SubjectPom.Chars(i)) < 65 Or Convert.ToInt16(SubjectPom.Chars(i)) > 90) And (Convert.ToInt16(SubjectPom.Chars(i)) < 97 Or Convert.ToInt16(SubjectPom.Chars(i)) > 122) And Not (Convert.ToInt16(SubjectPom.Chars(i)) = 32) Then
 
                     MsgBox(SubjectPom.Chars(i) & "  -  invalid character in the name", 0, MainStartup.Msg)
-                    ' This drops the last character, and assigning Text raises TextChanged again,
-                    ' so the shortened text is checked anew; "ab!" becomes "ab".
-                    SubjectTextBox.Text = SubjectPom.Substring(0, SubjectPom.Length - 1)
+                    ' This drops the invalid character, and assigning Text raises TextChanged
+                    ' again, so the shortened text is checked anew; "a!b" becomes "ab".
+                    SubjectTextBox.Text = SubjectPom.Remove(i, 1)
+                    Exit For
 
                 Else
 
