@@ -123,6 +123,7 @@ Partial Public Class IntensityDiscriminationTrial
             MainStartup.NBCentreFrequency = NBCentreFreq
             NBCentreFrequencyTextBox.Text = DalroLix.CheckForComas(NBCentreFrequencyTextBox.Text)
         Catch ex As Exception
+            If NBCentreFrequencyTextBox.Text.Trim <> "" And InStr(NBCentreFrequencyTextBox.Text, ",") = 0 Then MsgBox("Number (>0 and <" & Convert.ToString(MainStartup.SamplingRate / 2 - 1) & " expected!!", MsgBoxStyle.OkOnly, MainStartup.Msg)
             NBCentreFrequencyTextBox.Text = ""
         End Try
     End Sub
@@ -143,6 +144,7 @@ Partial Public Class IntensityDiscriminationTrial
             End If
             MainStartup.NBBandwidth = NBBW : NBBandwidthTextBox.Text = DalroLix.CheckForComas(NBBandwidthTextBox.Text)
         Catch ex As Exception
+            If NBBandwidthTextBox.Text.Trim <> "" And InStr(NBBandwidthTextBox.Text, ",") = 0 Then MsgBox("Number (>0 and <" & Convert.ToString(MainStartup.SamplingRate / 2 - 1) & " expected!!", MsgBoxStyle.OkOnly, MainStartup.Msg)
             NBBandwidthTextBox.Text = ""
         End Try
     End Sub
