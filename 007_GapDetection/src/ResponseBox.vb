@@ -57,7 +57,8 @@ Public Class ResponseBox
         GAP_MAIN.TurnpointNumber = 0
         GAP_MAIN.InitialPairs = 3
         GAP_MAIN.GapDuration = Math.Min(GAP_MAIN.GapDuration, MaxGap())
-        System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", "off")
+        Using Numlock As Process = System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", "off")
+        End Using
         Me.Show()
         NextTrial()
     End Sub
@@ -141,6 +142,8 @@ Public Class ResponseBox
             Application.DoEvents()
         Loop
         SignalBuffer.Stop()
+        SignalBuffer.Dispose()
+        SoundDevice.Dispose()
         For Each Interval In Buttons
             Interval.BackColor = Color.LightGray
         Next
@@ -238,7 +241,11 @@ Public Class ResponseBox
         Dim Folder As String = GAP_MAIN.ApplicationRootDirectory & "\Out_Data\" & GAP_MAIN.Subject
         Dim Day As String = Now.ToString("ddMMyy")
         Directory.CreateDirectory(Folder)
-        GAP_MAIN.Nazwa = GAP_MAIN.Subject & "_" & Day & "_" & Convert.ToString(Directory.GetFiles(Folder, GAP_MAIN.Subject & "_" & Day & "_*.out").Length + 1) & ".out"
+        Dim Number As Integer = Directory.GetFiles(Folder, GAP_MAIN.Subject & "_" & Day & "_*.out").Length + 1
+        Do While File.Exists(Folder & "\" & GAP_MAIN.Subject & "_" & Day & "_" & Convert.ToString(Number) & ".out")
+            Number += 1
+        Loop
+        GAP_MAIN.Nazwa = GAP_MAIN.Subject & "_" & Day & "_" & Convert.ToString(Number) & ".out"
         Dim Used As Integer = If(GAP_MAIN.TotalNofTurnpoints = 8, 4, 8)
         Dim Lines As String() = {
             "Gap detection software run at " & Convert.ToString(Now),
@@ -258,7 +265,8 @@ Public Class ResponseBox
     Private Sub StopButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopButton.Click
         Me.Close()
         Trial.GapGreenSliderOff()
-        System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", "off")
+        Using Numlock As Process = System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", "off")
+        End Using
         Trial.Show()
         Trial.Enabled = True
     End Sub
@@ -268,7 +276,8 @@ Public Class ResponseBox
     ''' </summary>
     Private Sub KeyboardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KeyboardButton.Click
         KeyboardActive = Not My.Computer.Keyboard.NumLock
-        System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", If(KeyboardActive, "on", "off"))
+        Using Numlock As Process = System.Diagnostics.Process.Start(GAP_MAIN.TempDirectory & "\numlock.exe", If(KeyboardActive, "on", "off"))
+        End Using
         KeyboardButton.ForeColor = If(KeyboardActive, Color.Green, Color.Black)
     End Sub
 End Class
