@@ -34,7 +34,8 @@ Public Class FinalRes
         Trial.StartButton.Enabled = True
         Trial.StartButton.Visible = True
         Dim strstr As String = GAP_MAIN.TempDirectory + "\numlock.exe"
-        Process.Start(strstr, "off")
+        Using Numlock As Process = Process.Start(strstr, "off")
+        End Using
 
     End Sub
 End Class
