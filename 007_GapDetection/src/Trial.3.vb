@@ -72,8 +72,8 @@ Partial Public Class Trial
             fn = GAP_MAIN.Subject & ".in"
 
             ' These two subject names are refused, and DataHasBeenSaved stays False. StartButton
-            ' checks that flag, so no run starts for them. The comparison is on the exact string.
-            If (fn = "ExampleNoise.in") Or (fn = "ExampleSin.in") Then
+            ' checks that flag, so no run starts for them. The comparison ignores letter case.
+            If (fn.ToUpperInvariant = "EXAMPLENOISE.IN") Or (fn.ToUpperInvariant = "EXAMPLESIN.IN") Then
                 MsgBox("File " & fn & " is protected, ReadOnly file." & vbCrLf &
                        "Choose any other name for subject to run experiment.")
                 GAP_MAIN.DataHasBeenSaved = False
@@ -239,7 +239,7 @@ Partial Public Class Trial
             End Select
 
             Select Case GAP_MAIN.Ear
-                Case "r".ToUpper, "l".ToUpper
+                Case "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else
                     Convert.ToDouble("")
             End Select
