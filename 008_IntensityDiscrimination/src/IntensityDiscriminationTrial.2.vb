@@ -85,7 +85,7 @@ Partial Public Class IntensityDiscriminationTrial
 
         ' The example files are never overwritten. DataHasBeenSaved stays False, so
         ' StartButton_Click shows the form again instead of starting.
-        If OutPutFileName = "NBExample.in" Or OutPutFileName = "BNExample.in" Or OutPutFileName = "SSExample.in" Then
+        If OutPutFileName.ToUpperInvariant = "NBEXAMPLE.IN" Or OutPutFileName.ToUpperInvariant = "BNEXAMPLE.IN" Or OutPutFileName.ToUpperInvariant = "SSEXAMPLE.IN" Then
             MsgBox("File " & OutPutFileName & " is protected, ReadOnly file." & vbNewLine & "Choose any other name for subject to run experiment.", MsgBoxStyle.SystemModal, "On Top")
             MainStartup.DataHasBeenSaved = False
         Else
@@ -254,11 +254,10 @@ Partial Public Class IntensityDiscriminationTrial
                 FrequencyRovingTextBox.Enabled = True
             End If
 
-            ' Both cases compare against upper case, so only "R" or "L" pass. Lower-case letters
-            ' go to the Catch.
+            ' R and L pass in either case, as the ear box and validation take them.
             Select Case MainStartup.Ear
-                Case "r".ToUpper
-                Case "l".ToUpper
+                Case "r".ToUpper, "r"
+                Case "l".ToUpper, "l"
                 Case Else
                     System.Convert.ToDouble("")
             End Select
