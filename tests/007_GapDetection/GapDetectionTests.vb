@@ -217,6 +217,19 @@ Namespace GapDetectionTests
             Assert.Equal(2, UI.Messages.Count)
         End Sub
 
+        ''' <summary>A character that is not a letter, digit or space ('{' among them) is taken out where it stands; the
+        ''' rest of the name stays.</summary>
+        <Fact>
+        Public Sub AnInvalidCharacterIsTakenOutOfTheSubjectName()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       form.SubjectTextBox.Text = "Jo{hn"
+                       Assert.Equal("John", form.SubjectTextBox.Text)
+                       Assert.Equal("John", Main.Subject)
+                   End Sub)
+            Assert.Single(UI.Messages)
+        End Sub
+
     End Class
 
 End Namespace
