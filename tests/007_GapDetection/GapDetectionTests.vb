@@ -230,6 +230,23 @@ Namespace GapDetectionTests
             Assert.Single(UI.Messages)
         End Sub
 
+        ''' <summary>In spectrum-level mode a fractional level is typed through its decimal point.</summary>
+        <Fact>
+        Public Sub AFractionalSpectrumLevelCanBeTyped()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       form.MainNoiseLevelTypeComboBox.SelectedIndex = 1
+                       form.LowCutOffFrequencyTextBox.Text = "1000"
+                       form.HighCutOffFrequencyTextBox.Text = "2000"
+                       form.MAINPSDTextBox.Text = "40."
+                       Assert.Equal("40.", form.MAINPSDTextBox.Text)
+                       form.MAINPSDTextBox.Text &= "5"
+                       Assert.Equal("40.5", form.MAINPSDTextBox.Text)
+                       Assert.Equal(70.5, Main.MainNoiseLevel)
+                   End Sub)
+            Assert.Empty(UI.Messages)
+        End Sub
+
     End Class
 
 End Namespace
