@@ -377,8 +377,7 @@ Public Class GAP_MAIN
     ''' gives 0 dB. ZZZ = 0 gives negative infinity.
     ''' </summary>
     Public Function LevelCalc(ByVal ZZZ As Double) As Double
-        Dim uXXX As Double = 20 * Log10(ZZZ / UZero)
-        Return uXXX
+        Return 20 * Log10(ZZZ / UZero)
     End Function
 
     Public Sub OperatingSystemDetection()

@@ -2,8 +2,8 @@ Partial Public Class SignalGeneration
     ' ***************************************************************
     ' GENERAR EL TONO PURO
     ' ***************************************************************
-    Public Function MakeSignal(ByVal XXX) As Double()
-        ' XXX is the 1-based interval that gets the gap. In 2 AFC, 1 means the first interval and
+    Public Function MakeSignal(ByVal GapInterval) As Double()
+        ' GapInterval is the 1-based interval that gets the gap. In 2 AFC, 1 means the first interval and
         ' any other value means the second. In 3 AFC, any value other than 1, 2 or 3 leaves
         ' Signal_Out all zeros, and it is still written to file. A Method other than "2 AFC" or "3
         ' AFC" returns this two-element zero array and writes no file.
@@ -23,7 +23,7 @@ Partial Public Class SignalGeneration
 
             Gap = CreateGap()
 
-            If XXX = 1 Then
+            If GapInterval = 1 Then
                 Signal_Temp = Me.CalculateAMSignal()
                 ' Every loop starts at 1, so index 0 of each buffer stays 0. The tone loops in the
                 ' generators also start at 1.
@@ -78,11 +78,11 @@ Partial Public Class SignalGeneration
 
             Gap = Me.CreateGap()
 
-            ' Whatever XXX is, a new tone, and so a new random level, is drawn for each interval,
+            ' Whatever GapInterval is, a new tone, and so a new random level, is drawn for each interval,
             ' as MakeNarrowBandOfNoise does for every interval.
             Signal_Temp = Me.CalculateAMSignal()
 
-            If XXX = 1 Then
+            If GapInterval = 1 Then
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i) * Gap(i)
                     Signal_MARK(i) = 0
@@ -102,7 +102,7 @@ Partial Public Class SignalGeneration
                 Next i
             End If
 
-            If XXX = 2 Then
+            If GapInterval = 2 Then
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i)
                     Signal_MARK(i) = 0
@@ -119,7 +119,7 @@ Partial Public Class SignalGeneration
                 Next i
             End If
 
-            If XXX = 3 Then
+            If GapInterval = 3 Then
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i)
                     Signal_MARK(i) = 0
@@ -386,7 +386,7 @@ Partial Public Class SignalGeneration
         Return Gap_Out
     End Function
 
-    Public Function MakeNarrowBandOfNoise(ByVal XXX)
+    Public Function MakeNarrowBandOfNoise(ByVal GapInterval)
         ' Same layout as MakeSignal, but with headphone-corrected narrow-band noise. Each interval
         ' gets fresh noise and a fresh level, the marker channel is all zeros, and files are named
         ' N#.wav.
@@ -405,7 +405,7 @@ Partial Public Class SignalGeneration
             Dim Start_MARK As Integer = CInt(Int((GAP_MAIN.SignalDuration + GAP_MAIN.isi) * GAP_MAIN.SamplingRate))
             Dim Signal_Temp(CInt(Int(GAP_MAIN.SignalDuration * GAP_MAIN.SamplingRate))) As Double
 
-            If XXX = 1 Then
+            If GapInterval = 1 Then
                 Signal_Temp = Me.NarrowBandNoiseAM(GAP_MAIN.AMModulationRate, 0)
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i) * Gap(i)
@@ -451,7 +451,7 @@ Partial Public Class SignalGeneration
             Dim Echo(CInt(Int((GAP_MAIN.SignalDuration + GAP_MAIN.isi) * GAP_MAIN.SamplingRate))) As Double
             Dim Signal_HEADPHONES(CInt(2 * Int((GAP_MAIN.SignalDuration + GAP_MAIN.isi) * GAP_MAIN.SamplingRate))) As Double
 
-            If XXX = 1 Then
+            If GapInterval = 1 Then
                 Signal_Temp = Me.NarrowBandNoiseAM(GAP_MAIN.AMModulationRate, 0)
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i) * Gap(i)
@@ -471,7 +471,7 @@ Partial Public Class SignalGeneration
                 Next i
             End If
 
-            If XXX = 2 Then
+            If GapInterval = 2 Then
                 Signal_Temp = Me.NarrowBandNoiseAM(GAP_MAIN.AMModulationRate, 0)
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i)
@@ -491,7 +491,7 @@ Partial Public Class SignalGeneration
                 Next i
             End If
 
-            If XXX = 3 Then
+            If GapInterval = 3 Then
                 Signal_Temp = Me.NarrowBandNoiseAM(GAP_MAIN.AMModulationRate, 0)
                 For i = 1 To Signal_Temp.Length - 1
                     Signal_Out(i) = Signal_Temp(i)
