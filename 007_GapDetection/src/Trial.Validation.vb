@@ -59,7 +59,7 @@ Partial Public Class Trial
             Dim textstring As String = SubjectTextBox.Text
             Dim i As Integer
             For i = 0 To textstring.Length - 1
-                If (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("0")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("9"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("A")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("Z"))) And (Convert.ToInt16(textstring.Chars(i)) < Convert.ToInt16(Microsoft.VisualBasic.Asc("a")) Or Convert.ToInt16(textstring.Chars(i)) > Convert.ToInt16(Microsoft.VisualBasic.Asc("z"))) And (Convert.ToInt16(textstring.Chars(i)) <> Convert.ToInt16(Microsoft.VisualBasic.Asc(" "))) Then
+                If (Convert.ToInt16(textstring.Chars(i)) < Asc("0") Or Convert.ToInt16(textstring.Chars(i)) > Asc("9")) And (Convert.ToInt16(textstring.Chars(i)) < Asc("A") Or Convert.ToInt16(textstring.Chars(i)) > Asc("Z")) And (Convert.ToInt16(textstring.Chars(i)) < Asc("a") Or Convert.ToInt16(textstring.Chars(i)) > Asc("z")) And (Convert.ToInt16(textstring.Chars(i)) <> Asc(" ")) Then
                     MsgBox(textstring.Chars(i) & "  -  invalid character in the name", , GAP_MAIN.Msg)
                     ' Assigning Text raises TextChanged again, so the handler re-runs on the
                     ' shortened string.
@@ -103,9 +103,8 @@ Partial Public Class Trial
     ''' </summary>
     Function InputDataValidation() As Boolean
         Dim DalroLix1 As DalroLix
-        Dim Gap_Trial As String
-        Dim ExperimentType, olek As String
-        Dim olek2, olek3 As String
+        Dim VoltageText As String
+        Dim CalibText, HeadphonesText As String
 
         Try
             ' The calibration files are opened by relative name, so the current directory must be
@@ -114,9 +113,9 @@ Partial Public Class Trial
 
             ' Each file is read only if it exists, otherwise the value already in GAP_MAIN is
             ' kept. Non-numeric content makes CDbl throw, which returns False.
-            If System.IO.File.Exists("calib.txt") = True Then olek2 = System.IO.File.ReadAllText("calib.txt") : GAP_MAIN.MeasuredVoltage = CDbl(olek2)
-            If System.IO.File.Exists("voltage.txt") = True Then olek = System.IO.File.ReadAllText("voltage.txt") : GAP_MAIN.Voltage = CDbl(olek)
-            If System.IO.File.Exists("Headphones.txt") = True Then olek3 = System.IO.File.ReadAllText("Headphones.txt") : GAP_MAIN.HeadphonesEmits = CDbl(olek3)
+            If System.IO.File.Exists("calib.txt") = True Then CalibText = System.IO.File.ReadAllText("calib.txt") : GAP_MAIN.MeasuredVoltage = CDbl(CalibText)
+            If System.IO.File.Exists("voltage.txt") = True Then VoltageText = System.IO.File.ReadAllText("voltage.txt") : GAP_MAIN.Voltage = CDbl(VoltageText)
+            If System.IO.File.Exists("Headphones.txt") = True Then HeadphonesText = System.IO.File.ReadAllText("Headphones.txt") : GAP_MAIN.HeadphonesEmits = CDbl(HeadphonesText)
 
             DalroLix1 = New DalroLix()
             DalroLix1.CalcUZero()
@@ -183,9 +182,7 @@ Partial Public Class Trial
             GAP_MAIN.Method = MethodComboBox.Text
             GAP_MAIN.Procedure = DecisionComboBox.Text
 
-            ExperimentType = GAP_MAIN.ExperimentType
-            Gap_Trial = GAP_MAIN.Ear
-            If Gap_Trial <> "R" And Gap_Trial <> "r" And Gap_Trial <> "L" And Gap_Trial <> "l" Then
+            If GAP_MAIN.Ear <> "R" And GAP_MAIN.Ear <> "r" And GAP_MAIN.Ear <> "L" And GAP_MAIN.Ear <> "l" Then
                 Convert.ToDouble("")
             End If
             ' Zero or empty values count as missing. The sampling rate must be exactly 48000.
