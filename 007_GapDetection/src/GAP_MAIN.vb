@@ -510,7 +510,7 @@ Public Class GAP_MAIN
         'SECTION 2. FINDING SOUND CARD OUTPUT SAMPLING RESOLUTION -  16 or 24 bit
         '******************************************************************************************************
         Dim MojDevice As New Device
-        Dim MojDevice_16bit_Buffer As SecondaryBuffer = Nothing
+        Dim MojDevice_24bit_Buffer As SecondaryBuffer = Nothing
         Dim MojDevice_BufferDescription As BufferDescription
         ' DirectSound needs a window handle for the cooperative level, so this must run on the
         ' form after its handle exists.
@@ -525,11 +525,11 @@ Public Class GAP_MAIN
         Try
             'Checks whether the sound card is 24-bit compatible
 
-            MojDevice_16bit_Buffer = New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", MojDevice_BufferDescription, MojDevice)
+            MojDevice_24bit_Buffer = New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", MojDevice_BufferDescription, MojDevice)
             ' DirectSound volume is in hundredths of a decibel, with a minimum of -10000. -9999 is
             ' -99.99 dB, so the test playback is practically silent.
-            MojDevice_16bit_Buffer.Volume = CInt(-9999)
-            If MojDevice_16bit_Buffer IsNot Nothing Then MojDevice_16bit_Buffer.Play(0, BufferPlayFlags.Default)
+            MojDevice_24bit_Buffer.Volume = -9999
+            If MojDevice_24bit_Buffer IsNot Nothing Then MojDevice_24bit_Buffer.Play(0, BufferPlayFlags.Default)
 
             Dim Pom3(1) As String
             Pom3(0) = "24"
@@ -543,7 +543,7 @@ Public Class GAP_MAIN
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", Pom2)
 
         Finally
-            If MojDevice_16bit_Buffer IsNot Nothing Then MojDevice_16bit_Buffer.Dispose()
+            If MojDevice_24bit_Buffer IsNot Nothing Then MojDevice_24bit_Buffer.Dispose()
             MojDevice.Dispose()
         End Try
     End Sub
