@@ -557,9 +557,9 @@ Public Class GAP_MAIN
             If MixerControl.mixerGetNumDevs > 0 Then
                 MixerPresent = True
 
-                MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(Pom(0)))
-                MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(Pom(1)))
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(Pom(0)))
+                MixerControl.SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(Pom(1)))
+                MixerControl.SetOutLineUnMute(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
@@ -586,9 +586,9 @@ Public Class GAP_MAIN
             Pom = System.IO.File.ReadAllLines(dir123)
             If MixerControl.mixerGetNumDevs > 0 Then
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(Pom(0)))
-                MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(Pom(1)))
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(Pom(0)))
+                MixerControl.SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(Pom(1)))
+                MixerControl.SetOutLineUnMute(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else

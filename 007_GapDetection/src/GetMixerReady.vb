@@ -209,7 +209,7 @@ Public Class GetMixerReady
                     ' This is declared with New inside the loop, so each entry starts from a fresh
                     ' MIXERCONTROL instead of the previous entry's.
                     Dim MyMixControl34 As New MixerControl.MIXERCONTROL, ControlValue As Integer
-                    MixerControl.GetVolumeControl(MixerNumber, NNGG(I).Value, &H20010002, MyMixControl34, ControlValue)
+                    MixerControl.GetVolumeControl(MixerNumber, NNGG(I).Value, MIXERCONTROL_CONTROLTYPE_MUTE, MyMixControl34, ControlValue)
                     MixerControl.SetVolumeControl(MixerNumber, MyMixControl34, 1)
 
                 End If
@@ -235,10 +235,10 @@ Public Class GetMixerReady
             Temp = 40000
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerControl.SetOutAnyVolume(MixerNumber, NNGG(4).Value, NNGG(4).ControlType, Temp)
-                MixerControl.GetVolumeControl(MixerNumber, NNGG(4).Value, &H20010002, MyMixControl, ControlValue)
+                MixerControl.GetVolumeControl(MixerNumber, NNGG(4).Value, MIXERCONTROL_CONTROLTYPE_MUTE, MyMixControl, ControlValue)
                 MixerControl.SetOutLineUnMute(MixerNumber, NNGG(4).Value)
                 MixerControl.SetOutAnyVolume(MixerNumber, NNGG(17).Value, NNGG(17).ControlType, Temp)
-                MixerControl.GetVolumeControl(MixerNumber, NNGG(17).Value, &H20010002, MyMixControl, ControlValue)
+                MixerControl.GetVolumeControl(MixerNumber, NNGG(17).Value, MIXERCONTROL_CONTROLTYPE_MUTE, MyMixControl, ControlValue)
                 MixerControl.SetVolumeControl(MixerNumber, MyMixControl, 0)
                 MixerControl.SetVolumeControl(MixerNumber, MyMixControl, 0)
                 ' Lets the form repaint and handle pending messages before the mixer is closed.
@@ -289,10 +289,10 @@ Public Class GetMixerReady
 
                         Next
                         MixerControl.SetOutAnyVolume(MixerNumber, NNGG(4).Value, NNGG(4).ControlType, MixerSettingsData(0))
-                        MixerControl.GetVolumeControl(MixerNumber, NNGG(4).Value, &H20010002, MyMixControl, ControlValue)
+                        MixerControl.GetVolumeControl(MixerNumber, NNGG(4).Value, MIXERCONTROL_CONTROLTYPE_MUTE, MyMixControl, ControlValue)
                         MixerControl.SetOutLineUnMute(MixerNumber, NNGG(4).Value)
                         MixerControl.SetOutAnyVolume(MixerNumber, NNGG(17).Value, NNGG(17).ControlType, MixerSettingsData(1))
-                        MixerControl.GetVolumeControl(MixerNumber, NNGG(17).Value, &H20010002, MyMixControl, ControlValue)
+                        MixerControl.GetVolumeControl(MixerNumber, NNGG(17).Value, MIXERCONTROL_CONTROLTYPE_MUTE, MyMixControl, ControlValue)
                         MixerControl.SetVolumeControl(MixerNumber, MyMixControl, 0)
                         MixerControl.SetVolumeControl(MixerNumber, MyMixControl, 0)
 
