@@ -512,9 +512,9 @@ Public Class MainStartup
             Dim VolSliders() As String = File.ReadAllLines(FileName)
             If mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                SetOutVolume(MixerNumber, 4, Convert.ToInt32(VolSliders(0)))
-                SetOutVolume(MixerNumber, 4104, Convert.ToInt32(VolSliders(1)))
-                SetOutLineUnMute(MixerNumber, 4)
+                SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(VolSliders(0)))
+                SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(VolSliders(1)))
+                SetOutLineUnMute(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
@@ -538,9 +538,9 @@ Public Class MainStartup
             Dim VolSliders() As String = File.ReadAllLines(FileName)
             If mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                SetOutVolume(MixerNumber, 4, Convert.ToInt32(VolSliders(0)))
-                SetOutVolume(MixerNumber, 4104, Convert.ToInt32(VolSliders(1)))
-                SetOutLineUnMute(MixerNumber, 4)
+                SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(VolSliders(0)))
+                SetOutVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(VolSliders(1)))
+                SetOutLineUnMute(MixerNumber, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
