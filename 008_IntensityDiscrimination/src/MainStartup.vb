@@ -241,10 +241,10 @@ Public Class MainStartup
             If mixerGetNumDevs() > 0 Then
                 MixerNumber = 0
                 MixerPresent = True
-                Dim STARTY As New GetMixerReady
-                STARTY.InitializeMixerSection()
-                STARTY.CheckGainsAndSaveThem()
-                STARTY.CheckMutesAndSaveThem()
+                Dim MixerSetup As New GetMixerReady
+                MixerSetup.InitializeMixerSection()
+                MixerSetup.CheckGainsAndSaveThem()
+                MixerSetup.CheckMutesAndSaveThem()
             Else
                 MsgBox("It seems that there is no sound card in this computer.  " & vbCrLf & "Application will be terminated")
                 Application.Exit()
@@ -338,10 +338,10 @@ Public Class MainStartup
             If mixerGetNumDevs() > 0 Then
                 MixerNumber = 0
                 MixerPresent = True
-                Dim STARTY As New GetMixerReady
-                STARTY.InitializeMixerSection()
-                STARTY.CheckGainsAndSaveThem()
-                STARTY.CheckMutesAndSaveThem()
+                Dim MixerSetup As New GetMixerReady
+                MixerSetup.InitializeMixerSection()
+                MixerSetup.CheckGainsAndSaveThem()
+                MixerSetup.CheckMutesAndSaveThem()
             Else
                 MsgBox("It seems that there is no sound card in this computer.  " & vbCrLf & "Application will be terminated", , Msg)
                 Application.Exit()
@@ -369,7 +369,7 @@ Public Class MainStartup
         AboutBox1.LabelVersion.Text = Application.ProductName + "   ver. " + Application.ProductVersion
         AboutBox1.LabelCopyright.Text = "Copyright"
         ' Shows the current month and year, not a build date.
-        AboutBox1.LabelCompanyName.Text = Convert.ToString(DateTime.Now.Month.ToString) & "/" & Convert.ToString(DateTime.Now.Year)
+        AboutBox1.LabelCompanyName.Text = DateTime.Now.Month.ToString & "/" & Convert.ToString(DateTime.Now.Year)
         AboutBox1.TextBoxDescription.Text = "This is a program for measuring  AM, FM or MM detection threshold as well as intensity" & vbCrLf & "and/or frequency discrimination threshold for sinusoids and different bands of noise carrier." & vbCrLf & "It may be also used for the determination of AM and FM psychometric functions" & vbCrLf & vbCrLf & "           " & vbCrLf & " For WIN XP, 7, 8, 8.1 and 10. 16/24-bit soud card"
     End Sub
     Public Function LevelCalc(ByVal ZZZ As Double) As Double
@@ -427,14 +427,14 @@ Public Class MainStartup
         ' When no Case matched, OSName keeps its initial empty value, so an unlisted system ends
         ' up here.
         If OSName <> "WIN-VISTA" And OSName <> "WIN7" And OSName <> "WINXP" And OSName <> "WIN2000" And OSName <> "WINDOWS 8" And OSName <> "WIN8.1" And OSName <> "WINDOWS 10" And OSName <> "WINDOWS 11" Then
-            Dim LLL As String = Me.ProductName & " software, version  " & Me.ProductVersion
-            MsgBox(LLL & ", has not been compiled for " & OperatingSystemFullName & ". " & vbCrLf & "You may use it with Win 10, Win 8.1, Win 8, Win 7, Win XP or Wind 2000. " & vbCrLf & "Application will exit now.", , Msg)
+            Dim ProgramVersion As String = Me.ProductName & " software, version  " & Me.ProductVersion
+            MsgBox(ProgramVersion & ", has not been compiled for " & OperatingSystemFullName & ". " & vbCrLf & "You may use it with Win 10, Win 8.1, Win 8, Win 7, Win XP or Wind 2000. " & vbCrLf & "Application will exit now.", , Msg)
             Me.Close()
             Application.Exit()
         End If
     End Sub
     Private Function SoundCardFinding() As Boolean
-        Dim [ENUM] As DevicesCollection = New DevicesCollection()
+        Dim Devices As DevicesCollection = New DevicesCollection()
         Dim SCList As String = ""
         Dim I As Integer
         SoundCardFinding = False            '  this function checks for the existence of the sound adapter (sound card)
@@ -442,11 +442,11 @@ Public Class MainStartup
         ' real device and more than 2 means several. With several, Vista and later return False
         ' after the message, while XP and 2000 take entry 1. A count of 0 returns False without a
         ' message.
-        If [ENUM].Count > 2 Then
+        If Devices.Count > 2 Then
             ' Starts at 1 to skip the primary driver entry.
-            For I = 1 To [ENUM].Count - 1
-                SCList = SCList & I.ToString & ". " & [ENUM](I).Description & vbCrLf
-                Console.WriteLine([ENUM](I).DriverGuid.ToString & vbCrLf & [ENUM](I).Description)
+            For I = 1 To Devices.Count - 1
+                SCList = SCList & I.ToString & ". " & Devices(I).Description & vbCrLf
+                Console.WriteLine(Devices(I).DriverGuid.ToString & vbCrLf & Devices(I).Description)
             Next
             If OSName = "WIN7" Or OSName = "WIN-VISTA" Or OSName = "WINDOWS 8" Or OSName = "WIN8.1" Or OSName = "WINDOWS 10" Or OSName = "WINDOWS 11" Then
                 MsgBox("There is more than one active sound adapter (or output line) in this system." & vbCrLf & "To use MODIDFD only one sound card output should be active in your computer." & vbCrLf & "Go to Control panel > Sounds > Playback  and turn off all unused devices." & vbCrLf & "This application will be closed now.", , Msg)
@@ -454,36 +454,36 @@ Public Class MainStartup
             End If
         End If
 
-        If [ENUM].Count > 2 Then
+        If Devices.Count > 2 Then
             If OSName = "WINXP" Or OSName = "WIN2000" Then
-                MsgBox("There are " & CStr([ENUM].Count - 1).ToString & " sound cards in the system" & vbCrLf & "The " & [ENUM](1).Description & " will be used", , Msg)
-                SoundCardName = [ENUM](1).Description
-                SoundCardSecretCode = [ENUM](1).DriverGuid.ToString
+                MsgBox("There are " & CStr(Devices.Count - 1) & " sound cards in the system" & vbCrLf & "The " & Devices(1).Description & " will be used", , Msg)
+                SoundCardName = Devices(1).Description
+                SoundCardSecretCode = Devices(1).DriverGuid.ToString
                 SoundCardFinding = True
             End If
         End If
-        If [ENUM].Count = 1 Then
+        If Devices.Count = 1 Then
             MsgBox("The mixer of your sound card has not been detected," + vbCrLf + "or, in case of an internal sound card, headphones" + vbCrLf + "are not plugged in. Connect headphones and try again. ", , Msg)
             SoundCardFinding = False
         End If
-        If [ENUM].Count = 2 Then
-            SoundCardName = [ENUM](1).Description
-            SoundCardSecretCode = [ENUM](1).DriverGuid.ToString
+        If Devices.Count = 2 Then
+            SoundCardName = Devices(1).Description
+            SoundCardSecretCode = Devices(1).DriverGuid.ToString
             SoundCardFinding = True
         End If
     End Function
     Public Sub Sound_Card_Resolution_Check_Up()    '   checks the bit resoltion of the sound adapter
-        Dim [ENUM] As Device = New Device()
+        Dim ProbeDevice As Device = New Device()
         Dim BUF As BufferDescription
         Dim SecBuffer1 As SecondaryBuffer = Nothing
         ' Needs the form's window handle; reading Handle creates it if it does not exist yet.
-        [ENUM].SetCooperativeLevel(Handle, CooperativeLevel.Priority)
+        ProbeDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
         BUF = New Microsoft.DirectX.DirectSound.BufferDescription
         BUF.ControlPositionNotify = True : BUF.ControlVolume = True : BUF.CanGetCurrentPosition = True
         Try
             ' Any failure to load or play the 24-bit file, a missing file included, is taken to
             ' mean a 16-bit card.
-            SecBuffer1 = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", BUF, [ENUM])
+            SecBuffer1 = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", BUF, ProbeDevice)
             ' DirectSound volume is in hundredths of a decibel with -10000 as silence, so -9999
             ' keeps the probe practically inaudible.
             SecBuffer1.Volume = -9999
@@ -498,7 +498,7 @@ Public Class MainStartup
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", WriteData)
         Finally
             If SecBuffer1 IsNot Nothing Then SecBuffer1.Dispose()
-            [ENUM].Dispose()
+            ProbeDevice.Dispose()
         End Try
 
     End Sub
