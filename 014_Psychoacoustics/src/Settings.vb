@@ -444,10 +444,10 @@ Public Class Settings
         FiltCoefICEP = ExtraFunctions.iDFT(TurnedIntoZeroPhase)
         'Now the time is to window the filter
         For i = 1 To NumberOfCoefficients
-            ' Only the first N iDFT outputs are kept, weighted by 0.5*(1-cos(2*pi*i/(N-1))). With
-            ' N = 2048 the weight peaks near i = 1023.5 and is 0 at i = 2047. Element 0 of the
+            ' Only the first N iDFT outputs are kept, weighted by 0.5*(1-cos(2*pi*(i-1)/(N-1))). With
+            ' N = 2048 the weight peaks near i = 1024.5 and is 0 at i = 1 and i = 2048. Element 0 of the
             ' result stays 0.
-            FinalAnswers(i) = FiltCoefICEP(i) * 0.5 * (1 - Math.Cos(2 * Math.PI * i / (NumberOfCoefficients - 1)))
+            FinalAnswers(i) = FiltCoefICEP(i) * 0.5 * (1 - Math.Cos(2 * Math.PI * (i - 1) / (NumberOfCoefficients - 1)))
         Next
         Return FinalAnswers
     End Function
