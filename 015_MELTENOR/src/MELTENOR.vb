@@ -1028,7 +1028,7 @@ Public Class MELTENOR
         Dim GetProcesses() As Process
         GetProcesses = Process.GetProcesses()
 
-        For i = 1 To GetProcesses.Length - 1
+        For i = 0 To GetProcesses.Length - 1
 
             If GetProcesses(i).Id = ID Then
 
