@@ -135,6 +135,25 @@ Namespace MELTENORTests
                    End Sub)
         End Sub
 
+        ''' <summary>A number left free by a deleted picture of the day is not taken again: the new picture follows the
+        ''' highest and the later one is kept.</summary>
+        <Fact>
+        Public Sub SaveJpegAfterAGapKeepsTheLaterPicture()
+            UI.Run(Sub()
+                       Start()
+                       LoadExample()
+                       Dim draw = Global.MELTENOR.My.MyProject.Forms.ROEX_DRAW1
+                       Dim dayName = "AFExample_" & Now.ToString("ddMMyy") & "_"
+                       Dim kept = Path.Combine(Root, "OutputData", "AFExample", dayName & "2.jpg")
+                       Directory.CreateDirectory(Path.GetDirectoryName(kept))
+                       File.WriteAllText(kept, "kept")
+                       draw.plot()
+                       draw.SaveJPEGButton.PerformClick()
+                       Assert.Equal(dayName & "3.jpg", draw.JpegFileName)
+                       Assert.Equal("kept", File.ReadAllText(kept))
+                   End Sub)
+        End Sub
+
     End Class
 
 End Namespace
