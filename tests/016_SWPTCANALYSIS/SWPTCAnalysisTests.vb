@@ -113,6 +113,26 @@ Namespace SWPTCAnalysisTests
                    End Sub)
         End Sub
 
+        ''' <summary>A refused cutoff, lowpass-noise level or TEN level is not kept: the value taken before stays in use.</summary>
+        <Fact>
+        Public Sub RefusedTrialValuesAreNotStored()
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       form.LowPassNoisePresentCheckBox.Checked = True
+                       UI.Enter(form.LBNCutOffFrequencyTextBox, "1000")
+                       UI.Enter(form.LBNCutOffFrequencyTextBox, "5000")
+                       UI.Enter(form.LBNTotalLevelTextBox, "70")
+                       UI.Enter(form.LBNTotalLevelTextBox, "500")
+                       form.TENSPLNoiseCheckBox.Checked = True
+                       UI.Enter(form.TENLevelTextBox, "50")
+                       UI.Enter(form.TENLevelTextBox, "500")
+                       Assert.Equal(3, UI.Messages.Count)
+                       Assert.Equal(1000, SWPTC_MAIN.LBNCutOffFrequency)
+                       Assert.Equal(70, SWPTC_MAIN.LBNTotalLevel)
+                       Assert.Equal(50, SWPTC_MAIN.TENSPLLevel)
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub SaveAsWritesTheMainInputFileAfterItsCheck()
             UI.Run(Sub()
