@@ -361,6 +361,20 @@ Namespace PsychoacousticsTests
             watcher.Abort()
         End Sub
 
+        ''' <summary>A launcher label whose program is missing from the root folder says so and gives the launcher back.</summary>
+        <Fact>
+        Public Sub LauncherWithItsProgramMissingGivesTheLauncherBack()
+            MakeRoot(True)
+            UI.Run(Sub()
+                       Main.Show()
+                       UI.Raise(Main.NotchedNoiseMethodLabel, "Click", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                       Assert.Single(UI.Messages)
+                       Assert.True(Main.Visible)
+                       Assert.True(Main.NotchedNoiseMethodLabel.Enabled)
+                       Assert.True(Main.CMRLabel.Enabled)
+                   End Sub)
+        End Sub
+
         ''' <summary>An item chosen from the open list of the Fast PTC box and of the TFS box starts its program with the
         ''' list closed: an open list keeps the pointer, so the program would get no mouse clicks.</summary>
         <Fact>
