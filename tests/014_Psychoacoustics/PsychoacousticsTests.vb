@@ -277,6 +277,46 @@ Namespace PsychoacousticsTests
                    End Sub, {DialogResult.No})
         End Sub
 
+        ''' <summary>STOP pressed while a trial after the first three waits for its answer ends the wait: the run returns
+        ''' and START is offered again.</summary>
+        <Fact>
+        Public Sub AbsoluteThresholdStopWhileWaitingForAnAnswer()
+            MakeRoot(True)
+            UI.Run(Sub()
+                       Main.Show()
+                       UI.Raise(Main.AbsoluteThresholdDeterminationLabel, "Click")
+                       Dim th = OpenForm(Of Threshold_Measurement_3AFC)()
+                       UI.Enter(th.ThSubjectTextBox, "Tom")
+                       UI.Enter(th.FrequencyTextBox, "1000")
+                       Dim answered = -1
+                       Dim stopped = False
+                       Dim shown As Date = Nothing
+                       ' Answers the three first trials, then presses STOP a moment after the fourth lights its boxes.
+                       Dim answer As New System.Windows.Forms.Timer With {.Interval = 20}
+                       AddHandler answer.Tick, Sub()
+                                                   If stopped OrElse th.ThTrialNumber = answered OrElse Not (th.FirstIntervalButton.Enabled AndAlso th.FirstIntervalButton.Visible) Then
+                                                       shown = Nothing
+                                                       Return
+                                                   End If
+                                                   If shown = Nothing Then shown = Now
+                                                   If Now < shown.AddMilliseconds(300) Then Return
+                                                   answered = th.ThTrialNumber
+                                                   If answered > 3 Then
+                                                       stopped = True
+                                                       th.BeginInvoke(Sub() th.StopButton.PerformClick())
+                                                   Else
+                                                       th.BeginInvoke(Sub() th.FirstIntervalButton.PerformClick())
+                                                   End If
+                                               End Sub
+                       answer.Start()
+                       th.StartButton.PerformClick()
+                       Assert.True(UI.WaitFor(Function() stopped AndAlso th.StartButton.Visible, 120))
+                       answer.Stop()
+                       Assert.Equal(4, th.ThTrialNumber)
+                       Assert.False(th.FirstIntervalButton.Visible)
+                   End Sub)
+        End Sub
+
         ''' <summary>The checks the threshold window's input rests on: a frequency outside 30..16000 Hz and the protected
         ''' THExample are refused, a bad turnpoint index in a loaded .in falls back to the first item, and a second
         ''' calculation averages its own turnpoints only.</summary>
