@@ -374,18 +374,18 @@ Public Class Settings
     ''' </summary>
     Public Function FilterCoefficientCalculations(ByVal NumberOfCoefficients As Integer, ByVal LogAmplitudes1() As Double, ByVal SamplingRate As Double) As Double()
         Dim NumberOfFilters As Integer = 2 * NumberOfCoefficients + 1
-        Dim SteepFilterCoefficientsList(NumberOfCoefficients) As Double    'in what follows, the array is filled with linear amplitudes
+        Dim CurrentAmplitudes(NumberOfCoefficients) As Double    'in what follows, the array is filled with linear amplitudes
         Dim MeanPoints(NumberOfCoefficients) As Double
-        Dim NimbustElements(2 * NumberOfCoefficients - 1) As Double
-        Dim NimbustElements1(2 * NumberOfCoefficients - 1) As Double
-        Dim TurnedIntoZeroPhase(4 * NumberOfCoefficients - 2) As Double
-        Dim FiltCoefICEP(2 * NumberOfCoefficients) As Double
-        Dim MeanPointsReal(NumberOfCoefficients) As Double
+        Dim DoubleSidedRealPart(2 * NumberOfCoefficients - 1) As Double
+        Dim DoubleSidedImagPart(2 * NumberOfCoefficients - 1) As Double
+        Dim DoubleSidedComplexSpectrum(4 * NumberOfCoefficients - 2) As Double
+        Dim doubleSidedSig(2 * NumberOfCoefficients) As Double
+        Dim RealArgument(NumberOfCoefficients) As Double
         Dim RealPartOf(NumberOfCoefficients) As Double
         Dim ImaginaryPartOf(NumberOfCoefficients) As Double
         Dim RealPartPF(NumberOfCoefficients - 1) As Double
         Dim ImaginaryPartPF(NumberOfCoefficients - 1) As Double
-        Dim FinalAnswers(NumberOfCoefficients) As Double
+        Dim FinalCoefficients(NumberOfCoefficients) As Double
 
 
         Dim FrequencyStep As Double = SamplingRate / 2 / NumberOfCoefficients
@@ -396,24 +396,24 @@ Public Class Settings
 
         For i = 1 To NumberOfCoefficients
             ' dB to linear, e.g. +6 dB gives about 2.0.
-            SteepFilterCoefficientsList(i) = 10 ^ (LogAmplitudes1(i) / 20)
+            CurrentAmplitudes(i) = 10 ^ (LogAmplitudes1(i) / 20)
         Next
 
         ' greated array: DFT of first N/2 taken values and the same from zero padded lower part of LP filter
-        Dim amplitudeB As Double
+        Dim Delay As Double
         ' the common part of all the angle arguments in the formula.
         ' Calculating Cos and Sin value of the same angle argument at 
         '           the beginning in a FFT spectra = 1
         ' according to what I have learnt from Bag Of Tricks:   
-        amplitudeB = 0.5 * NumberOfCoefficients
+        Delay = 0.5 * NumberOfCoefficients
         For i = 0 To NumberOfCoefficients
             ' This angle reduces to pi*i/2 for any N, e.g. pi/2 at bin 1.
-            MeanPointsReal(i) = amplitudeB * Math.PI * i / NumberOfCoefficients
+            RealArgument(i) = Delay * Math.PI * i / NumberOfCoefficients
         Next i
 
         For i = 1 To NumberOfCoefficients
-            RealPartOf(i) = SteepFilterCoefficientsList(i) * Math.Cos(MeanPointsReal(i))
-            ImaginaryPartOf(i) = SteepFilterCoefficientsList(i) * Math.Sin(MeanPointsReal(i)) * (-1)
+            RealPartOf(i) = CurrentAmplitudes(i) * Math.Cos(RealArgument(i))
+            ImaginaryPartOf(i) = CurrentAmplitudes(i) * Math.Sin(RealArgument(i)) * (-1)
 
         Next
         ' Bins N+1 to 2N-1 take the conjugates of bins N down to 2, so the full spectrum is
@@ -424,32 +424,32 @@ Public Class Settings
         Next
 
         For i = 1 To NumberOfCoefficients
-            NimbustElements(i) = RealPartOf(i)
-            NimbustElements1(i) = ImaginaryPartOf(i)
+            DoubleSidedRealPart(i) = RealPartOf(i)
+            DoubleSidedImagPart(i) = ImaginaryPartOf(i)
         Next
         'the second half of the result of DFT of the shapening filter IS NOW CONJUGATE COMPLEX ONE
         For i = 1 + NumberOfCoefficients To 2 * NumberOfCoefficients - 1
-            NimbustElements(i) = RealPartPF(i - NumberOfCoefficients)
-            NimbustElements1(i) = ImaginaryPartPF(i - NumberOfCoefficients)
+            DoubleSidedRealPart(i) = RealPartPF(i - NumberOfCoefficients)
+            DoubleSidedImagPart(i) = ImaginaryPartPF(i - NumberOfCoefficients)
         Next
         ' Real parts go to indexes 1..2N-1 and imaginary parts to 2N..4N-2 of one array; index 0
         ' stays 0.
         For i = 1 To 2 * NumberOfCoefficients - 1
-            TurnedIntoZeroPhase(i) = NimbustElements(i)
+            DoubleSidedComplexSpectrum(i) = DoubleSidedRealPart(i)
         Next
         For i = 2 * NumberOfCoefficients To 4 * NumberOfCoefficients - 2
-            TurnedIntoZeroPhase(i) = NimbustElements1(i - 2 * (NumberOfCoefficients) + 1)
+            DoubleSidedComplexSpectrum(i) = DoubleSidedImagPart(i - 2 * (NumberOfCoefficients) + 1)
         Next
 
-        FiltCoefICEP = ExtraFunctions.iDFT(TurnedIntoZeroPhase)
+        doubleSidedSig = ExtraFunctions.iDFT(DoubleSidedComplexSpectrum)
         'Now the time is to window the filter
         For i = 1 To NumberOfCoefficients
             ' Only the first N iDFT outputs are kept, weighted by 0.5*(1-cos(2*pi*(i-1)/(N-1))). With
             ' N = 2048 the weight peaks near i = 1024.5 and is 0 at i = 1 and i = 2048. Element 0 of the
             ' result stays 0.
-            FinalAnswers(i) = FiltCoefICEP(i) * 0.5 * (1 - Math.Cos(2 * Math.PI * (i - 1) / (NumberOfCoefficients - 1)))
+            FinalCoefficients(i) = doubleSidedSig(i) * 0.5 * (1 - Math.Cos(2 * Math.PI * (i - 1) / (NumberOfCoefficients - 1)))
         Next
-        Return FinalAnswers
+        Return FinalCoefficients
     End Function
 
 End Class
