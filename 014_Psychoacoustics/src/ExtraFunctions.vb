@@ -236,8 +236,6 @@ Public Class ExtraFunctions
 
 
         Dim Delay As Double
-        Dim FrequencyStep1 As Double
-        FrequencyStep1 = (SamplingRate / 2) / CSng(NumberOfCoefficients)
         For i = 1 To NumberOfCoefficients
             ' Converts dB to linear amplitude, e.g. -6 dB gives about 0.501.
             CurrentAmplitudes(i) = 10 ^ (LogAmplitudes1(i) / 20.0#)

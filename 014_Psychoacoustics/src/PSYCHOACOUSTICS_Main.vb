@@ -1217,7 +1217,6 @@ Public Class PSYCHOACOUSTICS_Main
         Dim MyApp As String
         Dim MyProcess As Process = Nothing
         MyApp = ApplicationRootDirectory & "\SWPTC.exe"
-        MyProcess = New Process()
         ' SWPTC.exe is started here with "ERB" instead of "on".
         MyProcess = StartPart(MyApp, "ERB")
         Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
@@ -1262,7 +1261,6 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyApp1 As String
                 Dim MyProcess1 As Process = Nothing
                 MyApp1 = ApplicationRootDirectory & "\SWPTC.exe"
-                MyProcess1 = New Process()
                 ' The argument string becomes "LPN 1".
                 MyProcess1 = StartPart(MyApp1, "LPN " & SWPTCComboBox.SelectedIndex)
                 Do Until MyProcess1 Is Nothing OrElse MyProcess1.HasExited
@@ -1293,7 +1291,6 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyApp2 As String
                 Dim MyProcess2 As Process = Nothing
                 MyApp2 = ApplicationRootDirectory & "\SWPTC.exe"
-                MyProcess2 = New Process()
                 ' The argument string becomes "TEN2".
                 MyProcess2 = StartPart(MyApp2, "TEN" & SWPTCComboBox.SelectedIndex)
                 Do Until MyProcess2 Is Nothing OrElse MyProcess2.HasExited
@@ -1319,7 +1316,6 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyApp4 As String
                 Dim MyProcess4 As Process = Nothing
                 MyApp4 = ApplicationRootDirectory & "\SWPTC_ANALYSIS.exe"
-                MyProcess4 = New Process()
                 MyProcess4 = StartPart(MyApp4)
                 Do Until MyProcess4 Is Nothing OrElse MyProcess4.HasExited
                     SWPTCLabel.Enabled = False
@@ -1366,7 +1362,6 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyApp As String
                 Dim MyProcess As Process = Nothing
                 MyApp = ApplicationRootDirectory & "\TFS1.exe"
-                MyProcess = New Process()
                 MyProcess = StartPart(MyApp)
                 Do Until MyProcess Is Nothing OrElse MyProcess.HasExited
                     SWPTCLabel.Enabled = False
@@ -1389,7 +1384,6 @@ Public Class PSYCHOACOUSTICS_Main
                 Dim MyApp2 As String
                 Dim MyProcess2 As Process = Nothing
                 MyApp2 = ApplicationRootDirectory & "\TFS_LF.exe"
-                MyProcess2 = New Process()
                 MyProcess2 = StartPart(MyApp2)
                 Do Until MyProcess2 Is Nothing OrElse MyProcess2.HasExited
                     SWPTCLabel.Enabled = False
@@ -1413,7 +1407,6 @@ Public Class PSYCHOACOUSTICS_Main
                 ' The file name contains a space; it is passed whole as the program path, not
                 ' split into arguments.
                 MyApp3 = ApplicationRootDirectory & "\TFS AF.exe"
-                MyProcess3 = New Process()
                 MyProcess3 = StartPart(MyApp3)
                 Do Until MyProcess3 Is Nothing OrElse MyProcess3.HasExited
                     SWPTCLabel.Enabled = False

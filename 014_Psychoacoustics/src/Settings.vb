@@ -373,9 +373,7 @@ Public Class Settings
     ''' returned at indexes 1..N.
     ''' </summary>
     Public Function FilterCoefficientCalculations(ByVal NumberOfCoefficients As Integer, ByVal LogAmplitudes1() As Double, ByVal SamplingRate As Double) As Double()
-        Dim NumberOfFilters As Integer = 2 * NumberOfCoefficients + 1
         Dim CurrentAmplitudes(NumberOfCoefficients) As Double    'in what follows, the array is filled with linear amplitudes
-        Dim MeanPoints(NumberOfCoefficients) As Double
         Dim DoubleSidedRealPart(2 * NumberOfCoefficients - 1) As Double
         Dim DoubleSidedImagPart(2 * NumberOfCoefficients - 1) As Double
         Dim DoubleSidedComplexSpectrum(4 * NumberOfCoefficients - 2) As Double
@@ -388,7 +386,6 @@ Public Class Settings
         Dim FinalCoefficients(NumberOfCoefficients) As Double
 
 
-        Dim FrequencyStep As Double = SamplingRate / 2 / NumberOfCoefficients
         Dim i As Integer
 
         '  This procedure converts logAMPLITUDES arguments into linear ones filling the array with them
