@@ -227,7 +227,7 @@ Public Class PSYCHOACOUSTICS_Main
         DalroLix.TurnOffSystemSounds()
         Me.Text = "PSYCHOACOUSTICS"
         MainGroupBox.Visible = False
-        Dim ALLT As DalroLix
+        Dim DalroLixC As DalroLix
         If SoundCardFinding() = True Then
             ' Must run before the level range below is worked out, because that code reads
             ' SoundCardResolution.
@@ -264,7 +264,7 @@ Public Class PSYCHOACOUSTICS_Main
                 SomeLabelsOff()
             End If
 
-            ALLT = New DalroLix()
+            DalroLixC = New DalroLix()
             If MixerControl.mixerGetNumDevs() > 0 Then
                 ' Only the first mixer device, index 0, is used.
                 MixerNumber = 0
@@ -288,13 +288,13 @@ Public Class PSYCHOACOUSTICS_Main
                 ExtraLabel.Visible = True
             End If
 
-            ALLT.CalcUZero()
+            DalroLixC.CalcUZero()
             ' MaxLevelForSine is first truncated with Int, and the Min levels, MaxLevelForNoise
             ' and UZeroDigital are all derived from that truncated value. Only afterwards is it
             ' replaced by the rounded value. For example, a level of 102.6 gives 102 here. With a
             ' 24-bit card, MinLevelForSine is then 2, MinLevelForSine_TRUE is -36 and
             ' MaxLevelForNoise is 90, and MaxLevelForSine ends as 103.
-            MaxLevelForSine = Int(ALLT.LevelCalc(MeasuredVoltage))
+            MaxLevelForSine = Int(DalroLixC.LevelCalc(MeasuredVoltage))
             ' 24-bit cards get a wider span below the maximum: 100 dB usable and 138 dB absolute,
             ' against 90 and 96 for 16 bit.
             If SoundCardResolution = 24 Then
@@ -310,7 +310,7 @@ Public Class PSYCHOACOUSTICS_Main
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
             ' Overwrites the truncated value with the rounded one; the values computed above keep
             ' the truncated basis.
-            MaxLevelForSine = Math.Round(ALLT.LevelCalc(MeasuredVoltage), 0)
+            MaxLevelForSine = Math.Round(DalroLixC.LevelCalc(MeasuredVoltage), 0)
             ' START is still 0 on the first load, so these assignments do not launch anything.
             SWPTCComboBox.SelectedIndex = 0
             TFSComboBox.SelectedIndex = 0

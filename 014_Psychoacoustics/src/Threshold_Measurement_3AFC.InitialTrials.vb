@@ -306,7 +306,7 @@ Partial Public Class Threshold_Measurement_3AFC
 
         Dim HiZero As Integer
 
-        Dim TH3IA As New NoiseGeneration
+        Dim NoiseGen As New NoiseGeneration
 
         ' VB array bounds are upper indices, so each channel holds samplingRate × (N × duration +
         ' (N − 1) × ISI) + 1 samples. Example: 3 intervals, 0.5 s each, 0.5 s ISI, 44100 Hz gives
@@ -359,19 +359,19 @@ Partial Public Class Threshold_Measurement_3AFC
         ' either case, writes no file.
         If SoundCardResolution = 16 Then
             If ((Ear = "L") Or (Ear = "l")) Then
-                TH3IA.SaveSignalToWaveFile(SignalLeft, SignalRight, "##.wav", samplingRate, "B")
+                NoiseGen.SaveSignalToWaveFile(SignalLeft, SignalRight, "##.wav", samplingRate, "B")
             End If
             If ((Ear = "R") Or (Ear = "r")) Then
-                TH3IA.SaveSignalToWaveFile(SignalRight, SignalLeft, "##.wav", samplingRate, "B")
+                NoiseGen.SaveSignalToWaveFile(SignalRight, SignalLeft, "##.wav", samplingRate, "B")
             End If
         End If
 
         If SoundCardResolution = 24 Then
             If ((Ear = "L") Or (Ear = "l")) Then
-                TH3IA.SaveSignalTo24BIT_WaveFile(SignalLeft, SignalRight, "##.wav", samplingRate)
+                NoiseGen.SaveSignalTo24BIT_WaveFile(SignalLeft, SignalRight, "##.wav", samplingRate)
             End If
             If ((Ear = "R") Or (Ear = "r")) Then
-                TH3IA.SaveSignalTo24BIT_WaveFile(SignalRight, SignalLeft, "##.wav", samplingRate)
+                NoiseGen.SaveSignalTo24BIT_WaveFile(SignalRight, SignalLeft, "##.wav", samplingRate)
             End If
         End If
 
