@@ -823,8 +823,8 @@ Public Class MELTENOR
 #Region "Filter calculation"
     Public Sub FilterCalculation()
 
-        Dim IP As Integer
-        Dim LInPut, OutPut, RRRSTRING, KSTRING, ERBSTRING As String
+        Dim ProcessID As Integer
+        Dim CommandLine, OutPut, RRRSTRING, KSTRING, ERBSTRING As String
         Dim PrOpl, PrOpu As Double
         Dim cf_u, cf_d, RRR As Double
         Dim i, loc As Integer
@@ -850,22 +850,22 @@ Public Class MELTENOR
             Call ExtraFunctionsROEX.GetFileFromResources("ELC", Directory.GetCurrentDirectory())
         End If
 
-        IP = 0
+        ProcessID = 0
         Dim lty As Integer
         Dim line(200) As String
         ' ##.in and ##.out are relative names in ApplicationRootDirectory; the executable there is
         ' named by its full path. ##.in is the copy that SaveInputData last wrote, so running this
         ' without a fresh save fits the previous data.
-        LInPut = Chr(34) & ApplicationRootDirectory & "\ROEX3_CALRELIN.exe" & Chr(34) & " -i " & InTextFile & " -o " & OutTextFile
+        CommandLine = Chr(34) & ApplicationRootDirectory & "\ROEX3_CALRELIN.exe" & Chr(34) & " -i " & InTextFile & " -o " & OutTextFile
 
         '''''' Creating of  .bat  file for manual testing of .exe program
 
-        File.WriteAllText("##.bat", LInPut) 'bat file containing direct commend to run .exe file
+        File.WriteAllText("##.bat", CommandLine) 'bat file containing direct commend to run .exe file
         ''''''''''''''''''''''
 
-        IP = Shell(LInPut, AppWinStyle.MinimizedFocus, False) '' The program is started directly (by its full path), without cmd; WaitForProcessEnd waits for it.
+        ProcessID = Shell(CommandLine, AppWinStyle.MinimizedFocus, False) '' The program is started directly (by its full path), without cmd; WaitForProcessEnd waits for it.
 
-        ExtraFunctionsROEX.WaitForProcessEnd(IP)
+        ExtraFunctionsROEX.WaitForProcessEnd(ProcessID)
         '''''''''''''''''''''''''''''''' Reading of output file
         '''''' Processing
 
