@@ -381,12 +381,6 @@ Partial Public Class DalroLix
         Dim Original As Bitmap = New Bitmap(CInt(ROEX_DRAW1.Size.Width * ROEX_DRAW1.sclX), CInt(ROEX_DRAW1.Size.Height * ROEX_DRAW1.sclY), System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         Dim NoError As Boolean
         Dim newGraphics As Graphics = Graphics.FromImage(Original)
-        Dim w As Integer = Screen.PrimaryScreen.Bounds.Width
-        Dim h As Integer = Screen.PrimaryScreen.Bounds.Height
-        Dim SBAR As Size
-        SBAR = New Size
-        SBAR.Width = Original.Size.Width - 2
-        SBAR.Height = Original.Size.Height - 2
         newGraphics.CopyFromScreen(CInt(x * ROEX_DRAW1.sclX), CInt(y * ROEX_DRAW1.sclY), 0, 0, Original.Size, CopyPixelOperation.SourceCopy)
         Original.Save(PathAndFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
         newGraphics.Dispose()
