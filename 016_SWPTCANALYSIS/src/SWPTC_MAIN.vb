@@ -92,9 +92,9 @@ Public Class SWPTC_MAIN
                 Application.Exit()
             End If
 
-            Dim yyy As New DalroLix
-            yyy.CalcUZero()
-            MaxLevelForSine = Math.Floor(yyy.LevelCalc(MeasuredVoltage))
+            Dim DalroLixC As New DalroLix
+            DalroLixC.CalcUZero()
+            MaxLevelForSine = Math.Floor(DalroLixC.LevelCalc(MeasuredVoltage))
             If SoundCardResolution = 24 Then
                 MinLevelForSine = MaxLevelForSine - 100
                 MinLevelForSine_TRUE = MaxLevelForSine - 138

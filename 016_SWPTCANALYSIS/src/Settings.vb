@@ -65,7 +65,7 @@ Public Class Settings
         Dim GetReadyMixer As New GetMixerReady
 
         GetReadyMixer.SetMixerForCalibration()
-        Dim Opfunktions As New DalroLix
+        Dim DalroLixC As New DalroLix
         Dim NoiseGen As New NoiseGeneration
         Dim tpi As Double = 2 * PI
         ' Upper bound is Int(10 * SamplingRate), so there are 10 * rate + 1 elements; index 0
@@ -77,7 +77,7 @@ Public Class Settings
             WAVE(i) = Sin(tpi * 1000 * i / SamplingRateDouble)
         Next
         ' The last argument is Int(0.04 * SamplingRate), 882 samples at 22050 Hz, i.e. 40 ms.
-        Opfunktions.Hanning(SWPTC_MAIN.SamplingRate, WAVE, Int(0.04 * SWPTC_MAIN.SamplingRate))
+        DalroLixC.Hanning(SWPTC_MAIN.SamplingRate, WAVE, Int(0.04 * SWPTC_MAIN.SamplingRate))
         ' The tone and text file paths use the current directory, so it is reset to the
         ' application root first.
         System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
@@ -87,7 +87,7 @@ Public Class Settings
         End If
         If SWPTC_MAIN.SoundCardResolution = 24 Then
 
-            Opfunktions.SaveSignalTo24BIT_WaveFile(WAVE, WAVE, System.IO.Directory.GetCurrentDirectory() + "\Calibration_Tone_24B.wav", SWPTC_MAIN.SamplingRate)
+            DalroLixC.SaveSignalTo24BIT_WaveFile(WAVE, WAVE, System.IO.Directory.GetCurrentDirectory() + "\Calibration_Tone_24B.wav", SWPTC_MAIN.SamplingRate)
         End If
 
         ' This two-element array is reused for both files, and element 1 is never set.

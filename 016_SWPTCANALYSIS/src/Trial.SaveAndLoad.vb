@@ -248,8 +248,8 @@ Partial Public Class Trial
         SaveOf.InitialDirectory = SWPTC_MAIN.ApplicationRootDirectory & "\in_data"
         SaveOf.Title = "Saving input data in  .in file"
         ' The default file name comes from the subject name; the user can change it in the dialog.
-        Dim ASSI As String = SWPTC_MAIN.Subject & ".in"
-        SaveOf.FileName = ASSI
+        Dim DefaultFileName As String = SWPTC_MAIN.Subject & ".in"
+        SaveOf.FileName = DefaultFileName
         Dim OK As Boolean
         ' Validation runs before the dialog, so invalid input never prompts for a file name.
         If InputDataValidation() = False Then Exit Sub
@@ -291,10 +291,10 @@ Partial Public Class Trial
                 line(18) = "Noise Section: No additional noise" : line(19) = "False" : line(20) = "0" : line(21) = "0"
             End If
             line(22) = "End of Input file"
-            ASSI = SaveOf.FileName
-            SaveOf.FileName = ASSI
+            DefaultFileName = SaveOf.FileName
+            SaveOf.FileName = DefaultFileName
             ' Every element of the 23-slot array is written, one per line.
-            System.IO.File.WriteAllLines(ASSI, line)
+            System.IO.File.WriteAllLines(DefaultFileName, line)
         End If
     End Sub
     ''' <summary>
@@ -315,8 +315,8 @@ Partial Public Class Trial
         SaveOf.Title = "Saving additional input data in  .in file"
         Select Case SWPTC_MAIN.SelectiononOfAdditionalSignals
             Case "Band of Noise"
-                Dim ASSI As String = "Band of Noise.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "Band of Noise.in"
+                SaveOf.FileName = DefaultFileName
                 ' Validation runs before the dialog, so invalid values never reach a file.
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -339,15 +339,15 @@ Partial Public Class Trial
                     line(3) = AddSigsTextBox2.Text
                     line(4) = AddsigsTextBox3.Text
 
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     ' Leaves the working directory at the application root for later relative
                     ' paths.
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
                 End If
             Case "AM Band of Noise"
-                Dim ASSI As String = "AM Band of Noise.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "AM Band of Noise.in"
+                SaveOf.FileName = DefaultFileName
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim line(6) As String
@@ -364,13 +364,13 @@ Partial Public Class Trial
                     line(5) = AddSigsTextBox4.Text
                     line(6) = AddsigsTextBox5.Text
 
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
                 End If
             Case "Pink Noise"
-                Dim ASSI As String = "Pink Noise.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "Pink Noise.in"
+                SaveOf.FileName = DefaultFileName
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' Only line(2) carries a value. The unused slots become blank lines that the
@@ -384,13 +384,13 @@ Partial Public Class Trial
                     line(0) = "Input data to SWPTC software: The Data concerned with EXTRA signal in the opposite ear"
                     line(1) = "Pink Noise"
                     line(2) = AddSigSTextBox1.Text
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
                 End If
             Case "Tone"
-                Dim ASSI As String = "Tone.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "Tone.in"
+                SaveOf.FileName = DefaultFileName
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' Slots 4 to 6 stay empty and are written as blank lines, which the loader
@@ -406,14 +406,14 @@ Partial Public Class Trial
                     line(2) = AddSigSTextBox1.Text
                     line(3) = AddSigsTextBox2.Text
 
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
 
                 End If
             Case "AM Tone"
-                Dim ASSI As String = "AM Tone.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "AM Tone.in"
+                SaveOf.FileName = DefaultFileName
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim line(6) As String
@@ -429,14 +429,14 @@ Partial Public Class Trial
                     line(4) = AddsigsTextBox3.Text
                     line(5) = AddSigsTextBox4.Text
 
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
 
                 End If
             Case "FM Tone"
-                Dim ASSI As String = "FM Tone.in"
-                SaveOf.FileName = ASSI
+                Dim DefaultFileName As String = "FM Tone.in"
+                SaveOf.FileName = DefaultFileName
                 If AWInputDataValidation() = False Then Exit Sub
                 If SaveOf.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim line(6) As String
@@ -452,8 +452,8 @@ Partial Public Class Trial
                     line(4) = AddsigsTextBox3.Text
                     line(5) = AddSigsTextBox4.Text
 
-                    ASSI = SaveOf.FileName
-                    System.IO.File.WriteAllLines(ASSI, line)
+                    DefaultFileName = SaveOf.FileName
+                    System.IO.File.WriteAllLines(DefaultFileName, line)
                     System.IO.Directory.SetCurrentDirectory(SWPTC_MAIN.ApplicationRootDirectory)
 
                 End If
