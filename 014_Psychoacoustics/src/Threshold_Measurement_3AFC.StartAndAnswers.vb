@@ -75,7 +75,7 @@ Partial Public Class Threshold_Measurement_3AFC
         numlockPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\numlock.exe"
         ' numlock.exe is started with "off" and not waited for. The same call is made at start and
         ' at quit.
-        System.Diagnostics.Process.Start(numlockPath, "off")
+        System.Diagnostics.Process.Start(numlockPath, "off").Dispose()
         KBD.Visible = False
         CreateInputFile()
         ThresholdDescriptionLabel.Visible = False
@@ -223,7 +223,7 @@ Partial Public Class Threshold_Measurement_3AFC
                     ' turnpoints left from an earlier run.
                     ReDim ThTurnpoints(ThTotalNofTurnpoints)
                     numlockPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\numlock.exe"
-                    System.Diagnostics.Process.Start(numlockPath, "off")
+                    System.Diagnostics.Process.Start(numlockPath, "off").Dispose()
                     Me.Refresh()
                     ThreeInitials()
                 Else
@@ -238,7 +238,7 @@ Partial Public Class Threshold_Measurement_3AFC
 
     Public Sub ThQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThQuit.Click
         Dim numlockPath As String = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\numlock.exe"
-        System.Diagnostics.Process.Start(numlockPath, "off")
+        System.Diagnostics.Process.Start(numlockPath, "off").Dispose()
         KeyboardButtonPressed = False
         KeyboardActive = False
         ' Threshold is handed to the main form before Close. Powrot then gets Threshold and
