@@ -649,7 +649,7 @@ Partial Public Class Threshold_Measurement_3AFC
 
             Dim ProgrammPath As String
             ProgrammPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory + "\numlock.exe"
-            Process.Start(ProgrammPath, "off")
+            Process.Start(ProgrammPath, "off").Dispose()
             KBD.Enabled = False
             KeyboardActive = False
 
