@@ -24,7 +24,7 @@ Partial Public Class Threshold_Measurement_3AFC
             If My.Computer.Keyboard.NumLock = False Then '--  If num Lock is off
 
                 strNumLockPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\" & "numlock.exe"
-                Process.Start(strNumLockPath, "on") 'program that adjusts numlock to "on"
+                Process.Start(strNumLockPath, "on").Dispose() 'program that adjusts numlock to "on"
             End If
 
 
@@ -194,7 +194,7 @@ Partial Public Class Threshold_Measurement_3AFC
         If My.Computer.Keyboard.NumLock = False Then '--  If num Lock is off
 
             strNumLockPath = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\" & "numlock.exe"
-            Process.Start(strNumLockPath, "on") 'program that adjusts numlock to "on"
+            Process.Start(strNumLockPath, "on").Dispose() 'program that adjusts numlock to "on"
             KBD.ForeColor = Color.Green
             KeyboardButtonPressed = True
             KeyboardActive = True
@@ -203,7 +203,7 @@ Partial Public Class Threshold_Measurement_3AFC
         If Flag = False Then
 
             strNumLockPath1 = PSYCHOACOUSTICS_Main.ApplicationRootDirectory & "\" & "numlock.exe"
-            Process.Start(strNumLockPath1, "off") 'program that adjusts numlock to "off"
+            Process.Start(strNumLockPath1, "off").Dispose() 'program that adjusts numlock to "off"
             KBD.ForeColor = Color.Black
             KeyboardButtonPressed = False
             KeyboardActive = False
