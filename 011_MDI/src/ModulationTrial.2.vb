@@ -55,9 +55,9 @@ Partial Public Class ModulationTrial
     Try
       mystring = SubjectTextBox.Text
       For i = 0 To mystring.Length - 1
-        ' Allowed character codes are 48-57, 65-90, 97-123 and 32 (space); Convert.ToInt16 throws
+        ' Allowed character codes are 48-57, 65-90, 97-122 and 32 (space); Convert.ToInt16 throws
         ' on a character above 32767, which the Catch turns into an empty box.
-        If (((Convert.ToInt16((mystring.Chars(i))) < 48) Or (Convert.ToInt16((mystring.Chars(i))) > 57)) And ((Convert.ToInt16(mystring.Chars(i)) < 65) Or (Convert.ToInt16((mystring.Chars(i))) > 90)) And ((Convert.ToInt16(mystring.Chars(i)) < 97) Or (Convert.ToInt16((mystring.Chars(i))) > 123)) And (Not (Convert.ToInt16(mystring.Chars(i)) = 32))) Then
+        If (((Convert.ToInt16((mystring.Chars(i))) < 48) Or (Convert.ToInt16((mystring.Chars(i))) > 57)) And ((Convert.ToInt16(mystring.Chars(i)) < 65) Or (Convert.ToInt16((mystring.Chars(i))) > 90)) And ((Convert.ToInt16(mystring.Chars(i)) < 97) Or (Convert.ToInt16((mystring.Chars(i))) > 122)) And (Not (Convert.ToInt16(mystring.Chars(i)) = 32))) Then
           ' MDI mesage box ------ START
           MsgBox(CStr(mystring.Chars(i)) & "  -  invalid character in the name", , "MDI warning message")
           ' MDI mesage box ------ STOP
