@@ -362,7 +362,7 @@ Partial Public Class Trial
                 ' is the value the message shows.
                 If dt < 0 Or dt > 50 Or 2 * dt > md Then
                     MsgBox("Number (>0 and =<  " & Math.Min(50, Int(md / 2)) & ") ms expected!", , )
-                    RiseDecayTimesTextBox.Text = "  "
+                    RiseDecayTimesTextBox.Text = ""
                 Else
                     MASK.RiseDecayTime = dt
                     RiseDecayTimesTextBox.Text = DalroLix.CheckForComas(RiseDecayTimesTextBox.Text)
