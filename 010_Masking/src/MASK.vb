@@ -468,7 +468,7 @@ Public Class MASK
     Public Sub Sound_Card_Resolution_Check_Up()
         Dim dv As Microsoft.DirectX.DirectSound.Device
         Dim b As Microsoft.DirectX.DirectSound.BufferDescription
-        Dim sb As Microsoft.DirectX.DirectSound.SecondaryBuffer
+        Dim sb As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
 
         dv = New Microsoft.DirectX.DirectSound.Device
         dv.SetCooperativeLevel(CType(Me.Handle, IntPtr), Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
@@ -498,6 +498,8 @@ Public Class MASK
             SoundCardResolution = 16
             System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", OpsysArray)
         End Try
+        If sb IsNot Nothing Then sb.Dispose()
+        dv.Dispose()
     End Sub
 
     Public Function RestoreVolumeSettings() As Boolean
