@@ -100,14 +100,17 @@ Public Class BIN_FinalRes
         Dim NUM_OF_RESULT_FILES As Integer
         di = New DirectoryInfo(Directory.GetCurrentDirectory)
         ' Counts today's reports for this subject in this folder; the new report takes the next
-        ' index, so with _1.out and _2.out present the new file is _3.out.
+        ' index, so with _1.out and _2.out present the new file is _3.out; an index already in use
+        ' is passed over, so no earlier report is replaced.
         fia = di.GetFiles(Convert.ToString(BIN_MAIN.Subject + "_" + DT + month + year + "_*.out"))
+        NUM_OF_RESULT_FILES = fia.Length
+        While File.Exists(BIN_MAIN.Subject + "_" + DT + month + year + "_" + Convert.ToString(NUM_OF_RESULT_FILES + 1) + ".out")
+            NUM_OF_RESULT_FILES = NUM_OF_RESULT_FILES + 1
+        End While
         ' The plot image uses the same index as the report, so the .jpg and the .out from one run
         ' share a base name.
-        JPEG_Name = Convert.ToString(Directory.GetCurrentDirectory) + "\" + Convert.ToString(BIN_MAIN.Subject) + "_" + DT + month + year + "_" + Convert.ToString(fia.Length + 1) + ".jpg"
-        JPEG_Name_INFO = "...\BIN_MAIN\output_data\" + Convert.ToString(BIN_MAIN.Subject) + "_" + DT + month + year + "_" + Convert.ToString(fia.Length + 1) + ".jpg"
-
-        NUM_OF_RESULT_FILES = fia.Length
+        JPEG_Name = Convert.ToString(Directory.GetCurrentDirectory) + "\" + Convert.ToString(BIN_MAIN.Subject) + "_" + DT + month + year + "_" + Convert.ToString(NUM_OF_RESULT_FILES + 1) + ".jpg"
+        JPEG_Name_INFO = "...\BIN_MAIN\output_data\" + Convert.ToString(BIN_MAIN.Subject) + "_" + DT + month + year + "_" + Convert.ToString(NUM_OF_RESULT_FILES + 1) + ".jpg"
 
         Dim OUTPUT_FILENAME As String = BIN_MAIN.Subject + "_" + DT + month + year + "_" + Convert.ToString(NUM_OF_RESULT_FILES + 1) + ".out"
         TextBox1.Text = OUTPUT_FILENAME
