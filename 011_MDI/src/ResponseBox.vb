@@ -144,6 +144,7 @@ Public Class ResponseBox
         ' The name is relative, so the buffer reads the file from whatever the current directory
         ' is at construction. The 16-bit path resets the directory to the root only afterwards;
         ' the 24-bit path resets it before.
+        ReleaseSound()
         wavefile = "#.wav"
         'Checking if card is 16 bit
         If MainStartup.SoundCardResolution = 16 Then
@@ -580,6 +581,7 @@ Public Class ResponseBox
                     signalgeneration.MakeSignal(MainStartup.SignalInterval)
                 End If
             End If
+            ReleaseSound()
             wavefile_mod = "#.wav"
             'Call the function 'bufferDescription() to be passed to the player alongwith the necessary properties
             If MainStartup.SoundCardResolution = 16 Then
@@ -846,15 +848,19 @@ Public Class ResponseBox
         'Incrementing the number of output file
         Dim dirInfo1 As New DirectoryInfo(System.IO.Directory.GetCurrentDirectory())
         ' The run number is the count of today's files for this subject plus one, so with _1 and
-        ' _2 present the next file is _3. It counts files and does not look at the highest number
-        ' in use.
+        ' _2 present the next file is _3. A number already in use is passed over, so no earlier
+        ' file is replaced.
         Dim fileInfos1() As FileInfo = dirInfo1.GetFiles(MainStartup.Subject & "_" & DAY & Month & YEAR & "_" & "*.out")
 
         For Each foundFile In fileInfos1
             'just to see if we would find any .out files in the subject folder.
         Next
 
-        MainStartup.Nazwa = MainStartup.Subject & "_" & DAY & Month & YEAR & "_" & Convert.ToString((fileInfos1.Length + 1)) & ".out"
+        Dim number As Integer = fileInfos1.Length + 1
+        While File.Exists(MainStartup.Subject & "_" & DAY & Month & YEAR & "_" & Convert.ToString(number) & ".out")
+            number = number + 1
+        End While
+        MainStartup.Nazwa = MainStartup.Subject & "_" & DAY & Month & YEAR & "_" & Convert.ToString(number) & ".out"
 
         Dim Decision_Rule_Name As String = " using " & MainStartup.Method & " and " & MainStartup.Procedure & "  decision rule."
         ' Indices run 0 to 50. Entries never set are written as empty lines, so the file always
@@ -1010,6 +1016,13 @@ Public Class ResponseBox
         'Back to the application directory
         Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
         'All data are saved and the final screen is being prepared now
+    End Sub
+
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        SignalBuffer = Nothing
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+        SoundDevice = Nothing
     End Sub
     ''' <summary>
     ''' Closes this form before showing FinalRes.
