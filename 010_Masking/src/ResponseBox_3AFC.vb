@@ -152,6 +152,7 @@ Public Class ResponseBox_3AFC
             MsgBox("Levels are too high")
             StopButton.PerformClick()
         Else
+            ReleaseSound()
             Dim NoiseGenerationObject As New NoiseGeneration
             Dim WaveFileName As String
             ' Only resolutions 16 and 24 write a file and build a buffer below, and only Ear
@@ -943,6 +944,7 @@ Public Class ResponseBox_3AFC
             Else
 
 
+                ReleaseSound()
                 Dim NoiseGenerationObject As New NoiseGeneration
                 Dim WaveFileName As String
 
@@ -2754,5 +2756,12 @@ Public Class ResponseBox_3AFC
             MASK.FinalSignals_FINAL = FinalSignal_3AFC
         End If
 
+    End Sub
+
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        SignalBuffer = Nothing
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+        SoundDevice = Nothing
     End Sub
 End Class
