@@ -174,6 +174,7 @@ Public Class ResponseBox_3AFC
 
       ' The path is relative, so the file is read from the current directory at the moment the
       ' SecondaryBuffer is created.
+      ReleaseSound()
       Dim BufferSound As String = "#.wav"
       System.Windows.Forms.Application.DoEvents()
 
@@ -723,6 +724,7 @@ Public Class ResponseBox_3AFC
             SignalGeneration.MakeSignal(MainStartup.SignalInterval)
          End If
 
+         ReleaseSound()
          BufferSound = "#.wav"
 
          System.Windows.Forms.Application.DoEvents()
@@ -1136,6 +1138,13 @@ Public Class ResponseBox_3AFC
       End If
 
 
+   End Sub
+
+   Private Sub ReleaseSound()
+      If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+      SignalBuffer = Nothing
+      If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+      SoundDevice = Nothing
    End Sub
 
 End Class
