@@ -864,6 +864,7 @@ Public Class BIN_ResponseBox
                 SignalBuffer.Stop()
 
             Loop
+            SignalBuffer.Dispose()
 
             Application.DoEvents()
 
