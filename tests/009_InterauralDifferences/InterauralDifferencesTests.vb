@@ -80,6 +80,19 @@ Namespace InterauralDifferencesTests
             Assert.Equal({"Number (>=100 and =<2000) expexted!!"}, UI.Messages)
         End Sub
 
+        ''' <summary>An inter-tone interval outside 10..500 ms is refused and the one entered before is kept.</summary>
+        <Fact>
+        Public Sub EnteringRefusesInterToneOutOfRangeAndKeepsThePrevious()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       UI.Enter(form.InterToneTextBox, "20")
+                       UI.Enter(form.InterToneTextBox, "5")
+                       Assert.Equal("20", form.InterToneTextBox.Text)
+                       Assert.Equal(0.02, BIN_MAIN.Inner_isi)
+                   End Sub)
+            Assert.Equal({"Number (>=10 and =<500) expexted!!"}, UI.Messages)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesInputFileAndRefusesExampleName()
             Dim saved = Path.Combine(Root, "Input_data", "IAsave", "IAsave.in")
