@@ -109,6 +109,22 @@ Namespace MaskingTests
             Assert.Equal("Your input file is wrong.", Messages(1))
         End Sub
 
+        ''' <summary>A result file takes the next number not in use, so it never replaces an earlier one of the day, also
+        ''' where an earlier number is missing.</summary>
+        <Fact>
+        Public Sub SavingAResultKeepsAnEarlierFileOfTheDay()
+            Dim earlier As String = Path.Combine(AppRoot, "OUT_data", "Ann", "Ann_" & Now.ToString("ddMMyy") & "_2.out")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann", 0, 0)
+                    Directory.CreateDirectory(Path.GetDirectoryName(earlier))
+                    File.WriteAllText(earlier, "earlier run")
+                    Global.Masking.My.MyProject.Forms.ResponseBox.SaveResults()
+                    Assert.Equal("Ann_" & Now.ToString("ddMMyy") & "_3.out", Main().Nazwa)
+                End Sub)
+            Assert.Equal("earlier run", File.ReadAllText(earlier))
+        End Sub
+
         ''' <summary>Answers the running box until FinalRes opens: right while the tracked level is on the easy side
         ''' of 'turn', wrong otherwise, so the track turns there.</summary>
         Private Shared Function Answer(buttons As Button(), easy As Func(Of Boolean)) As FinalRes
