@@ -128,6 +128,25 @@ Namespace MDITests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A flanker file with a character above code 127 (a degree sign in its heading) loads as any other.</summary>
+        <Fact>
+        Public Sub FlankersLoadFromAFileWithADegreeSign()
+            Dim degrees As String = Path.Combine(AppRoot, "Input_data", "Ann", "Degrees.fla")
+            Run(Sub()
+                    Dim form = Setup()
+                    LoadExampleAs(form, "Ann")
+                    form.FlankersButton.PerformClick()
+                    Dim lines = File.ReadAllLines(ExampleFlankers)
+                    lines(0) &= " at 20 °C"
+                    File.WriteAllLines(degrees, lines)
+                    Files.Enqueue(degrees)
+                    Global.MDI.My.MyProject.Forms.NewFlankers.LoadFlankersButton.PerformClick()
+                    Assert.Equal("N", NewFlankers.FlankerType(1))
+                    Assert.Equal(300.0, NewFlankers.FlankerFrequency(1))
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub A2AFCAMRunWithAFlankerSavesTheResultAndShowsIt()
             Run(Sub()
