@@ -422,7 +422,7 @@ Public Class BIN_ResponseBox
         Dim WavFileName As String = "#.wav"
 
         Dim SignalBufferDescription As BufferDescription
-        Dim Channels As Integer
+        Dim BytesPerFrame As Integer
         SignalINterval = Int(2 * Rnd() + 1)
         Response = 0
         ResponseButton1.Visible = True
@@ -444,10 +444,10 @@ Public Class BIN_ResponseBox
         SignalBufferDescription.StickyFocus = True
         SignalBufferDescription.GlobalFocus = True
         SignalBufferDescription.ControlPan = True
-        ' Despite the name, this is bytes per stereo frame: 2 channels x 2 bytes = 4 at 16 bit,
+        ' Bytes per stereo frame: 2 channels x 2 bytes = 4 at 16 bit,
         ' and 6 at 24 bit. The thresholds below multiply it by samples, giving byte offsets that
         ' can be compared with WritePosition.
-        Channels = Int(2 * InitialChoiceIA.SoundCardResolution / 8)
+        BytesPerFrame = Int(2 * InitialChoiceIA.SoundCardResolution / 8)
         Directory.SetCurrentDirectory(InitialChoiceIA.ApplicationRootDirectory)
         SignalBuffer = New SecondaryBuffer(WavFileName, SignalBufferDescription, Sounddevice)
         SignalBuffer.SetCurrentPosition(5)
@@ -466,7 +466,7 @@ Public Class BIN_ResponseBox
             ' Button 1 stays blue until the write cursor passes the end of interval 1 plus 0.15 s.
             ' At 16 bit, 44100 Hz and 0.95 s, that is 4 x 44100 x 1.1 = 194040 bytes. These loops
             ' spin on the UI thread, so each Refresh is what actually repaints the buttons.
-            Do While (s < (Channels * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.15)) And s > 0)
+            Do While (s < (BytesPerFrame * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.15)) And s > 0)
                 s = SignalBuffer.WritePosition + 1
                 ResponseButton1.Visible = True
                 ResponseButton1.BackColor = Color.Blue
@@ -476,7 +476,7 @@ Public Class BIN_ResponseBox
                 ResponseButton2.Refresh()
                 Refresh()
             Loop
-            Do While (s > (Channels * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.05)) And s < (Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total + 0.05)))
+            Do While (s > (BytesPerFrame * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.05)) And s < (BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total + 0.05)))
                 s = SignalBuffer.WritePosition
                 ResponseButton1.BackColor = Color.LightGray
                 ResponseButton1.Refresh()
@@ -485,7 +485,7 @@ Public Class BIN_ResponseBox
                 ResponseButton2.Refresh()
                 Refresh()
             Loop
-            Do While (s > (Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total)) And s < ((Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + 2 * sig_dur_total))))
+            Do While (s > (BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total)) And s < ((BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + 2 * sig_dur_total))))
                 s = SignalBuffer.WritePosition
                 ResponseButton1.BackColor = Color.LightGray
                 ResponseButton1.Refresh()
@@ -795,7 +795,7 @@ Public Class BIN_ResponseBox
     ''' </summary>
     Overridable Sub BIN_MainExperimentType2(ByVal Response As Integer)
         BIN_MAIN.ExperimentType = 2
-        Dim Channels As Integer = Int(2 * InitialChoiceIA.SoundCardResolution / 8)
+        Dim BytesPerFrame As Integer = Int(2 * InitialChoiceIA.SoundCardResolution / 8)
         Me.SelectNextControl(BreakButton, True, True, True, True)
         If TurnpointNumber < BIN_MAIN.TotalNumberOfTurnpoints Then
             Dim WAV_file_name As String = "#.wav"
@@ -828,7 +828,7 @@ Public Class BIN_ResponseBox
                 Me.SelectNextControl(BreakButton, True, True, True, True)
                 BreakButton.Enabled = False
                 s = SignalBuffer.WritePosition + 1
-                Do While (s < Channels * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.15) And s > 0)
+                Do While (s < BytesPerFrame * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.15) And s > 0)
                     s = SignalBuffer.WritePosition + 1
                     ResponseButton1.Visible = True
                     ResponseButton1.BackColor = Color.Blue
@@ -838,7 +838,7 @@ Public Class BIN_ResponseBox
                     ResponseButton2.Refresh()
                     Refresh()
                 Loop
-                Do While (s > Channels * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.05) And s < Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total + 0.05))
+                Do While (s > BytesPerFrame * InitialChoiceIA.SamplingRate * (sig_dur_total + 0.05) And s < BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total + 0.05))
                     s = SignalBuffer.WritePosition
                     ResponseButton1.BackColor = Color.LightGray
                     ResponseButton1.Refresh()
@@ -847,7 +847,7 @@ Public Class BIN_ResponseBox
                     ResponseButton2.Refresh()
                     Refresh()
                 Loop
-                Do While (s > Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total) And s < (Channels * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + 2 * sig_dur_total)))
+                Do While (s > BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + sig_dur_total) And s < (BytesPerFrame * InitialChoiceIA.SamplingRate * (BIN_MAIN.isi + 2 * sig_dur_total)))
                     s = SignalBuffer.WritePosition
                     ResponseButton1.BackColor = Color.LightGray
                     ResponseButton1.Refresh()
