@@ -374,14 +374,14 @@ Partial Public Class BIN_MAIN
         BIN_NoiseGeneration.GetRandomArray(CInt(InitialChoiceIA.SamplingRate), sig_dur_TFS_LF)
         Me.Refresh()
 
-        Dim bla As Boolean
-        ' bla is the gate for starting. OS names not listed in either branch leave it False, so
+        Dim MixerReady As Boolean
+        ' MixerReady is the gate for starting. OS names not listed in either branch leave it False, so
         ' nothing starts.
         If InitialChoiceIA.OSName = "WINXP" Or InitialChoiceIA.OSName = "WIN2000" Then
             If (InitialChoiceIA.OSName = "WINXP" Or InitialChoiceIA.OSName = "WIN2000") And InitialChoiceIA.RestoreVolumeSettings = True Then
-                bla = True
+                MixerReady = True
             Else
-                bla = False
+                MixerReady = False
             End If
         End If
 
@@ -389,8 +389,8 @@ Partial Public Class BIN_MAIN
         Or InitialChoiceIA.OSName = "WIN8.1" Or InitialChoiceIA.OSName = "WINDOWS 8" Or InitialChoiceIA.OSName = "WINDOWS 10" Or InitialChoiceIA.OSName = "WINDOWS 11" Then
             If (InitialChoiceIA.OSName = "WIN7" Or InitialChoiceIA.OSName = "WIN-VISTA" Or InitialChoiceIA.OSName = "WIN8.1" Or _
             InitialChoiceIA.OSName = "WINDOWS 8" Or InitialChoiceIA.OSName = "WINDOWS 10" Or InitialChoiceIA.OSName = "WINDOWS 11") And Win7Mixer.SetWin7MixerForExperiment = True Then
-                bla = True
-            Else : bla = False
+                MixerReady = True
+            Else : MixerReady = False
             End If
 
             ' On the newer Windows versions this is called whether or not the mixer setup
@@ -405,7 +405,7 @@ Partial Public Class BIN_MAIN
 
         ' The run goes on only if the last save succeeded and the mixer gate passed.
         If InitialChoiceIA.DataHasBeenSaved = True Then
-            If bla = True Then
+            If MixerReady = True Then
                 RunNumber = 1
                 CheckInputData()
 

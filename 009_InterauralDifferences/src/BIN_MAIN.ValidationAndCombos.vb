@@ -206,11 +206,11 @@ Partial Public Class BIN_MAIN
                 ' The edge closer to Fc sets the maximum bandwidth. Below a quarter of the
                 ' sampling rate the lower edge limits it, e.g. Fc = 500 gives 2*(500-20) = 960 Hz.
                 If Fc < InitialChoiceIA.SamplingRate / 2 / 2 Then
-                    Dim fff As Double = 2 * (Fc - 20)
-                    MsgBox("Number (>0 and <" & Math.Round(fff, 0) & ") expected!!", MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, Msg)
+                    Dim MaxBandwidth As Double = 2 * (Fc - 20)
+                    MsgBox("Number (>0 and <" & Math.Round(MaxBandwidth, 0) & ") expected!!", MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, Msg)
                 Else
-                    Dim fff As Double = (InitialChoiceIA.SamplingRate / 2 - 20 - Fc) * 2
-                    MsgBox("Number (>0 and <" & Math.Round(fff, 0) & ") expected!!", MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, Msg)
+                    Dim MaxBandwidth As Double = (InitialChoiceIA.SamplingRate / 2 - 20 - Fc) * 2
+                    MsgBox("Number (>0 and <" & Math.Round(MaxBandwidth, 0) & ") expected!!", MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, Msg)
                 End If
                 BandwidthIATextBox.Text = ""
             Else
