@@ -65,13 +65,13 @@ Public Class ResponseBox
         Me.Hide()
         Trial.GapGreenSliderOff()
         StopPressed = True
-        Dim enk As DalroLix = New DalroLix
+        Dim helper As DalroLix = New DalroLix
 
         'actions taken when the StopButton is pressed
 
         MASK.SuccesfullyFinished = False
         ' Also reached through PerformClick from the trial code when levels exceed full scale.
-        enk.pause(5) 'give time for clean finish
+        helper.pause(5) 'give time for clean finish
         MASK.MainMeasuremet = False
 
         'dispaly main masking form
@@ -102,7 +102,7 @@ Public Class ResponseBox
     Sub FiveInitials()
         Dim Xtemp As Integer
         Dim dur As Integer
-        Dim enk As DalroLix
+        Dim helper As DalroLix
         Dim signalGenerator As New SignalGeneration
         Dim bufferDesc As BufferDescription
         Dim waveFile As String
@@ -117,7 +117,7 @@ Public Class ResponseBox
         ' byte offset that the buffer cursors can be compared with.
         Xtemp = CInt(2 * (MASK.SoundCardResolution / 8))
 
-        enk = New DalroLix
+        helper = New DalroLix
 
         MASK.Response = 0 'zero means that subject not pressed any button yet so user!
 
@@ -451,7 +451,7 @@ no_signal_generation:
         MASK.Response = 1
         Dim i As Integer
         Dim waiting_interval As Integer
-        Dim enk As DalroLix = New DalroLix
+        Dim helper As DalroLix = New DalroLix
         ResponseButton1.Enabled = False
         ResponseButton2.Enabled = False
 
@@ -468,26 +468,26 @@ no_signal_generation:
 
 
             For i = 1 To 3
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton1.BackColor = Color.Lime
                 ResponseButton1.Refresh()
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton1.BackColor = Color.LightGray
                 ResponseButton1.Refresh()
             Next
         Else
 
             For i = 1 To 3
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton1.BackColor = Color.Red
                 ResponseButton1.Refresh()
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton1.BackColor = Color.LightGray
                 ResponseButton1.Refresh()
             Next
         End If
 
-        enk.pause(100)
+        helper.pause(100)
         Application.DoEvents()
 
         If MASK.InitialPairs > 0 Then FiveInitials() Else MainExperiment(MASK.Response)
@@ -498,7 +498,7 @@ no_signal_generation:
         MASK.Response = 2
         Dim i As Integer
         Dim waiting_interval As Integer
-        Dim enk As DalroLix = New DalroLix
+        Dim helper As DalroLix = New DalroLix
         ResponseButton1.Enabled = False
         ResponseButton2.Enabled = False
 
@@ -509,27 +509,27 @@ no_signal_generation:
         If MASK.SignalInterval = 2 Then
 
             For i = 1 To 3
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton2.BackColor = Color.Lime
                 ResponseButton2.Refresh()
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton2.BackColor = Color.LightGray
                 ResponseButton2.Refresh()
             Next
         Else
 
             For i = 1 To 3
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton2.BackColor = Color.Red
                 ResponseButton2.Refresh()
-                enk.pause(waiting_interval)
+                helper.pause(waiting_interval)
                 ResponseButton2.BackColor = Color.LightGray
                 ResponseButton2.Refresh()
             Next
         End If
 
         ResponseButton2.Refresh()
-        enk.pause(100)
+        helper.pause(100)
         Application.DoEvents()
         If MASK.InitialPairs > 0 Then FiveInitials() Else MainExperiment(MASK.Response)
 
@@ -544,7 +544,7 @@ no_signal_generation:
     Sub MainExperiment(ByVal Response As Integer)
         Dim dur As Integer
         Dim Xtemp As Integer
-        Dim enk As DalroLix = New DalroLix
+        Dim helper As DalroLix = New DalroLix
         Dim signalGenerator As New SignalGeneration
         Dim bufferDesc As BufferDescription
         Dim waveFile As String
@@ -651,7 +651,7 @@ no_signal_generation:
             If Trial.MaskingTypeComboBox.SelectedIndex = 0 Then
                 If MASK.SignalLevel >= MASK.MaxLevelForSine Then '-------------- sprawdzenie maskera ??? ---------------
                     Me.Refresh()
-                    enk.pause(500)
+                    helper.pause(500)
 
                     OvermodulationButton.Visible = False
                     Me.Refresh()
@@ -664,7 +664,7 @@ no_signal_generation:
             Else
                 If MASK.NoiseLevel >= MASK.MaxLevelForNoise Then '-------------- sprawdzenie maskera ??? ---------------
                     Me.Refresh()
-                    enk.pause(500)
+                    helper.pause(500)
 
                     OvermodulationButton.Visible = False
                     Me.Refresh()
@@ -1022,7 +1022,7 @@ no_signal_generation:
         Dim help As String
         Dim counter As Integer
         Dim EndLines As Integer
-        Dim enk As DalroLix = New DalroLix
+        Dim helper As DalroLix = New DalroLix
         ' Holds indices 0 to 35. Entries that are never assigned stay Nothing, and WriteAllLines
         ' writes them as empty lines after the footer.
         Dim wyrazenie(35) As String
@@ -1102,7 +1102,7 @@ no_signal_generation:
             wyrazenie(2) = "Fixed signal level"
         End If
         wyrazenie(3) = "Headphones give ...................... = " & MASK.HeadphonesEmits & " dB SPL   for " & MASK.Voltage & " V RMS"
-        wyrazenie(4) = "Maximum level for a sinewave ......... = " & Math.Round(enk.LevelCalc(MASK.MeasuredVoltage), 0) & " dB"
+        wyrazenie(4) = "Maximum level for a sinewave ......... = " & Math.Round(helper.LevelCalc(MASK.MeasuredVoltage), 0) & " dB"
         wyrazenie(5) = "Subject .............................. = " & MASK.Subject
         wyrazenie(6) = "Test ear ............................. = " & MASK.Ear
         wyrazenie(7) = "Signal frequency ..................... = " & MASK.SignalFrequency & " Hz"
@@ -1229,14 +1229,14 @@ no_signal_generation:
     ''' turn NumLock on but give no answer.
     ''' </summary>
     Private Sub KeyboardButton_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeyboardButton.KeyDown
-        Dim enk As DalroLix
+        Dim helper As DalroLix
         Dim i As Integer
         Dim waiting_interval As Integer
         Dim msg As String
         Dim waiting_interval2 As Integer
         If MASK.KeyBoardActive = True Then
 
-            enk = New DalroLix
+            helper = New DalroLix
 
             If My.Computer.Keyboard.NumLock = False Then
                 msg = MASK.TempDirectory
@@ -1259,26 +1259,26 @@ no_signal_generation:
                 If MASK.SignalInterval = 1 Then
 
                     For i = 1 To 3
-                        enk.pause(waiting_interval)
+                        helper.pause(waiting_interval)
                         ResponseButton1.BackColor = Color.Lime
                         ResponseButton1.Refresh()
-                        enk.pause(waiting_interval)
+                        helper.pause(waiting_interval)
                         ResponseButton1.BackColor = Color.LightGray
                         ResponseButton1.Refresh()
                     Next
                 Else
 
                     For i = 1 To 3
-                        enk.pause(waiting_interval)
+                        helper.pause(waiting_interval)
                         ResponseButton1.BackColor = Color.Red
                         ResponseButton1.Refresh()
-                        enk.pause(waiting_interval)
+                        helper.pause(waiting_interval)
                         ResponseButton1.BackColor = Color.LightGray
                         ResponseButton1.Refresh()
                     Next
                 End If
 
-                enk.pause(100)
+                helper.pause(100)
                 Application.DoEvents()
 
                 If MASK.InitialPairs > 0 Then FiveInitials() Else MainExperiment(MASK.Response)
@@ -1302,26 +1302,26 @@ no_signal_generation:
                 If MASK.SignalInterval = 2 Then
 
                     For i = 1 To 3
-                        enk.pause(waiting_interval2)
+                        helper.pause(waiting_interval2)
                         ResponseButton2.BackColor = Color.Lime
                         ResponseButton2.Refresh()
-                        enk.pause(waiting_interval2)
+                        helper.pause(waiting_interval2)
                         ResponseButton2.BackColor = Color.LightGray
                         ResponseButton2.Refresh()
                     Next
                 Else
 
                     For i = 1 To 3
-                        enk.pause(waiting_interval2)
+                        helper.pause(waiting_interval2)
                         ResponseButton2.BackColor = Color.Red
                         ResponseButton2.Refresh()
-                        enk.pause(waiting_interval2)
+                        helper.pause(waiting_interval2)
                         ResponseButton2.BackColor = Color.LightGray
                         ResponseButton2.Refresh()
                     Next
                 End If
 
-                enk.pause(100)
+                helper.pause(100)
                 Application.DoEvents()
                 If MASK.InitialPairs > 0 Then FiveInitials() Else MainExperiment(MASK.Response)
 
