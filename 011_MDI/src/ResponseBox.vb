@@ -175,7 +175,6 @@ Public Class ResponseBox
         'for the 24 bit Delta Audiophile the SignalBuffer property is not available
         If MainStartup.SoundCardResolution = 24 Then
             Dim bufferDescription As Microsoft.DirectX.DirectSound.BufferDescription
-            Dim ThreeDigitVolume As Int32
             Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
             'set consts
             SoundDevice = New Microsoft.DirectX.DirectSound.Device
@@ -192,10 +191,9 @@ Public Class ResponseBox
             bufferDescription.StaticBuffer = True
             SignalBuffer = New SecondaryBuffer(wavefile, bufferDescription, SoundDevice)
             SignalBuffer.SetCurrentPosition(10)
-            ThreeDigitVolume = 0
             ' Volume is attenuation in hundredths of a dB. 0 means none, so the file plays at its
             ' recorded level.
-            SignalBuffer.Volume = ThreeDigitVolume
+            SignalBuffer.Volume = 0
         End If
 
         'Set the used variable to zero in order to avoid incorrect calculation of the response
@@ -608,7 +606,6 @@ Public Class ResponseBox
             'for the 24 bit Delta Audiophile the SignalBuffer property is not available
             If MainStartup.SoundCardResolution = 24 Then
                 Dim bufferDescription As Microsoft.DirectX.DirectSound.BufferDescription
-                Dim SixteenBitVolume As Int32
                 System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
                 Me.Refresh()
                 'Set consts
@@ -626,8 +623,7 @@ Public Class ResponseBox
                 bufferDescription.StaticBuffer = True
                 SignalBuffer = New SecondaryBuffer(wavefile_mod, bufferDescription, SoundDevice)
                 SignalBuffer.SetCurrentPosition(10)
-                SixteenBitVolume = 0
-                SignalBuffer.Volume = SixteenBitVolume
+                SignalBuffer.Volume = 0
             End If
             System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
             MainStartup.Response = 0
