@@ -466,40 +466,40 @@ Public Class MASK
     ''' 24-bit. Any exception inside the Try gives 16.
     ''' </summary>
     Public Sub Sound_Card_Resolution_Check_Up()
-        Dim dv As Microsoft.DirectX.DirectSound.Device
-        Dim b As Microsoft.DirectX.DirectSound.BufferDescription
-        Dim sb As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
+        Dim ProbeDevice As Microsoft.DirectX.DirectSound.Device
+        Dim ProbeDescription As Microsoft.DirectX.DirectSound.BufferDescription
+        Dim ProbeBuffer As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
 
-        dv = New Microsoft.DirectX.DirectSound.Device
-        dv.SetCooperativeLevel(CType(Me.Handle, IntPtr), Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
-        b = New Microsoft.DirectX.DirectSound.BufferDescription
-        b.ControlPositionNotify = True
-        b.ControlVolume = True
-        b.CanGetCurrentPosition = True
+        ProbeDevice = New Microsoft.DirectX.DirectSound.Device
+        ProbeDevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
+        ProbeDescription = New Microsoft.DirectX.DirectSound.BufferDescription
+        ProbeDescription.ControlPositionNotify = True
+        ProbeDescription.ControlVolume = True
+        ProbeDescription.CanGetCurrentPosition = True
 
         Try
-            sb = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", b, dv)
+            ProbeBuffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", ProbeDescription, ProbeDevice)
             ' DirectSound volume is in hundredths of a dB, so -9999 is almost silent while the
             ' probe plays.
-            sb.Volume = -9999
+            ProbeBuffer.Volume = -9999
 
-            If sb IsNot Nothing Then
-                sb.Play(0, Microsoft.DirectX.DirectSound.BufferPlayFlags.Default)
+            If ProbeBuffer IsNot Nothing Then
+                ProbeBuffer.Play(0, Microsoft.DirectX.DirectSound.BufferPlayFlags.Default)
             End If
             ' The second slot stays Nothing, which WriteAllLines writes as an empty line, so the
             ' file holds the value plus one blank line.
-            Dim OpsysArray(1) As String
-            OpsysArray(0) = "24"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "24"
             SoundCardResolution = 24
-            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", OpsysArray)
+            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         Catch
-            Dim OpsysArray(1) As String
-            OpsysArray(0) = "16"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "16"
             SoundCardResolution = 16
-            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", OpsysArray)
+            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         End Try
-        If sb IsNot Nothing Then sb.Dispose()
-        dv.Dispose()
+        If ProbeBuffer IsNot Nothing Then ProbeBuffer.Dispose()
+        ProbeDevice.Dispose()
     End Sub
 
     Public Function RestoreVolumeSettings() As Boolean
