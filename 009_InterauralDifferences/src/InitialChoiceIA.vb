@@ -252,9 +252,9 @@ Public Class InitialChoiceIA
                 MixerPresent = True
                 ' VOL_SLIDERS.TXT needs at least two lines holding integers. Fewer lines throw
                 ' IndexOutOfRangeException, and other text throws FormatException.
-                Call MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(Content(0)))
-                Call MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(Content(1)))
-                Call MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(Content(0)))
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(Content(1)))
+                Call MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
@@ -279,9 +279,9 @@ Public Class InitialChoiceIA
             Dim Content() As String = System.IO.File.ReadAllLines(MyPath)
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                Call MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(Content(0)))
-                Call MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(Content(1)))
-                Call MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(Content(0)))
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(Content(1)))
+                Call MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
