@@ -510,9 +510,9 @@ Public Class MASK
             Dim linesReadAllOut() As String = System.IO.File.ReadAllLines(path)
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                Call MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(linesReadAllOut(0)))
-                Call MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(linesReadAllOut(1)))
-                Call MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(linesReadAllOut(0)))
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(linesReadAllOut(1)))
+                Call MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
@@ -536,9 +536,9 @@ Public Class MASK
             Dim linesReadAllOut() As String = System.IO.File.ReadAllLines(path)
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                Call MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(linesReadAllOut(0)))
-                Call MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(linesReadAllOut(1)))
-                Call MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(linesReadAllOut(0)))
+                Call MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(linesReadAllOut(1)))
+                Call MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
             Else
