@@ -574,11 +574,11 @@ Public Class MainStartup
             Dim BBB() As String = File.ReadAllLines(AAA)
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(BBB(0)))
-                MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(BBB(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(BBB(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(BBB(1)))
 
 
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
                 MixerPresent = True
                 Return True
                 '*************************************************************************************************
@@ -610,12 +610,12 @@ Public Class MainStartup
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
 
-                MixerControl.SetOutVolume(MixerNumber, 4, Convert.ToInt32(BBB(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(BBB(0)))
 
 
-                MixerControl.SetOutVolume(MixerNumber, 4104, Convert.ToInt32(BBB(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(BBB(1)))
 
-                MixerControl.SetOutLineUnMute(MixerNumber, 4)
+                MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
 
                 MixerPresent = True
                 '*************************************************************************************************
