@@ -424,15 +424,15 @@ Public Class InitialChoiceIA
             ' is practically silent.
             buffer.Volume = -9999
             If Not buffer Is Nothing Then buffer.Play(0, Microsoft.DirectX.DirectSound.BufferPlayFlags.Default)
-            Dim MyData(1) As String
-            MyData(0) = "24"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "24"
             SoundCardResolution = 24
-            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", MyData)
+            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         Catch
-            Dim MyData(1) As String
-            MyData(0) = "16"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "16"
             SoundCardResolution = 16
-            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", MyData)
+            System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         End Try
         If buffer IsNot Nothing Then buffer.Dispose()
         Dev.Dispose()
