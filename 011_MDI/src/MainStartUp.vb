@@ -551,15 +551,15 @@ Public Class MainStartup
                 SecBuff.Play(0, BufferPlayFlags.Default)
             End If
             ' The two-element array writes the value followed by an empty line.
-            Dim UserString(1) As String
-            UserString(0) = "24"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "24"
             SoundCardResolution = 24
-            File.WriteAllLines(TempDirectory & "\Resolution.txt", UserString)
+            File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         Catch
-            Dim UserString(1) As String
-            UserString(0) = "16"
+            Dim ResolutionLines(1) As String
+            ResolutionLines(0) = "16"
             SoundCardResolution = 16
-            File.WriteAllLines(TempDirectory & "\Resolution.txt", UserString)
+            File.WriteAllLines(TempDirectory & "\Resolution.txt", ResolutionLines)
         Finally
             If Not (SecBuff Is Nothing) Then
                 SecBuff.Dispose()
@@ -569,13 +569,13 @@ Public Class MainStartup
     End Sub
 
     Public Function RestoreVolumeSettings() As Boolean
-        Dim AAA As String = ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
-        If File.Exists(AAA) = True Then
-            Dim BBB() As String = File.ReadAllLines(AAA)
+        Dim VolumeSlidersFile As String = ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+        If File.Exists(VolumeSlidersFile) = True Then
+            Dim VolumeSliders() As String = File.ReadAllLines(VolumeSlidersFile)
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(BBB(0)))
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(BBB(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(VolumeSliders(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(VolumeSliders(1)))
 
 
                 MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
@@ -602,18 +602,18 @@ Public Class MainStartup
     ''' False without a message.
     ''' </summary>
     Public Function RestoreVolumeSettings_LimitedForWin7() As Boolean
-        Dim AAA As String = ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
-        If File.Exists(AAA) = True Then
-            Dim BBB() As String = File.ReadAllLines(AAA)
+        Dim VolumeSlidersFile As String = ApplicationRootDirectory & "\VOL_SLIDERS.TXT"
+        If File.Exists(VolumeSlidersFile) = True Then
+            Dim VolumeSliders() As String = File.ReadAllLines(VolumeSlidersFile)
 
 
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
 
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(BBB(0)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, Convert.ToInt32(VolumeSliders(0)))
 
 
-                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(BBB(1)))
+                MixerControl.SetOutVolume(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, Convert.ToInt32(VolumeSliders(1)))
 
                 MixerControl.SetOutLineUnMute(MixerNumber, MixerControl.MIXERLINE_COMPONENTTYPE_DST_SPEAKERS)
 
