@@ -209,12 +209,12 @@ Partial Class ModulationTrial
             Select Case MainStartup.Method
                 Case "2 AFC", "3 AFC"
                 Case Else
-                    Dim ZViU As Double = Convert.ToDouble("")
+                    Convert.ToDouble("")
             End Select
             Select Case MainStartup.Procedure
                 Case "2d1u", "3d1u"  'procedures with numerators bigger than 1
                 Case Else
-                    Dim ZViU As Double = Convert.ToDouble("")
+                    Convert.ToDouble("")
             End Select
             Select Case MainStartup.ExperimentType
                 ' "nb".ToUpper makes this entry "NB", so lowercase "nb" fails, while every case
@@ -222,7 +222,7 @@ Partial Class ModulationTrial
                 Case "FM", "fm", "AM", "am", "fM", "Fm", "aM", "Am",
                     "BN", "bn", "Bn", "bN", "nb".ToUpper
                 Case Else
-                    Dim ZViU As Double = Convert.ToDouble("")
+                    Convert.ToDouble("")
             End Select
             ' The noise group visibility set here is overwritten after the Try from SignalType.
             If MainStartup.ExperimentType <> "nb".ToUpper Then
@@ -236,16 +236,16 @@ Partial Class ModulationTrial
                 ' Only uppercase "R" or "L" passes.
                 Case "r".ToUpper, "l".ToUpper
                 Case Else
-                    Dim ZViU As Double = Convert.ToDouble("")
+                    Convert.ToDouble("")
             End Select
             Select Case MainStartup.SignalType.ToUpper
                 Case "T", "N"
                 Case Else
-                    Dim ZViU As Double = Convert.ToDouble("")
+                    Convert.ToDouble("")
             End Select
             ' Flanker counts from 0 to 4 are accepted.
             If MainStartup.NumberOfFlankers < 0 Or MainStartup.NumberOfFlankers > 4 Then
-                Dim ZViU As Double = Convert.ToDouble("")
+                Convert.ToDouble("")
             End If
         Catch
             ' This also catches conversion failures from the lines above. Only the screen fields
