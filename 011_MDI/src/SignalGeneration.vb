@@ -4,7 +4,7 @@
 ''' zero. Each interval lasts N = CInt(SignalDuration·SamplingRate) samples.
 ''' </summary>
 Public Class SignalGeneration
-    Public Function MakeSignal(ByVal XXX) As Double()
+    Public Function MakeSignal(ByVal ModulatedInterval) As Double()
 
         Dim Signal(1) As Double
 
@@ -33,9 +33,9 @@ Public Class SignalGeneration
             DurSamples = Int((MainStartup.SignalDuration + MainStartup.isi) * MainStartup.SamplingRate)
             ReDim SIG_A2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
-            ' XXX selects the interval that holds the modulated sound. In the two-interval case
+            ' ModulatedInterval selects the interval that holds the modulated sound. In the two-interval case
             ' any value other than 1 puts it in the second interval.
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
 
                 SIG_A2 = CalculateAMSignal()
                 For i = 1 To SIG_A2.Length - 1
@@ -103,9 +103,9 @@ Public Class SignalGeneration
             DurSamples = Int((MainStartup.SignalDuration + MainStartup.isi) * MainStartup.SamplingRate)
             ReDim SIG_B2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
-            ' A value of XXX outside 1 to 3 leaves Signal all zeros, and that silent buffer is
+            ' A value of ModulatedInterval outside 1 to 3 leaves Signal all zeros, and that silent buffer is
             ' still saved below.
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
 
 
                 SIG_B2 = CalculateAMSignal()
@@ -136,7 +136,7 @@ Public Class SignalGeneration
 
             End If
 
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
                 SIG_B2 = CalculatePureTone()
 
                 For i = 1 To SIG_B2.Length - 1
@@ -163,7 +163,7 @@ Public Class SignalGeneration
 
             End If
 
-            If XXX = 3 Then
+            If ModulatedInterval = 3 Then
 
                 SIG_B2 = CalculatePureTone()
 
@@ -420,10 +420,10 @@ Public Class SignalGeneration
 
 
     ''' <summary>
-    ''' Broadband-noise version of MakeSignal with the same interval layout and the same XXX
+    ''' Broadband-noise version of MakeSignal with the same interval layout and the same ModulatedInterval
     ''' meaning. It returns the stimulus buffer, not the silent one, whichever ear is chosen.
     ''' </summary>
-    Public Function MakeBroadBandStimuli(ByVal XXX) As Object
+    Public Function MakeBroadBandStimuli(ByVal ModulatedInterval) As Object
         Dim SIG_A1(1) As Double
         Dim SIG_B1(1) As Double
         Dim SIG_D2() As Double
@@ -442,7 +442,7 @@ Public Class SignalGeneration
             ReDim SIG_D2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
 
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
 
                 SIG_D2 = BroadBandNoiseAM(MainStartup.AMModulationRate, MainStartup.AMDepthCurrent)
                 For i = 1 To SIG_D2.Length - 1
@@ -503,7 +503,7 @@ Public Class SignalGeneration
             ReDim SIG_D2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
 
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 SIG_D2 = BroadBandNoiseAM(MainStartup.AMModulationRate, MainStartup.AMDepthCurrent)
                 For i = 1 To SIG_D2.Length - 1
                     SIG_A1(i) = SIG_D2(i)
@@ -526,7 +526,7 @@ Public Class SignalGeneration
                 Next
 
             End If
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
 
                 SIG_D2 = BroadBandNoiseAM(MainStartup.AMModulationRate, 0)
                 For i = 1 To SIG_D2.Length - 1
@@ -549,7 +549,7 @@ Public Class SignalGeneration
 
             End If
 
-            If XXX = 3 Then
+            If ModulatedInterval = 3 Then
 
                 SIG_D2 = BroadBandNoiseAM(MainStartup.AMModulationRate, 0)
                 For i = 1 To SIG_D2.Length - 1
@@ -600,7 +600,7 @@ Public Class SignalGeneration
     ''' <summary>
     ''' Narrow-band version of MakeBroadBandStimuli with the same layout and file output.
     ''' </summary>
-    Public Function MakeNarrowBandOfNoise(ByVal XXX) As Object
+    Public Function MakeNarrowBandOfNoise(ByVal ModulatedInterval) As Object
         Dim SIG_A1(1) As Double
         Dim SIG_B1(1) As Double
         Dim SIG_D2() As Double
@@ -617,7 +617,7 @@ Public Class SignalGeneration
             DurationInSamples = Int((MainStartup.SignalDuration + MainStartup.isi) * MainStartup.SamplingRate)
             ReDim SIG_D2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
 
                 SIG_D2 = NarrowBandNoiseAM(MainStartup.AMModulationRate, MainStartup.AMDepthCurrent)
                 For i = 1 To SIG_D2.Length - 1
@@ -682,7 +682,7 @@ Public Class SignalGeneration
             ReDim SIG_D2(Int(MainStartup.SignalDuration * MainStartup.SamplingRate))
 
 
-            If XXX = 1 Then
+            If ModulatedInterval = 1 Then
                 SIG_D2 = NarrowBandNoiseAM(MainStartup.AMModulationRate, MainStartup.AMDepthCurrent)
                 For i = 1 To SIG_D2.Length - 1
                     SIG_A1(i) = SIG_D2(i)
@@ -708,7 +708,7 @@ Public Class SignalGeneration
 
 
             End If
-            If XXX = 2 Then
+            If ModulatedInterval = 2 Then
 
                 SIG_D2 = NarrowBandNoiseAM(MainStartup.AMModulationRate, 0)
                 For i = 1 To SIG_D2.Length - 1
@@ -735,7 +735,7 @@ Public Class SignalGeneration
 
             End If
 
-            If XXX = 3 Then
+            If ModulatedInterval = 3 Then
 
 
                 SIG_D2 = NarrowBandNoiseAM(MainStartup.AMModulationRate, 0)
