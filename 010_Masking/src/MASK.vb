@@ -211,32 +211,32 @@ Public Class MASK
         ' Without a usable card, none of the calibration, mixer or level steps run.
         If SoundCardFinding() = True Then 'we got here the sound card name and secret code
             Call Sound_Card_Resolution_Check_Up()
-            Dim strr As String = ""
-            Dim srrr As String = ""
-            Dim struu As String = ""
+            Dim CalibText As String = ""
+            Dim VoltageText As String = ""
+            Dim HeadphonesText As String = ""
             'CHECK NUMBER OF MIXERS AND DEFINE THE ONE THAT IS THE SOUND CARD MIXER
             If MixerControl.mixerGetNumDevs() > 0 Then
                 MixerPresent = True
             End If
             If IO.File.Exists(TempDirectory & "\calib.txt") = True Then
 
-                strr = System.IO.File.ReadAllText(TempDirectory & "\calib.txt")
+                CalibText = System.IO.File.ReadAllText(TempDirectory & "\calib.txt")
 
                 ' Implicit String to Double conversion. Empty or non-numeric text throws
                 ' InvalidCastException. A missing file leaves the value unchanged.
-                MeasuredVoltage = strr
+                MeasuredVoltage = CalibText
             End If
             If IO.File.Exists(TempDirectory & "\voltage.txt") = True Then
 
-                srrr = System.IO.File.ReadAllText(TempDirectory & "\voltage.txt")
+                VoltageText = System.IO.File.ReadAllText(TempDirectory & "\voltage.txt")
 
-                Voltage = srrr
+                Voltage = VoltageText
             End If
             If IO.File.Exists(TempDirectory & "\Headphones.txt") = True Then
 
-                struu = System.IO.File.ReadAllText(TempDirectory & "\Headphones.txt")
+                HeadphonesText = System.IO.File.ReadAllText(TempDirectory & "\Headphones.txt")
 
-                HeadphonesEmits = struu
+                HeadphonesEmits = HeadphonesText
             End If
             Dim calibr As New DalroLix
             ' Changes the current directory while it runs and restores ApplicationRootDirectory
@@ -337,12 +337,10 @@ Public Class MASK
     Private Sub SettingsToolStripMenuItem_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Trial.HelpLabel.Text = ""
     End Sub
-    Public Function LevelCalc(ZZZ As Double) As Double
-        Dim ZZZZ As Double
-        ' Level in dB relative to UZero. With ZZZ = 10 × UZero the result is 20 dB. A ZZZ of 0
-        ' gives -Infinity, a negative ZZZ gives NaN, and a UZero of 0 gives Infinity.
-        ZZZZ = 20 * Math.Log10(ZZZ / UZero)
-        Return ZZZZ
+    Public Function LevelCalc(RmsVoltage As Double) As Double
+        ' Level in dB relative to UZero. With RmsVoltage = 10 × UZero the result is 20 dB. An
+        ' RmsVoltage of 0 gives -Infinity, a negative one gives NaN, and a UZero of 0 gives Infinity.
+        Return 20 * Math.Log10(RmsVoltage / UZero)
     End Function
     ''' <summary>
     ''' Sets OSName and the mixer executable from the third word of OSFullName. On a name it does

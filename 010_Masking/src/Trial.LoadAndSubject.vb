@@ -20,15 +20,15 @@ Partial Public Class Trial
         ' not found.
         Dim Processi As Process() = Process.GetProcessesByName("Psychoacoustics_Main")
         Dim ProID As Integer
-        Dim wartoscJednaMaQuatNieWypalila As Boolean = False
+        Dim LauncherRunning As Boolean = False
 
         For ProID = 0 To Processi.Length - 1
             Console.WriteLine(Processi(ProID).ProcessName)
-            If Processi(ProID).ProcessName = "Psychoacoustics_Main" Then wartoscJednaMaQuatNieWypalila = True
+            If Processi(ProID).ProcessName = "Psychoacoustics_Main" Then LauncherRunning = True
         Next ProID
 
         ' Setting calrelin to True lets the form open without the main program running.
-        If wartoscJednaMaQuatNieWypalila = True Or calrelin = True Then
+        If LauncherRunning = True Or calrelin = True Then
 
             ' This runs before the default fields below read their values from MASK.
             MASK.POCZ()
