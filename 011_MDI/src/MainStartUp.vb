@@ -425,12 +425,12 @@ Public Class MainStartup
         If OperatingSystemFullName = "Unix" Then words = {"Unix", "as", "10"} ' this host (Mono) is taken as Windows 10
         Dim I As Integer
         Dim str As String = ""
-        Dim dupa As String = words(2)
+        Dim VersionWord As String = words(2)
         ' Words longer than five characters are cut to their first five before the Select Case.
         If words(2).Length > 5 Then
 
             For I = 0 To 4
-                str = str & dupa(I)
+                str = str & VersionWord(I)
             Next
             words(2) = str
         End If
