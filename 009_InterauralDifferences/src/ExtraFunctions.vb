@@ -140,11 +140,11 @@ Public Class ExtraFunctions
         fs = New FileStream(filename, FileMode.Open)
         Dim br As BinaryReader = New BinaryReader(fs)
 
-        Dim fffff As FileInfo
-        fffff = My.Computer.FileSystem.GetFileInfo(filename)
+        Dim BinFileInfo As FileInfo
+        BinFileInfo = My.Computer.FileSystem.GetFileInfo(filename)
         ' The Double from "/" is rounded, not truncated, so the file length should be a multiple
         ' of 8; for 12 bytes LND becomes 2 and the second ReadDouble hits the end.
-        Dim LND As Integer = fffff.Length / 8
+        Dim LND As Integer = BinFileInfo.Length / 8
 
         Console.WriteLine(LND)
 
