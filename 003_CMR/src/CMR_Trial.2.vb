@@ -59,14 +59,14 @@ Partial Public Class CMR_Trial
         Try
             Name = Me.SubjectTextBox.Text
             For ch = 0 To Name.Length - 1
-                ' Accepted character codes are 48–57, 65–90, 97–123 and 32. Any other code
+                ' Accepted character codes are 48–57, 65–90, 97–122 and 32. Any other code
                 ' counts as invalid.
-                If (Convert.ToInt16(Name.Chars(ch)) < 48 Or Convert.ToInt16(Name.Chars(ch)) > 57) And (Convert.ToInt16(Name.Chars(ch)) < 65 Or Convert.ToInt16(Name.Chars(ch)) > 90) And (Convert.ToInt16(Name.Chars(ch)) < 97 Or Convert.ToInt16(Name.Chars(ch)) > 123) And (Convert.ToInt16(Name.Chars(ch)) <> 32) Then
+                If (Convert.ToInt16(Name.Chars(ch)) < 48 Or Convert.ToInt16(Name.Chars(ch)) > 57) And (Convert.ToInt16(Name.Chars(ch)) < 65 Or Convert.ToInt16(Name.Chars(ch)) > 90) And (Convert.ToInt16(Name.Chars(ch)) < 97 Or Convert.ToInt16(Name.Chars(ch)) > 122) And (Convert.ToInt16(Name.Chars(ch)) <> 32) Then
                     MsgBox((CStr(Name(ch)) & "  -  invalid character in the name"), MsgBoxStyle.ApplicationModal, CMR.Msg)
-                    ' This drops the last character, on the basis that it is the one just
-                    ' typed. Assigning Text raises this handler again, so the shortened name
-                    ' is checked afresh.
-                    SubjectTextBox.Text = Name.Substring(0, Name.Length - 1)
+                    ' This drops the invalid character. Assigning Text raises this handler
+                    ' again, so the shortened name is checked afresh.
+                    SubjectTextBox.Text = Name.Remove(ch, 1)
+                    Exit For
                 Else
                     CMR.Subject = Name
                 End If
