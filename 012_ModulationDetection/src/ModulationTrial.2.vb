@@ -66,20 +66,20 @@ Partial Public Class ModulationTrial
         Try                                   'input validity test
             temp = SubjectTextBox.Text                          'wpisz w bufor dla latwosci manipulacji
 
-            ' Accepted codes are 48-57 (digits), 65-90 (A-Z), 97-123 and space. Example: "Jan_" is
+            ' Accepted codes are 48-57 (digits), 65-90 (A-Z), 97-122 and space. Example: "Jan_" is
             ' rejected at '_' (code 95) and becomes "Jan".
             For i = 0 To temp.Length - 1
                 ' Convert.ToInt16 throws for characters above code 32767, which sends control to
                 ' the Catch below.
                 If (Convert.ToInt16(temp.Chars(i)) < 48 Or Convert.ToInt16(temp.Chars(i)) > 57) And _
                    (Convert.ToInt16(temp.Chars(i)) < 65 Or Convert.ToInt16(temp.Chars(i)) > 90) And _
-                   (Convert.ToInt16(temp.Chars(i)) < 97 Or Convert.ToInt16(temp.Chars(i)) > 123) And _
+                   (Convert.ToInt16(temp.Chars(i)) < 97 Or Convert.ToInt16(temp.Chars(i)) > 122) And _
                    Convert.ToInt16(temp.Chars(i)) <> Asc(" ") Then
                     MsgBox(CStr(temp.Chars(i)) + "  -  invalid character in the name", , MainStartup.Msg)
-                    ' This drops the last character, not necessarily the rejected one. Setting
-                    ' Text raises TextChanged again, so the shorter text is checked before this
-                    ' loop carries on.
-                    SubjectTextBox.Text = temp.Substring(0, temp.Length - 1)          'remove the last char 
+                    ' This drops the rejected character. Setting Text raises TextChanged again,
+                    ' so the shorter text is checked anew.
+                    SubjectTextBox.Text = temp.Remove(i, 1)
+                    Exit For
                 Else
                     MainStartup.Subject = temp
                 End If
