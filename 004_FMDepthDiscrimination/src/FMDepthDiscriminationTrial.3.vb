@@ -106,9 +106,9 @@ Partial Public Class FMDepthDiscriminationTrial
 
             For count As Integer = 0 To TextToVerify.Length - 1
 
-                ' The allowed character codes are 48–57, 65–90, 97–123 and 32. Convert.ToInt16
+                ' The allowed character codes are 48–57, 65–90, 97–122 and 32. Convert.ToInt16
                 ' overflows for codes above 32767, and the Catch below then clears the box.
-                invalidcharacter = (Convert.ToInt16(TextToVerify.Chars(count)) < 48 Or Convert.ToInt16(TextToVerify.Chars(count)) > 57) And (Convert.ToInt16(TextToVerify.Chars(count)) < 65 Or Convert.ToInt16(TextToVerify.Chars(count)) > 90) And (Convert.ToInt16(TextToVerify.Chars(count)) < 97 Or Convert.ToInt16(TextToVerify.Chars(count)) > 123) And Convert.ToInt16(TextToVerify.Chars(count)) <> 32
+                invalidcharacter = (Convert.ToInt16(TextToVerify.Chars(count)) < 48 Or Convert.ToInt16(TextToVerify.Chars(count)) > 57) And (Convert.ToInt16(TextToVerify.Chars(count)) < 65 Or Convert.ToInt16(TextToVerify.Chars(count)) > 90) And (Convert.ToInt16(TextToVerify.Chars(count)) < 97 Or Convert.ToInt16(TextToVerify.Chars(count)) > 122) And Convert.ToInt16(TextToVerify.Chars(count)) <> 32
 
                 If invalidcharacter Then
                     MsgBox(TextToVerify.Chars(count) & "  -  invalid character in the name", , MainStartup.Msg)
