@@ -106,9 +106,10 @@ Partial Public Class FrequencyDiscriminationTrial
                 If (Convert.ToInt16(SubjectPom.Chars(i)) < 48 Or Convert.ToInt16(SubjectPom.Chars(i)) > 57) And (Convert.ToInt16(SubjectPom.Chars(i)) < 65 Or Convert.ToInt16(SubjectPom.Chars(i)) > 90) And (Convert.ToInt16(SubjectPom.Chars(i)) < 97 Or Convert.ToInt16(SubjectPom.Chars(i)) > 122) And Not (Convert.ToInt16(SubjectPom.Chars(i)) = 32) Then
 
                     MsgBox(SubjectPom.Chars(i) & "  -  invalid character in the name", 0, MainStartup.Msg)
-                    ' This drops the last character, and assigning Text raises TextChanged again,
-                    ' so the shortened text is checked anew; "ab!" becomes "ab".
-                    SubjectTextBox.Text = SubjectPom.Substring(0, SubjectPom.Length - 1)
+                    ' This drops the invalid character, and assigning Text raises TextChanged
+                    ' again, so the shortened text is checked anew; "a!b" becomes "ab".
+                    SubjectTextBox.Text = SubjectPom.Remove(i, 1)
+                    Exit For
 
                 Else
 
