@@ -25,13 +25,13 @@ Public Class MainStartup
         ' TempDirectory is where calib.txt, voltage.txt, Headphones.txt, sound_24bit.wav,
         ' Resolution.txt and VOL_SLIDERS.TXT are read or written.
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Microsoft.VisualBasic.Left(IO.Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Microsoft.VisualBasic.Left(IO.Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         Else
-            If Microsoft.VisualBasic.Left(IO.Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Microsoft.VisualBasic.Left(IO.Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_LORRATO\Psychoacoustics\PSYCHOACOUSTICS\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -306,7 +306,7 @@ Public Class MainStartup
             .ControlVolume = True
             .CanGetCurrentPosition = True
         End With
-        Dim Sound_24bit_Buffer As SecondaryBuffer
+        Dim Sound_24bit_Buffer As SecondaryBuffer = Nothing
 
         Try
             Sound_24bit_Buffer = New SecondaryBuffer(TempDirectory & "\sound_24bit.wav", Sound_24bit, SoundDevice)
@@ -328,6 +328,9 @@ Public Class MainStartup
             CardResolution(0) = "16"
             SoundCardResolution = 16
             System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", CardResolution)
+        Finally
+            If Sound_24bit_Buffer IsNot Nothing Then Sound_24bit_Buffer.Dispose()
+            SoundDevice.Dispose()
         End Try
     End Sub
 
