@@ -196,13 +196,13 @@ Public Class MainStartup
         ' PSYCHOACOUSTICS folder. calib.txt, voltage.txt, Headphones.txt and sound_24bit.wav are
         ' read from that folder, and Resolution.txt is written there.
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug" '   temporary, for my laptop
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then                       '   temporary, for my laptop
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\Psychoacoustics\Psychoacoustics\Psycho\bin\Debug" '   temporary, for my laptop
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -478,7 +478,7 @@ Public Class MainStartup
     Public Sub Sound_Card_Resolution_Check_Up()    '   checks the bit resoltion of the sound adapter
         Dim [ENUM] As Device = New Device()
         Dim BUF As BufferDescription
-        Dim SecBuffer1 As SecondaryBuffer
+        Dim SecBuffer1 As SecondaryBuffer = Nothing
         ' Needs the form's window handle; reading Handle creates it if it does not exist yet.
         [ENUM].SetCooperativeLevel(Handle, CooperativeLevel.Priority)
         BUF = New Microsoft.DirectX.DirectSound.BufferDescription
@@ -499,6 +499,9 @@ Public Class MainStartup
             Dim WriteData(1) As String
             WriteData(0) = "16" : SoundCardResolution = 16
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", WriteData)
+        Finally
+            If SecBuffer1 IsNot Nothing Then SecBuffer1.Dispose()
+            [ENUM].Dispose()
         End Try
 
     End Sub
