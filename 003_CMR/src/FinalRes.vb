@@ -54,7 +54,8 @@ Public Class FinalRes
         CMR_Trial.StartButton.Enabled = True
         CMR_Trial.StartButton.Visible = True
         Dim strstr As String = CMR.TempDirectory + "\numlock.exe"
-        Process.Start(strstr, "off")
+        Using NumLockProcess As Process = Process.Start(strstr, "off")
+        End Using
 
     End Sub
 End Class
