@@ -61,7 +61,8 @@ Public Class FinalRes
         ' This step runs whether or not the flag is set. Process.Start throws if numlock.exe is
         ' missing from TempDirectory.
         Dim TempOffNumLock As String = MainStartup.TempDirectory & "\numlock.exe"
-        Process.Start(TempOffNumLock, "off")
+        Using NumLockProcess As Process = Process.Start(TempOffNumLock, "off")
+        End Using
     End Sub
 
 End Class
