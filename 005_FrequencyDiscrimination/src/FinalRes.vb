@@ -7,7 +7,8 @@ Public Class FinalRes
 
         Dim RunPrg As String = MainStartup.TempDirectory + "\numlock.exe"
         ' Throws if numlock.exe is not in the temp directory.
-        Process.Start(RunPrg, "off")   'switch off NUM LOCK
+        Using NumLockProcess As Process = Process.Start(RunPrg, "off")   'switch off NUM LOCK
+        End Using
         ' NumLock --------------------------------------------------------------
         If MainStartup.FrequencyDiscriminationTrialSetupPresent = True Then
             Label5.Text = "Hz"
@@ -45,6 +46,7 @@ Public Class FinalRes
         End If
         'End of frequency resolution ============================================
         Dim RunPrg As String = MainStartup.TempDirectory + "\numlock.exe"
-        Process.Start(RunPrg, "off")   'switch off NUM LOCK
+        Using NumLockProcess As Process = Process.Start(RunPrg, "off")   'switch off NUM LOCK
+        End Using
     End Sub
 End Class
