@@ -260,8 +260,8 @@ Partial Public Class AMDepthDiscriminationTrial
 
             Dim strInputFileName As String = ""
             strInputFileName = (MainStartup.Subject & ".in")
-            ' These two names are reserved. The comparison is case-sensitive.
-            If strInputFileName = "AMDepthDiscriminationSIN.in" Or strInputFileName = "AMDepthDiscriminationNOISE.in" Then
+            ' These two names are reserved, in any letter case.
+            If strInputFileName.ToUpperInvariant = "AMDEPTHDISCRIMINATIONSIN.IN" Or strInputFileName.ToUpperInvariant = "AMDEPTHDISCRIMINATIONNOISE.IN" Then
                 MsgBox("File " & strInputFileName & " is protected, ReadOnly file." & vbCrLf _
                        & "Choose any other name for subject to run experiment.")
                 MainStartup.DataHasBeenSaved = False
