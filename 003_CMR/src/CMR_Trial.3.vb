@@ -75,9 +75,9 @@ Partial Public Class CMR_Trial
 
             SubjectName = CMR.Subject
             NameForInputFile = SubjectName & ".in"
-            ' Only this exact, case-sensitive name is refused. DataHasBeenSaved stays False, so
+            ' This name is refused in any letter case. DataHasBeenSaved stays False, so
             ' StartButton_Click shows the form again instead of opening a response window.
-            If NameForInputFile = "CMRExample.in" Then
+            If NameForInputFile.ToUpperInvariant = "CMREXAMPLE.IN" Then
                 MsgBox("File " & NameForInputFile & " is protected, ReadOnly file." & vbCrLf & "Choose any other name for subject to run experiment.", MsgBoxStyle.SystemModal, "On Top")
                 CMR.DataHasBeenSaved = False
             Else
