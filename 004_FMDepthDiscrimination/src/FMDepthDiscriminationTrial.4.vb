@@ -241,7 +241,7 @@ Partial Public Class FMDepthDiscriminationTrial
 
             ' The example subject file is never overwritten, and DataHasBeenSaved is cleared so
             ' callers know nothing was stored.
-            If (InputDataFile1 = "FMDepthDiscriminationExample.in") Then
+            If (InputDataFile1.ToUpperInvariant = "FMDEPTHDISCRIMINATIONEXAMPLE.IN") Then
                 MsgBox("File " & InputDataFile1 & " is protected, ReadOnly file." & ControlChars.CrLf & _
                  "Choose any other name for subject to run experiment.")
                 MainStartup.DataHasBeenSaved = False
