@@ -262,7 +262,7 @@ Partial Public Class FrequencyDiscriminationTrial
             fileName = MainStartup.Subject & ".in"
             ' The two example files are refused by name. DataHasBeenSaved is cleared so callers
             ' know nothing was written.
-            If fileName = "NoiseExample.in" Or fileName = "SineExample.in" Then
+            If fileName.ToUpperInvariant = "NOISEEXAMPLE.IN" Or fileName.ToUpperInvariant = "SINEEXAMPLE.IN" Then
                 MsgBox("File " & fileName & " is protected, ReadOnly file." + vbCrLf & "Choose any other name for subject to run experiment.", MsgBoxStyle.SystemModal, "On Top")
                 MainStartup.DataHasBeenSaved = False
             Else
