@@ -27,6 +27,7 @@ Partial Public Class CMR_Trial
     ''' </summary>
     Private Sub ExperimentTypeTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExperimentTypeTextBox.MouseLeave
 
+        HelpLabel.Text = ""
         ExperimentTypeTextBox.Text = "NB"
         CMR.ExperimentType = ExperimentTypeTextBox.Text.ToUpper
         CMR.ExperimentType = ExperimentTypeTextBox.Text.ToUpper
