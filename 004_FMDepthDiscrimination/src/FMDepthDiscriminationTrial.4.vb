@@ -408,9 +408,9 @@ Partial Public Class FMDepthDiscriminationTrial
                     SignalFrequencyTextBox.Enabled = True
             End Select
 
-            ' Only uppercase R and L pass here, while InputDataValidation also accepts lowercase.
+            ' R and L pass here in either case, as in InputDataValidation.
             Select Case MainStartup.Ear
-                Case "r".ToUpper, "l".ToUpper
+                Case "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else
                     Convert.ToDouble("")
             End Select
