@@ -833,7 +833,7 @@ Partial Public Class AMDepthDiscriminationTrial
         End If
 
         Select Case MainStartup.Ear
-            Case "r".ToUpper, "l".ToUpper
+            Case "r".ToUpper, "l".ToUpper, "r", "l"
             Case Else
                 Dim qq As Double
                 qq = Convert.ToDouble("")
