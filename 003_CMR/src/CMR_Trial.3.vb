@@ -457,8 +457,8 @@ Partial Public Class CMR_Trial
                 MsgBox("Number (>=1 and =<2000) expected!!", , CMR.Msg)
             Else
                 CMR.isi_MS = CalVal
-                ' isi keeps milliseconds, unlike SignalDuration, so 250 stays 250.
-                CMR.isi = CMR.isi_MS
+                ' isi is kept in seconds, like SignalDuration, so 250 gives 0.25.
+                CMR.isi = CMR.isi_MS / 1000
                 ISITextBox.Text = DalroLix.CheckForComas(ISITextBox.Text)
             End If
         Catch
