@@ -11,6 +11,7 @@ Partial Public Class FMDepthDiscriminationTrial
 
 #Region " Part 5"
     Function InputDataValidation() As Boolean
+        Dim FMDeviationMessageShown As Boolean = False
         Try
             ' The calibration file names below are relative, so the working directory must be the
             ' application root first.
@@ -105,6 +106,7 @@ Partial Public Class FMDepthDiscriminationTrial
             ' than base and every step is positive.
             If MainStartup.MaxLineFMModulationDeviation <= MainStartup.BaseLineFMDeviation Then
                 MsgBox("Baseline FM deviation must be smaller than the Max. FM deviation", , MainStartup.Msg)
+                FMDeviationMessageShown = True
                 Convert.ToDouble("")
             End If
 
@@ -156,7 +158,7 @@ Partial Public Class FMDepthDiscriminationTrial
             InputDataValidation = True
         Catch Except As System.Exception
             MsgBox("Some input data are missing or they are in wrong format !!!", , MainStartup.Msg)
-            If MainStartup.MaxLineFMModulationDeviation <= MainStartup.BaseLineFMDeviation Then
+            If Not FMDeviationMessageShown AndAlso MainStartup.MaxLineFMModulationDeviation <= MainStartup.BaseLineFMDeviation Then
                 MsgBox("Baseline FM deviation must be smaller than the highest FM deviation", , MainStartup.Msg)
             Else
             End If
