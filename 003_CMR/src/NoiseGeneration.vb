@@ -147,7 +147,7 @@ Public Class NoiseGeneration
         Return True
     End Function
     Function GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
-        Dim i As Double = CDbl(SamplingRate / 2) '' Nyquist Frequency
+        Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
         ' The message does not stop generation. A LowF that rounds to 0 still writes the mirror at
         ' NPTS_2+1, beyond the array.
         If LFrequency < 1 Or HFrequency >= i Then
