@@ -155,7 +155,7 @@ Public Class NoiseGeneration
     ''' </summary>
     Function GenerateWhiteNoise(ByVal SpmlingRate As Integer, ByVal WhiteNoiseNPTS As Integer) As Double()
 
-        Dim i As Double = CDbl(SamplingRate / 2) '' Nyquist Frequency
+        Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
         Dim LFrequency As Double = 50 ' Cut low frequency
         Dim HFrequency As Double = 20000 ' Cut high frequency
 
@@ -221,7 +221,7 @@ Public Class NoiseGeneration
 
     End Function
     Function GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
-        Dim i As Double = CDbl(SamplingRate / 2) '' Nyquist Frequency
+        Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
         ' The message does not stop generation. A LowF that rounds to 0 still writes the mirror at
         ' NPTS_2+1, beyond the array.
         If LFrequency < 1 Or HFrequency >= i Then
