@@ -126,6 +126,30 @@ Namespace ModulationDetectionTests
             Assert.Equal({"Your input file is wrong"}, UI.Messages)
         End Sub
 
+        ''' <summary>An FM difference-limen file saved with a lower-case ear loads back with the phase shift it holds.</summary>
+        <Fact>
+        Public Sub FmDifferenceLimenFileWithLowerCaseEarLoadsBackItsPhaseShift()
+            Dim saved = Path.Combine(Root, "Input_data", "NNphase", "NNphase.in")
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       EnterAM(form, "NNphase")
+                       form.EarTextBox.Text = "l"
+                       form.ExperimentTypeComboBox.SelectedIndex = 2
+                       UI.Enter(form.ModulationRateTextBox, "4")
+                       UI.Enter(form.InitialDeviationTextBox, "40")
+                       UI.Enter(form.BaseFrequencyDeviationTextBox, "10")
+                       MainStartup.AMFMPhaseShift = 90
+                       form.SaveInDtataButton.PerformClick()
+                       Assert.True(MainStartup.DataHasBeenSaved)
+                       MainStartup.AMFMPhaseShift = 0
+                       form.LoadInDataButton.PerformClick()
+                       Assert.Equal("NNphase", form.SubjectTextBox.Text)
+                       Assert.Equal(90.0, MainStartup.AMFMPhaseShift)
+                   End Sub, files:={saved})
+            Assert.Equal("l", File.ReadAllLines(saved)(4))
+            Assert.Empty(UI.Messages)
+        End Sub
+
         <Fact>
         Public Sub Run2AFCAmWritesResultsShowsThemInPercentAndCloseReturns()
             UI.Run(Sub()
