@@ -155,6 +155,27 @@ Namespace CMRTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>Forward masking, 2 AFC: the second masker starts at the same sample whichever interval holds the
+        ''' probe, after the same silence, so its onset gives no cue.</summary>
+        <Fact>
+        Public Sub ForwardMaskingSecondMaskerStartsAlikeInBothTrialTypes()
+            Run(Sub()
+                    Dim setup = Start()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SubjectTextBox.Text = "Ann"
+                    setup.MaskingTimingComboBox.SelectedIndex = 1
+                    setup.SaveInDtataButton.PerformClick()
+                    Assert.True(Shared_.DataHasBeenSaved)
+                    Dim secondMasker = CInt(Int((Shared_.SignalDuration + Shared_.DeltaT / 1000 + Shared_.ProbeDuration / 1000 + Shared_.isi) * Shared_.SamplingRate))
+                    For Each probeInterval In {1, 2}
+                        Dim stimulus = New Global.CMR.SignalGeneration().MakeNarrowBandOfNoiseForwardMasking(probeInterval)
+                        Assert.True(stimulus.Skip(secondMasker - 100).Take(100).All(Function(x) x = 0))
+                        Assert.True(stimulus.Skip(secondMasker + 1).Take(100).Any(Function(x) x <> 0))
+                    Next
+                End Sub, files:={ExampleFile})
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>The low-noise modulator for a 600 ms masker at 48 kHz (more samples than fit below the power
         ''' of two with the 5000-sample lead).</summary>
         <Fact>
