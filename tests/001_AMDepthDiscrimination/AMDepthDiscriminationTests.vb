@@ -151,6 +151,19 @@ Namespace AMDepthDiscriminationTests
             Assert.Equal("1", lines(27))
         End Sub
 
+        ''' <summary>A lower-case ear, which the box and the validation take, survives the restoration that ends a session.</summary>
+        <Fact>
+        Public Sub RestorationAfterASessionKeepsALowerCaseEar()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    form.EarTextBox.Text = "l"
+                    form.AMDepthDiscriminationDataRestoration()
+                    Assert.Equal("l", form.EarTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub StartRunsThePsychometricFunctionAndShowsTheTable()
             Run(Sub()
