@@ -437,7 +437,7 @@ Public Class MainStartup
         End If
     End Sub
     Private Function SoundCardFinding() As Boolean
-        Dim [ENUM] As DevicesCollection = New DevicesCollection()
+        Dim SoundDevices As DevicesCollection = New DevicesCollection()
         Dim SCList As String = ""
         Dim I As Integer
         SoundCardFinding = False            '  this function checks for the existence of the sound adapter (sound card)
@@ -445,11 +445,11 @@ Public Class MainStartup
         ' real device and more than 2 means several. With several, Vista and later return False
         ' after the message, while XP and 2000 take entry 1. A count of 0 returns False without a
         ' message.
-        If [ENUM].Count > 2 Then
+        If SoundDevices.Count > 2 Then
             ' Starts at 1 to skip the primary driver entry.
-            For I = 1 To [ENUM].Count - 1
-                SCList = SCList & I.ToString & ". " & [ENUM](I).Description & vbCrLf
-                Console.WriteLine([ENUM](I).DriverGuid.ToString & vbCrLf & [ENUM](I).Description)
+            For I = 1 To SoundDevices.Count - 1
+                SCList = SCList & I.ToString & ". " & SoundDevices(I).Description & vbCrLf
+                Console.WriteLine(SoundDevices(I).DriverGuid.ToString & vbCrLf & SoundDevices(I).Description)
             Next
             If OSName = "WIN7" Or OSName = "WIN-VISTA" Or OSName = "WINDOWS 8" Or OSName = "WIN8.1" Or OSName = "WINDOWS 10" Or OSName = "WINDOWS 11" Then
                 MsgBox("There is more than one active sound adapter (or output line) in this system." & vbCrLf & "To use MODIDFD only one sound card output should be active in your computer." & vbCrLf & "Go to Control panel > Sounds > Playback  and turn off all unused devices." & vbCrLf & "This application will be closed now.", , Msg)
@@ -457,36 +457,36 @@ Public Class MainStartup
             End If
         End If
 
-        If [ENUM].Count > 2 Then
+        If SoundDevices.Count > 2 Then
             If OSName = "WINXP" Or OSName = "WIN2000" Then
-                MsgBox("There are " & CStr([ENUM].Count - 1).ToString & " sound cards in the system" & vbCrLf & "The " & [ENUM](1).Description & " will be used", , Msg)
-                SoundCardName = [ENUM](1).Description
-                SoundCardSecretCode = [ENUM](1).DriverGuid.ToString
+                MsgBox("There are " & CStr(SoundDevices.Count - 1) & " sound cards in the system" & vbCrLf & "The " & SoundDevices(1).Description & " will be used", , Msg)
+                SoundCardName = SoundDevices(1).Description
+                SoundCardSecretCode = SoundDevices(1).DriverGuid.ToString
                 SoundCardFinding = True
             End If
         End If
-        If [ENUM].Count = 1 Then
+        If SoundDevices.Count = 1 Then
             MsgBox("The mixer of your sound card has not been detected," + vbCrLf + "or, in case of an internal sound card, headphones" + vbCrLf + "are not plugged in. Connect headphones and try again. ", , Msg)
             SoundCardFinding = False
         End If
-        If [ENUM].Count = 2 Then
-            SoundCardName = [ENUM](1).Description
-            SoundCardSecretCode = [ENUM](1).DriverGuid.ToString
+        If SoundDevices.Count = 2 Then
+            SoundCardName = SoundDevices(1).Description
+            SoundCardSecretCode = SoundDevices(1).DriverGuid.ToString
             SoundCardFinding = True
         End If
     End Function
     Public Sub Sound_Card_Resolution_Check_Up()    '   checks the bit resoltion of the sound adapter
-        Dim [ENUM] As Device = New Device()
+        Dim SoundDevice As Device = New Device()
         Dim BUF As BufferDescription
         Dim SecBuffer1 As SecondaryBuffer = Nothing
         ' Needs the form's window handle; reading Handle creates it if it does not exist yet.
-        [ENUM].SetCooperativeLevel(Handle, CooperativeLevel.Priority)
+        SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
         BUF = New Microsoft.DirectX.DirectSound.BufferDescription
         BUF.ControlPositionNotify = True : BUF.ControlVolume = True : BUF.CanGetCurrentPosition = True
         Try
             ' Any failure to load or play the 24-bit file, a missing file included, is taken to
             ' mean a 16-bit card.
-            SecBuffer1 = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", BUF, [ENUM])
+            SecBuffer1 = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", BUF, SoundDevice)
             ' DirectSound volume is in hundredths of a decibel with -10000 as silence, so -9999
             ' keeps the probe practically inaudible.
             SecBuffer1.Volume = -9999
@@ -501,7 +501,7 @@ Public Class MainStartup
             IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", WriteData)
         Finally
             If SecBuffer1 IsNot Nothing Then SecBuffer1.Dispose()
-            [ENUM].Dispose()
+            SoundDevice.Dispose()
         End Try
 
     End Sub
