@@ -53,8 +53,8 @@ Public Class FinalRes
         CMR_Trial.SaveInDtataButton.Visible = True
         CMR_Trial.StartButton.Enabled = True
         CMR_Trial.StartButton.Visible = True
-        Dim strstr As String = CMR.TempDirectory + "\numlock.exe"
-        Using NumLockProcess As Process = Process.Start(strstr, "off")
+        Dim NumLockPath As String = CMR.TempDirectory + "\numlock.exe"
+        Using NumLockProcess As Process = Process.Start(NumLockPath, "off")
         End Using
 
     End Sub
