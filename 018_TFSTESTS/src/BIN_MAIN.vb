@@ -153,7 +153,7 @@ Partial Public Class BIN_MAIN
                     ' Catch empties the name.
                     If (Convert.ToInt16(ICD.Chars(ppp)) < 48 Or Convert.ToInt16(ICD.Chars(ppp)) > 57) And _
                         (Convert.ToInt16(ICD.Chars(ppp)) < 65 Or Convert.ToInt16(ICD.Chars(ppp)) > 90) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) < 97 Or Convert.ToInt16(ICD.Chars(ppp)) > 123) And _
+                        (Convert.ToInt16(ICD.Chars(ppp)) < 97 Or Convert.ToInt16(ICD.Chars(ppp)) > 122) And _
                         (Convert.ToInt16(ICD.Chars(ppp)) < 280 Or Convert.ToInt16(ICD.Chars(ppp)) > 281) And _
                     (Convert.ToInt16(ICD.Chars(ppp)) < 260 Or Convert.ToInt16(ICD.Chars(ppp)) > 263) And _
                      (Convert.ToInt16(ICD.Chars(ppp)) < 321 Or Convert.ToInt16(ICD.Chars(ppp)) > 324) And _
