@@ -174,12 +174,12 @@ Partial Public Class TFS1
                     NameCharacter = SubjectTextBox.Text
                     For NameOrdinal = 0 To NameCharacter.Length - 1
                         ' A character is accepted if it is a digit, an ASCII letter, a space, or a
-                        ' code in one of the listed ranges. Each rejected character raises its own
-                        ' message. Convert.ToInt16 throws for codes above 32767, and the Catch
-                        ' then empties the box.
+                        ' code in one of the listed ranges. The first rejected character raises a
+                        ' message and empties the box. Convert.ToInt16 throws for codes above
+                        ' 32767, and the Catch then empties the box.
                         If (Convert.ToInt16(NameCharacter(NameOrdinal)) < 48 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 57) And _
                          (Convert.ToInt16(NameCharacter(NameOrdinal)) < 65 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 90) And _
-                         (Convert.ToInt16(NameCharacter(NameOrdinal)) < 97 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 123) And _
+                         (Convert.ToInt16(NameCharacter(NameOrdinal)) < 97 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 122) And _
                          (Convert.ToInt16(NameCharacter(NameOrdinal)) < 280 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 281) And _
                          (Convert.ToInt16(NameCharacter(NameOrdinal)) < 260 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 263) And _
                          (Convert.ToInt16(NameCharacter(NameOrdinal)) < 321 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 324) And _
@@ -190,6 +190,8 @@ Partial Public Class TFS1
                          (Convert.ToInt16(NameCharacter(NameOrdinal)) < 211 Or Convert.ToInt16(NameCharacter(NameOrdinal)) > 211) And _
                          Not (Convert.ToInt16(NameCharacter(NameOrdinal)) = 32) Then
                             MsgBox(NameCharacter(NameOrdinal) & "  -  invalid character in the name", 0, "TFS warning message")
+                            SubjectTextBox.Text = ""
+                            Exit For
                         Else
                             Subject = NameCharacter
                         End If
@@ -197,8 +199,8 @@ Partial Public Class TFS1
                 Catch
                     SubjectTextBox.Text = ""
                 End Try
-                ' Subject is taken from the box after the check, whether or not a character was
-                ' reported. Only an exception empties it.
+                ' Subject is taken from the box after the check, so a rejected name leaves it
+                ' empty.
                 Subject = SubjectTextBox.Text
             End If
             Console.WriteLine(Subject)
