@@ -484,18 +484,17 @@ FinishSaving:
                 Dim j As Integer
                 For i = 0 To FileLines.Length - 1
                     LineTile = FileLines(i)
-                    pp = 0
+                    pp = -1
                     For j = 0 To LineTile.Length - 1
                         ' Each line is cut at its first % or tab and trailing spaces are trimmed.
-                        ' A marker in the first position leaves pp at 0, so that line is kept
-                        ' whole.
+                        ' pp stays -1 when the line has no marker.
                         If LineTile(j) = "%" Or System.Convert.ToInt16(LineTile(j)) = 9 Then     ' system.convert relates to tab character
                             pp = j
                             GoTo IgnoreLine
                         End If
                     Next
 IgnoreLine:
-                    If pp = 0 Then
+                    If pp = -1 Then
                         Path_temp = RTrim(LineTile)    'trim right (to get rid of spaces in the end of a string)
                     Else
                         Path_temp = ""
@@ -526,18 +525,20 @@ RemoveEmptyStrings:
                     If InitialChoice.Student = False Then
                         ' A file for N runs must end exactly at index 12*N (19*N in Student mode).
                         ' For example, 2 runs need 25 lines, indices 0 to 24. A shorter file
-                        ' throws here and shows Error 3. A mismatch only shows the message, and
-                        ' loading carries on.
+                        ' throws here and shows Error 3. A mismatch shows the message and ends the
+                        ' loading.
                         If SSS(SSS.Length - 1) <> SSS(12 * System.Convert.ToInt16(SSS(0))) Then
                             RunNumberTextBox.Visible = False
                             MultiRunExperiment = False
                             MsgBox("Error 1 reading input file", , "TFS TESTS warning message")
+                            Exit Try
                         End If
                     Else
                         If SSS(SSS.Length - 1) <> SSS(19 * System.Convert.ToInt16(SSS(0))) Then
                             RunNumberTextBox.Visible = False
                             MultiRunExperiment = False
                             MsgBox("Error 2 reading input file", , "TFS TESTS warning message")
+                            Exit Try
                         End If
                     End If
                 End If
