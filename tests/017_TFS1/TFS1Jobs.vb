@@ -100,6 +100,21 @@ Namespace TFS1Tests
                    End Sub)
         End Sub
 
+        ''' <summary>A refused fundamental leaves blanks in its box; leaving the shift box then takes the fundamental as
+        ''' 200 instead of ending the program, and locks the box again.</summary>
+        <Fact>
+        Public Sub EnterParameters_ShiftAfterARefusedF0_IsTakenAndLocked()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Dim shift = f.Controls.Find("StartingFrequencyDeviationTextBox", True).Single()
+                       Enter(f.FundamentalFrequencyTextBox, "1300")
+                       Enter(shift, "100")
+                       Assert.Equal("100", Global.TFS1.TFS1.StartingDeviation)
+                       Assert.True(DirectCast(shift, TextBox).ReadOnly)
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub Run_ReachesEightReversals_SavesOutFile_PlotSavesJpeg()
             Dim dir = Prepare()
