@@ -162,6 +162,20 @@ Namespace TFS1Tests
         End Sub
 
         <Fact>
+        Public Sub Practice_OnAndOff_GivesTheNoiseLevelBack()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Dim level = f.NoiseLevelTextBox.Text
+                       f.PracticingButtonTFS.PerformClick()
+                       Assert.NotEqual(level, f.NoiseLevelTextBox.Text)
+                       f.PracticingButtonTFS.PerformClick()
+                       Assert.Equal(level, f.NoiseLevelTextBox.Text)
+                       Assert.Equal(level, Global.TFS1.TFS1.NoiseLevelPer1kERB)
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub SaveInput_RefusesExample_WritesSubjectFile()
             Dim dir = Prepare()
             UI.Run(Sub()
