@@ -175,6 +175,20 @@ Namespace TFS1Tests
                    End Sub)
         End Sub
 
+        ''' <summary>A 24-bit sound file refuses a sample beyond full scale with the level warning instead of writing it
+        ''' wrapped into the other sign.</summary>
+        <Fact>
+        Public Sub WaveFile24Bit_RefusesASampleBeyondFullScale()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim wav = Path.Combine(dir, "#.wav")
+                       Assert.True(New Global.TFS1.ExtraFunctions().SaveSignalTo24BIT_WaveFile({0, 0.5, 0}, {0, 0.5, 0}, wav, 48000))
+                       Assert.Empty(UI.Messages)
+                       Assert.False(New Global.TFS1.ExtraFunctions().SaveSignalTo24BIT_WaveFile({0, 1.5, 0}, {0, 0.5, 0}, wav, 48000))
+                       Assert.Contains(UI.Messages, Function(m) m.StartsWith("Level you requested cannot be acheived"))
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub SaveInput_RefusesExample_WritesSubjectFile()
             Dim dir = Prepare()
