@@ -99,6 +99,17 @@ Namespace TFSLFTests
         End Sub
 
         <Fact>
+        Public Sub EnterParameters_NameWithAForbiddenCharacterIsNotKept()
+            Dim dir = Prepare()
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.SubjectTextBox, "Ti/na")
+                       Assert.Contains("/  -  invalid character in the name", UI.Messages)
+                       Assert.Equal("", Global.TFS_TESTS.BIN_MAIN.Subject)
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub SaveInput_RefusesExample_AlsoOnStart_WritesSubjectFile()
             Dim dir = Prepare()
             UI.Run(Sub()
