@@ -198,6 +198,20 @@ Namespace TFSLFTests
                    End Sub, files:={file2})
         End Sub
 
+        ''' <summary>A line that is all comment (from a % at its start) is dropped like any comment.</summary>
+        <Fact>
+        Public Sub LoadInput_CommentLineIsDropped()
+            Dim dir = Prepare()
+            Dim file1 = Path.Combine(dir, "one.in")
+            File.WriteAllLines(file1, {"1", "Ben", "500", "50", "50", "50", "50", "180", "End", "% Ben, one run"})
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       f.LoadINputDataButton.PerformClick()
+                       Assert.Empty(UI.Messages)
+                       Assert.Equal(500.0, Global.TFS_TESTS.BIN_MAIN.ToneFrequency)
+                   End Sub, files:={file1})
+        End Sub
+
         <Fact>
         Public Sub Help_AboutShowsAboutBox2_BackCloses()
             Dim dir = Prepare()
