@@ -30,21 +30,21 @@ Public Class Masking
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBox1.TextChanged
-        Dim zmienna As Integer
+        Dim Level As Integer
 
         Try
             ' Non-numeric text throws and the box is cleared. Math.Round rounds halves to even, so
             ' 40.5 gives 40 and 41.5 gives 42.
-            zmienna = Math.Round(Convert.ToDouble(TextBox1.Text))
+            Level = Math.Round(Convert.ToDouble(TextBox1.Text))
 
             ' Both 0 and 120 are accepted.
-            If ((zmienna < 0) Or (zmienna > 120)) Then
+            If ((Level < 0) Or (Level > 120)) Then
                 ' Clearing raises this handler again, which stores the default 40 before the
                 ' message shows.
                 TextBox1.Text = ""
                 MsgBox("Number (>0 and <120) expexted!!", , "TFS1 warning message")
             Else
-                TFS1.PinkNoiseLevelBellow = Convert.ToString(zmienna)
+                TFS1.PinkNoiseLevelBellow = Convert.ToString(Level)
             End If
 
         Catch

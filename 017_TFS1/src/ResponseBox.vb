@@ -205,7 +205,7 @@ Public Class ResponseBox
         ' coefficients gives 5312 samples generated and 4800 kept.
         NumberOfSamples1 = Int(TFS1.sig_dur_TFS1 * Fs) + NumberOfCoefficients
         Dim Signal(NumberOfSamples1) As Double
-        Dim SaponifiedSignal(NumberOfSamples1 - NumberOfCoefficients) As Double
+        Dim TrimmedSignal(NumberOfSamples1 - NumberOfCoefficients) As Double
         Dim i, BandpassFilterRoving As Double
 
         If InitialChoice.TFS1PracticeButtonPressed Then
@@ -215,7 +215,7 @@ Public Class ResponseBox
             ' zero.
             For k = 1 To NumberOfSamples1 - NumberOfCoefficients
                 i = k / Fs
-                SaponifiedSignal(k) = Math.Sin(TwoPi * (w1 * FM + Dev) * i)
+                TrimmedSignal(k) = Math.Sin(TwoPi * (w1 * FM + Dev) * i)
             Next k
         Else
             For FM = 1 To NumberOfComponents
@@ -234,13 +234,13 @@ Public Class ResponseBox
             ' Filtering, getting rid of filter ramps
             '-----------------------------------------------------------------------------------------------
             Signal = FiltersAndFFT.Filtering(Signal, Coeffs)
-            For k = 0 To SaponifiedSignal.Length - 1
-                SaponifiedSignal(k) = Signal(k + NumberOfCoefficients)
+            For k = 0 To TrimmedSignal.Length - 1
+                TrimmedSignal(k) = Signal(k + NumberOfCoefficients)
             Next k
 
         End If
 
-        ExtraFunctions.Hanning(SamplingRate, SaponifiedSignal, TFS1.TFS1Ramps)
+        ExtraFunctions.Hanning(SamplingRate, TrimmedSignal, TFS1.TFS1Ramps)
         '---------------------------------------------------------------------------
         ' Signal roving is applied here
         '---------------------------------------------------------------------------
@@ -251,12 +251,12 @@ Public Class ResponseBox
         ' in dB re UZero becomes an RMS of UZero × 10^(dB/20); for example, 60 dB gives 1000 ×
         ' UZero.
         If InitialChoice.TFS1PracticeButtonPressed = True Then
-            ExtraFunctions.Normalize_RMS(SaponifiedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel + BandpassFilterRoving) / 20))
+            ExtraFunctions.Normalize_RMS(TrimmedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel + BandpassFilterRoving) / 20))
         Else
-            ExtraFunctions.Normalize_RMS(SaponifiedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel) / 20))
+            ExtraFunctions.Normalize_RMS(TrimmedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel) / 20))
         End If
 
-        Return SaponifiedSignal
+        Return TrimmedSignal
 
     End Function
     '-------------------------------------------------------------------------------
@@ -2341,7 +2341,7 @@ Public Class ResponseBox
         Dim w1, BandpassFilterRoving As Double  ' w1 = F0
         Dim k, NumberOfSamples1 As Integer
         Dim Signal() As Double
-        Dim SaponifiedSignal() As Double
+        Dim TrimmedSignal() As Double
         Dim i As Double
 
         Dim Dev As Double = Convert.ToDouble(Deviation)
@@ -2350,14 +2350,14 @@ Public Class ResponseBox
 
         NumberOfSamples1 = Int(TFS1.sig_dur_TFS1 * Fs) + NumberOfCoefficients
         ReDim Signal(NumberOfSamples1)
-        ReDim SaponifiedSignal(NumberOfSamples1 - NumberOfCoefficients)
+        ReDim TrimmedSignal(NumberOfSamples1 - NumberOfCoefficients)
 
         If InitialChoice.TFS1PracticeButtonPressed Then
             FM = 1
             w1 = Convert.ToDouble(TFS1.LowestComponentInPassband)
             For k = 1 To NumberOfSamples1 - NumberOfCoefficients
                 i = k / Fs
-                SaponifiedSignal(k) = Math.Sin(TwoPi * (w1 * FM + Dev) * i)
+                TrimmedSignal(k) = Math.Sin(TwoPi * (w1 * FM + Dev) * i)
             Next k
         Else
 
@@ -2372,13 +2372,13 @@ Public Class ResponseBox
             ' Filtering, getting rid of filter ramps
             '-----------------------------------------------------------------------------------------------
             Signal = FiltersAndFFT.Filtering(Signal, Coeffs)
-            For k = 0 To SaponifiedSignal.Length - 1
+            For k = 0 To TrimmedSignal.Length - 1
 
-                SaponifiedSignal(k) = Signal(k + NumberOfCoefficients)
+                TrimmedSignal(k) = Signal(k + NumberOfCoefficients)
             Next k
         End If
 
-        ExtraFunctions.Hanning(SamplingRate, SaponifiedSignal, TFS1.TFS1Ramps)
+        ExtraFunctions.Hanning(SamplingRate, TrimmedSignal, TFS1.TFS1Ramps)
         '----------------------------------------------------------------------------
         ' Signal roving is applied here
         '----------------------------------------------------------------------------
@@ -2386,12 +2386,12 @@ Public Class ResponseBox
         BandpassFilterRoving = (2 * Rnd() - 1) * InitialChoice.LevelRoving
 
         If InitialChoice.TFS1PracticeButtonPressed = True Then
-            ExtraFunctions.Normalize_RMS(SaponifiedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel + BandpassFilterRoving) / 20))
+            ExtraFunctions.Normalize_RMS(TrimmedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel + BandpassFilterRoving) / 20))
         Else
-            ExtraFunctions.Normalize_RMS(SaponifiedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel) / 20))
+            ExtraFunctions.Normalize_RMS(TrimmedSignal, InitialChoice.UZero * 10 ^ ((SignalLevel) / 20))
         End If
 
-        Return SaponifiedSignal
+        Return TrimmedSignal
 
     End Function
 

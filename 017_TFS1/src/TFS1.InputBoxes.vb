@@ -113,7 +113,7 @@ Partial Public Class TFS1
         SignalLevelTextBoxTextChanged = True
     End Sub
 
-    Private Sub DoNotTouch()
+    Private Sub LockSettingsWhileAnswering()
         ' While both answer buttons are shown, all stimulus settings are locked. The subject box
         ' is not included.
         If ThButton.Visible = True And NoButton.Visible = True Then
@@ -540,7 +540,7 @@ Partial Public Class TFS1
     End Sub
 
     Private Sub NoCompsWithinPassbandTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoCompsWithinPassbandTextBox.MouseLeave
-        Dim AAA As Integer = NoOfComponentsWithinPassband
+        Dim PreviousCount As Integer = NoOfComponentsWithinPassband
         Dim NoOfComponentsWithinPassbandA As Integer
         Dim DDD As String
         Dim EEE As String
@@ -559,7 +559,7 @@ Partial Public Class TFS1
         End Try
         ' The centre is recomputed only when the count actually changed, using the same formula as
         ' for the fundamental.
-        If NoOfComponentsWithinPassband <> AAA And NoOfComponentsWithinPassband <= 7 Then
+        If NoOfComponentsWithinPassband <> PreviousCount And NoOfComponentsWithinPassband <= 7 Then
             CentreFrequency = Int(LowestComponentInPassband + (NoOfComponentsWithinPassband - 1) / 2 * CDbl(FundamentalFrequency))
             CentreFrequencyTextBox.Text = CentreFrequency.ToString
             DDD = "Lowest frequency in passband has been set to "

@@ -648,7 +648,7 @@ Public Class TFS1_NoiseGeneration
         NoiseLengthInPoints = CInt(npts / 2)
         NyquistFrequency = CInt(SamplingRate / 2)
         Dim SinusPhase() As Double
-        Dim NoaiseBand() As Double
+        Dim NoiseBand() As Double
         Dim CoMNoise() As Double
         Dim band2_semi_bandwidth() As Double
         Dim xn() As Double
@@ -659,7 +659,7 @@ Public Class TFS1_NoiseGeneration
         ReDim SinusPhase(0 To npts)
         ReDim CoMNoise(0 To npts)
         ReDim band2_semi_bandwidth(0 To npts)
-        ReDim NoaiseBand(0 To npts)
+        ReDim NoiseBand(0 To npts)
         ReDim xn(0 To npts)
         ReDim Noise_re_im_mg_ph(0 To 2 * npts)
         ReDim FourierMagnitude(0 To npts)
@@ -679,7 +679,7 @@ Public Class TFS1_NoiseGeneration
         ReDim xn(0 To FourierMagnitudeMAX - FourierMagnitudeMIN + 2)
 
         For I = 1 To npts
-            NoaiseBand(I) = 0.0 : band2_semi_bandwidth(I) = 0.0
+            NoiseBand(I) = 0.0 : band2_semi_bandwidth(I) = 0.0
         Next
         'Here, comodulated noise is generated, for these conditions start from
         For I = 1 To StepNumber
@@ -756,12 +756,12 @@ Public Class TFS1_NoiseGeneration
             For H = FourierMagnitudeMIN To FourierMagnitudeMAX
                 band2_semi_bandwidth(H + 1) = Sin(CoMNoise(H + 1))
                 band2_semi_bandwidth(npts - H + 1) = Sin(CoMNoise(npts - H + 1))
-                NoaiseBand(H + 1) = Cos(CoMNoise(H + 1))
-                NoaiseBand(npts - H + 1) = Cos(CoMNoise(npts - H + 1))
+                NoiseBand(H + 1) = Cos(CoMNoise(H + 1))
+                NoiseBand(npts - H + 1) = Cos(CoMNoise(npts - H + 1))
             Next
         Next
         For I = 1 To npts
-            Noise_re_im_mg_ph(2 * I - 1) = NoaiseBand(I)
+            Noise_re_im_mg_ph(2 * I - 1) = NoiseBand(I)
             Noise_re_im_mg_ph(2 * I) = band2_semi_bandwidth(I)
         Next
         Noise_re_im_mg_ph = fft(Noise_re_im_mg_ph, npts, -1)
@@ -803,7 +803,7 @@ Public Class TFS1_NoiseGeneration
                      ByVal CombNoiseDuration As Double, ByVal BandwidthType As String, ByVal Bandwidth As Double) As Double()
         Dim NOI() As Double
         Dim SinusPhase() As Double
-        Dim NoaiseBand() As Double
+        Dim NoiseBand() As Double
         Dim CoMNoise() As Double
         Dim NyquistFrequency As Integer
         Dim NumberOfSamples As Integer
@@ -828,14 +828,14 @@ Public Class TFS1_NoiseGeneration
         ReDim NOI(0 To NumberOfSamples) : ReDim xn(0 To NumberOfSamples)
         NyquistFrequency = CInt(SamplingRate / 2)
         ReDim SinusPhase(0 To npts)
-        ReDim NoaiseBand(0 To npts) : ReDim CoMNoise(0 To npts)
+        ReDim NoiseBand(0 To npts) : ReDim CoMNoise(0 To npts)
         ReDim band2_semi_bandwidth(0 To npts)
         ReDim Noise_re_im_mg_ph(0 To 2 * npts)
         ReDim FourierMagnitude(0 To npts)
 
         StepNumber = CInt(Floor(NyquistFrequency / FundamentalFrequency) - 1)
         For i = 1 To npts
-            NoaiseBand(i) = 0.0 : band2_semi_bandwidth(i) = 0.0
+            NoiseBand(i) = 0.0 : band2_semi_bandwidth(i) = 0.0
         Next
 
         BandwidthMIN = 0.0
@@ -865,12 +865,12 @@ Public Class TFS1_NoiseGeneration
         For jjj = FourierMagnitudeMIN To FourierMagnitudeMAX
             band2_semi_bandwidth(jjj + 1) = Sin(CoMNoise(jjj + 1))
             band2_semi_bandwidth(npts - jjj + 1) = Sin(CoMNoise(npts - jjj + 1))
-            NoaiseBand(jjj + 1) = Cos(CoMNoise(jjj + 1))
-            NoaiseBand(npts - jjj + 1) = Cos(CoMNoise(npts - jjj + 1))
+            NoiseBand(jjj + 1) = Cos(CoMNoise(jjj + 1))
+            NoiseBand(npts - jjj + 1) = Cos(CoMNoise(npts - jjj + 1))
         Next
         'Re_Im_mg_Phase For the fft
         For jjj = 1 To npts
-            Noise_re_im_mg_ph(2 * jjj - 1) = NoaiseBand(jjj)
+            Noise_re_im_mg_ph(2 * jjj - 1) = NoiseBand(jjj)
             Noise_re_im_mg_ph(2 * jjj) = band2_semi_bandwidth(jjj)
         Next
         Noise_re_im_mg_ph = fft(Noise_re_im_mg_ph, npts, -1)
