@@ -542,8 +542,6 @@ Partial Public Class TFS1
     Private Sub NoCompsWithinPassbandTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NoCompsWithinPassbandTextBox.MouseLeave
         Dim PreviousCount As Integer = NoOfComponentsWithinPassband
         Dim NoOfComponentsWithinPassbandA As Integer
-        Dim DDD As String
-        Dim EEE As String
         Try
             ' Convert.ToInt16 throws on non-integer text such as "2.5", and the Catch empties the
             ' box. The accepted range is 1 to 7.
@@ -562,8 +560,6 @@ Partial Public Class TFS1
         If NoOfComponentsWithinPassband <> PreviousCount And NoOfComponentsWithinPassband <= 7 Then
             CentreFrequency = Int(LowestComponentInPassband + (NoOfComponentsWithinPassband - 1) / 2 * CDbl(FundamentalFrequency))
             CentreFrequencyTextBox.Text = CentreFrequency.ToString
-            DDD = "Lowest frequency in passband has been set to "
-            EEE = " Hz."
         Else
         End If
         NoCompsWithinPassbandTextBox.ReadOnly = True

@@ -263,7 +263,7 @@ Partial Public Class TFS1
         SaveInputDataButton.Enabled = False
         NoCompsWithinPassbandTextBox.Visible = False
         ' Practice replaces the noise level with InitialChoice.NoiseLevelPer1kERBForPracticing.
-        If Not NoiseLevelSavedForPractice AndAlso Double.TryParse(NoiseLevelPer1kERB.ToString, NoiseLevelBeforePractice) Then NoiseLevelSavedForPractice = True
+        If Not NoiseLevelSavedForPractice AndAlso Double.TryParse(NoiseLevelPer1kERB, NoiseLevelBeforePractice) Then NoiseLevelSavedForPractice = True
         NoiseLevelPer1kERB = InitialChoice.NoiseLevelPer1kERBForPracticing
         NoiseLevelTextBox.Text = NoiseLevelPer1kERB.ToString
         SubjectLabel.Location = New System.Drawing.Point(295, 66)
@@ -365,9 +365,6 @@ Partial Public Class TFS1
     Private Sub LowestComponentTextBox_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LowestComponentTextBox.MouseLeave
         Dim temp_low_component_pass_tfs1, temp_low_component_pass As Double
 
-        Dim text1, text2 As String
-
-        Dim CFtext1, CFtext2 As String
         'CENTRE FREQ
         If Not InitialChoice.AMexperiment Then
             temp_low_component_pass_tfs1 = LowestComponentInPassband
@@ -397,9 +394,6 @@ Partial Public Class TFS1
 
                 CentreFrequency = Int(LowestComponentInPassband + (NoOfComponentsWithinPassband - 1) / 2 * FundamentalFrequency)
                 CentreFrequencyTextBox.Text = CentreFrequency.ToString
-
-                text1 = "Lowest frequency in passband has been set to "
-                text2 = " Hz."
 
             End If
 
@@ -433,9 +427,6 @@ Partial Public Class TFS1
 
                 CentreFrequency = Int(LowestComponentInPassband + (NoOfComponentsWithinPassband - 1) / 2 * FundamentalFrequency)
                 CentreFrequencyTextBox.Text = CentreFrequency.ToString
-
-                CFtext1 = "Carrier frequency has been set to "
-                CFtext2 = " Hz."
 
             End If
 
