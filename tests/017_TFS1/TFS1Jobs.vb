@@ -3,7 +3,7 @@ Imports System.Reflection
 
 Namespace TFS1Tests
 
-    ''' <summary>TFS1 (017) as its start form TFS1 drives it: the jobs of issue 19, each through the program's own forms.</summary>
+    ''' <summary>TFS1 (017) as its start form TFS1 drives it: its jobs, each through the program's own forms.</summary>
     Public Class TFS1Jobs
         Implements IDisposable
 
