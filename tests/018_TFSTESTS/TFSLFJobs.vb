@@ -3,7 +3,7 @@ Imports System.Reflection
 
 Namespace TFSLFTests
 
-    ''' <summary>TFS_LF (018) as its start form BIN_MAIN drives it: the jobs of issue 20, each through the program's own forms.</summary>
+    ''' <summary>TFS_LF (018) as its start form BIN_MAIN drives it: its jobs, each through the program's own forms.</summary>
     Public Class TFSLFJobs
         Implements IDisposable
 
