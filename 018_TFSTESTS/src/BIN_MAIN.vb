@@ -143,31 +143,31 @@ Partial Public Class BIN_MAIN
         ' The boxes are read-only until hovered. On mouse leave an edited value is validated, then
         ' the box is locked again.
         If SubjectTextBoxTextChanged Then
-            Dim ppp, AAA As Integer
+            Dim ppp As Integer
             ppp = 0
             Try                                  'sprawdzenie, czy w imieniu pacj. nie ma znakow specjalnych
-                Dim ICD As String = SubjectTextBox.Text
-                For ppp = 0 To ICD.Length - 1
+                Dim TypedName As String = SubjectTextBox.Text
+                For ppp = 0 To TypedName.Length - 1
                     ' Only characters whose codes fall inside the listed ranges, or a space, pass.
                     ' A character with a code above 32767 makes Convert.ToInt16 throw, and the
                     ' Catch empties the name.
-                    If (Convert.ToInt16(ICD.Chars(ppp)) < 48 Or Convert.ToInt16(ICD.Chars(ppp)) > 57) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) < 65 Or Convert.ToInt16(ICD.Chars(ppp)) > 90) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) < 97 Or Convert.ToInt16(ICD.Chars(ppp)) > 122) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) < 280 Or Convert.ToInt16(ICD.Chars(ppp)) > 281) And _
-                    (Convert.ToInt16(ICD.Chars(ppp)) < 260 Or Convert.ToInt16(ICD.Chars(ppp)) > 263) And _
-                     (Convert.ToInt16(ICD.Chars(ppp)) < 321 Or Convert.ToInt16(ICD.Chars(ppp)) > 324) And _
-                       (Convert.ToInt16(ICD.Chars(ppp)) < 377 Or Convert.ToInt16(ICD.Chars(ppp)) > 380) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) < 321 Or Convert.ToInt16(ICD.Chars(ppp)) > 324) And _
-                         (Convert.ToInt16(ICD.Chars(ppp)) < 346 Or Convert.ToInt16(ICD.Chars(ppp)) > 347) And _
-                          (Convert.ToInt16(ICD.Chars(ppp)) < 243 Or Convert.ToInt16(ICD.Chars(ppp)) > 243) And _
-                           (Convert.ToInt16(ICD.Chars(ppp)) < 211 Or Convert.ToInt16(ICD.Chars(ppp)) > 211) And _
-                        (Convert.ToInt16(ICD.Chars(ppp)) <> 32) Then
-                        MsgBox(ICD.Chars(ppp) & "  -  invalid character in the name", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
+                    If (Convert.ToInt16(TypedName.Chars(ppp)) < 48 Or Convert.ToInt16(TypedName.Chars(ppp)) > 57) And _
+                        (Convert.ToInt16(TypedName.Chars(ppp)) < 65 Or Convert.ToInt16(TypedName.Chars(ppp)) > 90) And _
+                        (Convert.ToInt16(TypedName.Chars(ppp)) < 97 Or Convert.ToInt16(TypedName.Chars(ppp)) > 122) And _
+                        (Convert.ToInt16(TypedName.Chars(ppp)) < 280 Or Convert.ToInt16(TypedName.Chars(ppp)) > 281) And _
+                    (Convert.ToInt16(TypedName.Chars(ppp)) < 260 Or Convert.ToInt16(TypedName.Chars(ppp)) > 263) And _
+                     (Convert.ToInt16(TypedName.Chars(ppp)) < 321 Or Convert.ToInt16(TypedName.Chars(ppp)) > 324) And _
+                       (Convert.ToInt16(TypedName.Chars(ppp)) < 377 Or Convert.ToInt16(TypedName.Chars(ppp)) > 380) And _
+                        (Convert.ToInt16(TypedName.Chars(ppp)) < 321 Or Convert.ToInt16(TypedName.Chars(ppp)) > 324) And _
+                         (Convert.ToInt16(TypedName.Chars(ppp)) < 346 Or Convert.ToInt16(TypedName.Chars(ppp)) > 347) And _
+                          (Convert.ToInt16(TypedName.Chars(ppp)) < 243 Or Convert.ToInt16(TypedName.Chars(ppp)) > 243) And _
+                           (Convert.ToInt16(TypedName.Chars(ppp)) < 211 Or Convert.ToInt16(TypedName.Chars(ppp)) > 211) And _
+                        (Convert.ToInt16(TypedName.Chars(ppp)) <> 32) Then
+                        MsgBox(TypedName.Chars(ppp) & "  -  invalid character in the name", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
                         SubjectTextBox.Text = ""
                         Exit For
                     Else
-                        Subject = ICD
+                        Subject = TypedName
                     End If
                 Next
             Catch
