@@ -304,9 +304,11 @@ Public Class ExtraFunctions
             bw.Close()
             fs.Close()
         Catch
+            bw.Close()
+            fs.Close()
             MsgBox("Level you requested cannot be acheived without increasing" & CR & _
                    "the maximum output voltage from your system", , "TFS TESTS warning message")
-
+            Return False
         End Try
 
         Return True
@@ -364,6 +366,7 @@ Public Class ExtraFunctions
                         ' Scaling by 8388606 keeps a sample of ±1 inside the 24-bit range; Fix
                         ' truncates toward zero.
                         B1 = Fix(SSSS(i) * 8388606)
+                        If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                         If B1 < 0 Then
                             ' Converts to 24-bit two's complement, e.g. -1 becomes 16777215, bytes
                             ' FF FF FF.
@@ -395,6 +398,7 @@ Public Class ExtraFunctions
                         bw.Write(CByte(0))
 
                         A = Fix(TTTT(i) * 8388606)
+                        If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                         If A < 0 Then
                             A = 16777216L - Math.Abs(A)
                         End If
@@ -414,6 +418,7 @@ Public Class ExtraFunctions
             ElseIf filename = System.IO.Directory.GetCurrentDirectory & "\Calibration_Tone_24B.wav" Then
                 For i = 0 To SSSS.Length - 2
                     B1 = Fix(SSSS(i) * 8388606)
+                    If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                     If B1 < 0 Then
                         B1 = 16777216L - Math.Abs(B1)
                     End If
@@ -428,6 +433,7 @@ Public Class ExtraFunctions
                     bw.Write(CByte(B2))
 
                     A = Fix(TTTT(i) * 8388606)
+                    If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                     If A < 0 Then
                         A = 16777216L - Math.Abs(A)
                     End If
@@ -445,6 +451,7 @@ Public Class ExtraFunctions
             Else
                 For i = 0 To SSSS.Length - 2
                     B1 = Fix(SSSS(i) * 8388606)
+                    If B1 > 8388607 OrElse B1 < -8388608 Then Throw New OverflowException()
                     If B1 < 0 Then
                         B1 = 16777216L - Math.Abs(B1)
                     End If
@@ -456,6 +463,7 @@ Public Class ExtraFunctions
                     B4 = B1 - 256 * B3 - 65536 * B2
 
                     A = Fix(TTTT(i) * 8388606)
+                    If A > 8388607 OrElse A < -8388608 Then Throw New OverflowException()
                     If A < 0 Then
                         A = 16777216L - Math.Abs(A)
                     End If
@@ -481,6 +489,8 @@ Public Class ExtraFunctions
             fs.Close()
             Return True
         Catch
+            bw.Close()
+            fs.Close()
             MsgBox("Level you requested cannot be acheived without increasing" & CR & _
                    "the maximum output voltage from your system", , "TFS TESTS warning message")
             Return False
