@@ -110,6 +110,7 @@ Public Class NoiseGeneration
                             ' = 8388610, which splits into C3 = 128, C2 = 0, C1 = 2. The bytes are
                             ' written low byte first.
                             IRLeveles = CInt((Fix(SSSS(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                            If IRLeveles > 8388607 OrElse IRLeveles < -8388608 Then Throw New OverflowException()
                             If IRLeveles < 0 Then IRLeveles = CInt(16777216L - Math.Abs(IRLeveles))
                             C3 = CInt(Fix(IRLeveles / (2 ^ 16)))
                             C2 = CInt(Fix((IRLeveles - 65536 * C3) / (2 ^ 8)))
@@ -132,6 +133,7 @@ Public Class NoiseGeneration
                             ' Mirror of the branch above: the first channel is silent and TTTT
                             ' fills the second.
                             IRLeveles2 = CInt((Fix(TTTT(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                            If IRLeveles2 > 8388607 OrElse IRLeveles2 < -8388608 Then Throw New OverflowException()
                             If IRLeveles2 < 0 Then IRLeveles2 = CInt(16777216L - Math.Abs(IRLeveles2))
                             C32 = CInt(Fix(IRLeveles2 / (2 ^ 16)))
                             C22 = CInt(Fix((IRLeveles2 - 65536 * C32) / (2 ^ 8)))
@@ -146,6 +148,7 @@ Public Class NoiseGeneration
                 ElseIf filename = System.IO.Directory.GetCurrentDirectory() & "\Calibration_Tone_24B.wav" Then
                     For numb As Integer = 0 To SSSS.Length - 2
                         IRLeveles = CInt((Fix(SSSS(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                        If IRLeveles > 8388607 OrElse IRLeveles < -8388608 Then Throw New OverflowException()
                         If IRLeveles < 0 Then IRLeveles = CInt(16777216L - Math.Abs(IRLeveles))
                         C3 = CInt(Fix(IRLeveles / (2 ^ 16)))
                         C2 = CInt(Fix((IRLeveles - 65536 * C3) / (2 ^ 8)))
@@ -155,6 +158,7 @@ Public Class NoiseGeneration
                         .Write(CByte(C3)) ' Byte: 0 to 255
 
                         IRLeveles2 = CInt((Fix(TTTT(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                        If IRLeveles2 > 8388607 OrElse IRLeveles2 < -8388608 Then Throw New OverflowException()
                         If IRLeveles2 < 0 Then IRLeveles2 = CInt(16777216L - Math.Abs(IRLeveles2))
                         C32 = CInt(Fix(IRLeveles2 / (2 ^ 16)))
                         C22 = CInt(Fix((IRLeveles2 - 65536 * C32) / (2 ^ 8)))
@@ -169,11 +173,13 @@ Public Class NoiseGeneration
                     Directory.SetCurrentDirectory(PSYCHOACOUSTICS_Main.ApplicationRootDirectory)
                     For numb As Integer = 0 To SSSS.Length - 2
                         IRLeveles = CInt((Fix(SSSS(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                        If IRLeveles > 8388607 OrElse IRLeveles < -8388608 Then Throw New OverflowException()
                         If IRLeveles < 0 Then IRLeveles = CInt(16777216L - Math.Abs(IRLeveles))
                         C3 = CInt(Fix(IRLeveles / (2 ^ 16)))
                         C2 = CInt(Fix((IRLeveles - 65536 * C3) / (2 ^ 8)))
                         C1 = IRLeveles - (256 * C2) - (65536 * C3)
                         IRLeveles2 = CInt((Fix(TTTT(numb) * 8388606)))  ' word is being changed from 2^31 to 2^23
+                        If IRLeveles2 > 8388607 OrElse IRLeveles2 < -8388608 Then Throw New OverflowException()
                         If IRLeveles2 < 0 Then IRLeveles2 = CInt(16777216L - Math.Abs(IRLeveles2))
                         C32 = CInt(Fix(IRLeveles2 / (2 ^ 16)))
                         C22 = CInt(Fix((IRLeveles2 - 65536 * C32) / (2 ^ 8)))
