@@ -215,6 +215,7 @@ Public Class MainStartup
         ' Must run before SoundCardFinding, whose handling of more than one device depends on
         ' OSName.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
         ' SoundCardResolution has to be known before MinLevelForSine is derived from it below. A
         ' failed sound card check skips the calibration files and levels.
@@ -267,9 +268,9 @@ Public Class MainStartup
             ' sine lowered by MaxLevelForSine dB. For example, 100 dB gives 0.7071 × 10^-5 ≈
             ' 7.07e-6.
             MaxLevelForNoise = MaxLevelForSine - 12.0# : UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' The values derived above keep the floored level; only MaxLevelForSine itself takes
-            ' the rounded one. For example, 97.6 dB gives 97 for the derivations and 98 here.
-            MaxLevelForSine = Math.Round(olFunction.LevelCalc(MeasuredVoltage), 0)
+            ' This sets the maximum again from the same floored level, so it matches the values
+            ' derived above. For example, 97.6 dB gives 97.
+            MaxLevelForSine = Math.Floor(olFunction.LevelCalc(MeasuredVoltage))
         Else
             Application.Exit()
         End If
@@ -284,6 +285,7 @@ Public Class MainStartup
 
         ' Must run before SoundCardFinding, which branches on OSName.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
 
         PredefinedDPrimes(0) = "1.0" : PredefinedDPrimes(1) = "1.5" : PredefinedDPrimes(2) = "2.0" : PredefinedDPrimes(3) = "2.5" : PredefinedDPrimes(4) = "3.0"
@@ -352,7 +354,7 @@ Public Class MainStartup
 
             '   Set the UZeroDigital, MaxLevelForSine, MaxLevelForSine, MaxLevelForNoise parameters
             olFunction.CalcUZero()
-            ' Unlike POCZ, this path leaves MaxLevelForSine floored.
+            ' As in POCZ, MaxLevelForSine is floored.
             MaxLevelForSine = Math.Floor(LevelCalc(MeasuredVoltage))
             If SoundCardResolution = 24 Then
                 MinLevelForSine = MaxLevelForSine - 100.0# : MinLevelForSine_TRUE = MaxLevelForSine - 138.0#
