@@ -43,7 +43,8 @@ Public Class ResponseBox
         End If
 
         ' NumLock starts off; KeyboardButton_Click turns it on when keyboard mode is chosen.
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        End Using
         Me.Show()
         Dim AlertFun As New DalroLix
         AlertFun.Pause(500)
@@ -69,7 +70,8 @@ Public Class ResponseBox
         MainStartup.ModulationTrialToolStripMenuItem.Enabled = True
         Me.StopPressed = True
         MainStartup.SuccesfullyFinished = False
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        End Using
     End Sub
 
     ''' <summary>
@@ -110,6 +112,8 @@ Public Class ResponseBox
             End If
         End If
 
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
         SoundDevice = New DirectSound.Device
         SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
         Dim SignalBufferDesc As New DirectSound.BufferDescription
@@ -333,7 +337,11 @@ Public Class ResponseBox
         If Not Directory.Exists(MainStartup.Subject) Then Directory.CreateDirectory(MainStartup.Subject)
         Directory.SetCurrentDirectory(MainStartup.Subject)
         Dim Files() As FileInfo = New DirectoryInfo(Directory.GetCurrentDirectory).GetFiles(MainStartup.Subject + "_" + dzien + miesiac + Rok + "_*.out")
-        MainStartup.Nazwa = MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Files.Length + 1) + ".out"
+        Dim Number As Integer = Files.Length + 1
+        While File.Exists(MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Number) + ".out")
+            Number = Number + 1
+        End While
+        MainStartup.Nazwa = MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Number) + ".out"
 
         s = " using " & MainStartup.Method & " and " & MainStartup.Procedure & "  decision rule."
         Wyniki_do_pliku.Add("Frequency discrimination software run at " & Date.Now)
@@ -397,13 +405,15 @@ Public Class ResponseBox
     ''' </summary>
     Private Sub KeyboardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KeyboardButton.Click
         If Not My.Computer.Keyboard.NumLock = True Then
-            System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+            Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+            End Using
             KeyboardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
             MainStartup.KeyBoardActive = True
         Else
             If Not Flag Then
-                System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+                Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+                End Using
                 KeyboardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
                 MainStartup.KeyBoardActive = False
@@ -417,7 +427,8 @@ Public Class ResponseBox
     Private Sub KeyboardButton_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeyboardButton.KeyDown
         If MainStartup.KeyBoardActive Then
             If Not My.Computer.Keyboard.NumLock = True Then
-                System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+                Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+                End Using
             End If
             If e.KeyCode = Keys.NumPad1 Then Answer(1)
             If e.KeyCode = Keys.NumPad2 Then Answer(2)
