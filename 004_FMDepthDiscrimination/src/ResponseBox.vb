@@ -45,6 +45,7 @@ Public Class ResponseBox
         Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
         FM_DD_SignalGeneration.FM_DD_MakeSignal_Trapezoidal(MainStartup.SignalInterval)
 
+        If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
         SoundDevice = New DirectSound.Device
         SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
         Dim SignalBufferDesc As New DirectSound.BufferDescription
@@ -157,7 +158,11 @@ Public Class ResponseBox
 
         Dim Dzien As String = Date.Now.ToString("ddMMyy")
         Dim Files() As FileInfo = New DirectoryInfo(Directory.GetCurrentDirectory).GetFiles(MainStartup.Subject & "_" & Dzien & "_*.out")
-        MainStartup.Nazwa = MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Files.Length + 1) & ".out"
+        Dim Number As Integer = Files.Length + 1
+        While File.Exists(MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Number) & ".out")
+            Number = Number + 1
+        End While
+        MainStartup.Nazwa = MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Number) & ".out"
 
         Dim Wyniki As New List(Of String)
         Wyniki.Add("FM depth discrimination (psychometric function, " & MainStartup.Method & ") run at " & Date.Now)
