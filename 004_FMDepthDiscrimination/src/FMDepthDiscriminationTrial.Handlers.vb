@@ -25,7 +25,8 @@ Partial Public Class FMDepthDiscriminationTrial
         Dim numlock As String = "off"
         ' This runs on every click, before input validation, so it happens even when the start is
         ' rejected. Process.Start returns without waiting for the program to finish.
-        Process.Start(mixer, numlock)
+        Using NumLockProcess As Process = Process.Start(mixer, numlock)
+        End Using
 
 
         Dim MixerIsReady As Boolean
@@ -539,10 +540,10 @@ Partial Public Class FMDepthDiscriminationTrial
                 Convert.ToDouble("")
         End Select
 
-        ' Only the uppercase letters R and L pass. Any other ear value throws.
+        ' R and L pass in either case, as in InputDataValidation. Any other ear value throws.
         Select Case MainStartup.Ear
-                Case "r".ToUpper
-                Case "l".ToUpper
+                Case "r".ToUpper, "r"
+                Case "l".ToUpper, "l"
                 Case Else
                     Convert.ToDouble("")
         End Select
