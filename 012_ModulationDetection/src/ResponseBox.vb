@@ -69,7 +69,8 @@ Public Class ResponseBox
 
 
         ' NumLock starts off; KeyboardButton_Click turns it on when keyboard mode is chosen.
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        End Using
 
         ' The form is shown explicitly so the buttons are on screen before the first trial, which
         ' plays inside Load.
@@ -117,7 +118,8 @@ Public Class ResponseBox
         pauzeFun.Pause(5)
 
 
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        End Using
 
 
     End Sub
@@ -197,6 +199,8 @@ Public Class ResponseBox
         If MainStartup.SoundCardResolution = 16 Then
 
 
+            If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+            If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
             SoundDevice = New DirectSound.Device
             ' The cooperative level is set on this form's handle before the buffer is built, as
             ' DirectSound requires before playback.
@@ -236,6 +240,8 @@ Public Class ResponseBox
 
             Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
 
+            If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+            If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
             SoundDevice = New DirectSound.Device
             SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
 
@@ -892,6 +898,8 @@ Public Class ResponseBox
 
             If MainStartup.SoundCardResolution = 16 Then
 
+                If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+                If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
                 SoundDevice = New DirectSound.Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
 
@@ -927,6 +935,8 @@ Public Class ResponseBox
 
                 Me.Refresh()
 
+                If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+                If Not SoundDevice Is Nothing Then CType(SoundDevice, IDisposable).Dispose()
                 SoundDevice = New DirectSound.Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
 
@@ -1279,10 +1289,14 @@ Public Class ResponseBox
         previous = New IO.DirectoryInfo(Directory.GetCurrentDirectory)
 
         ' The run number is the count of the subject's existing files for the same day plus one,
-        ' so the first run is _1.out. File.WriteAllLines replaces any file of the same name.
+        ' so the first run is _1.out, raised past any name already in use.
         Files = previous.GetFiles(MainStartup.Subject + "_" + dzien + miesiac + Rok + "_*.out")
 
-        MainStartup.Nazwa = MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Files.Length + 1) + ".out"
+        Dim Number As Integer = Files.Length + 1
+        While File.Exists(MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Number) + ".out")
+            Number = Number + 1
+        End While
+        MainStartup.Nazwa = MainStartup.Subject + "_" + dzien + miesiac + Rok + "_" + Convert.ToString(Number) + ".out"
         s = " using " & MainStartup.Method & " and " & MainStartup.Procedure & "  decision rule."
         If MainStartup.ExperimentType = "FM_DL" Then
             Wyniki_do_pliku(0) = "Difference limens for frequency modulation software by TRW and DLN run at " & Date.Now
@@ -1537,7 +1551,8 @@ Public Class ResponseBox
             SetNumLock = MainStartup.TempDirectory & "\numlock.exe"
 
 
-            System.Diagnostics.Process.Start(SetNumLock, "on")
+            Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(SetNumLock, "on")
+            End Using
             KeyboardButton.ForeColor = Color.Green
 
             KeyboardButtonPressed = True
@@ -1550,7 +1565,8 @@ Public Class ResponseBox
 
                 SetNumLock = MainStartup.TempDirectory & "\numlock.exe"
 
-                System.Diagnostics.Process.Start(SetNumLock, "off")
+                Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(SetNumLock, "off")
+                End Using
                 KeyboardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
                 MainStartup.KeyBoardActive = False
@@ -1572,7 +1588,8 @@ Public Class ResponseBox
             If Not My.Computer.Keyboard.NumLock = True Then
                 Dim SetNumLock As String
                 SetNumLock = MainStartup.TempDirectory & "\numlock.exe"
-                System.Diagnostics.Process.Start(SetNumLock, "on")
+                Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(SetNumLock, "on")
+                End Using
 
 
             End If
