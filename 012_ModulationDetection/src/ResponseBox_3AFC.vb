@@ -86,7 +86,8 @@ Public Class ResponseBox_3AFC
       Dim OL As DalroLix
       ' NumLock is turned off at start, so the run begins in mouse mode.
       Dim Appname As String = TempDirectory & "\numlock.exe"
-      Process.Start(Appname, "off")
+      Using NumLockProcess As Process = Process.Start(Appname, "off")
+      End Using
       ' The form must be visible and own a handle before FiveInitials creates the sound device on
       ' it.
       Me.Show()
@@ -129,7 +130,8 @@ Public Class ResponseBox_3AFC
 
       OL.pause(5)
       Dim Appname As String = TempDirectory & "\numlock.exe"
-      Process.Start(Appname, "off")
+      Using NumLockProcess As Process = Process.Start(Appname, "off")
+      End Using
 
    End Sub
 
@@ -182,6 +184,8 @@ Public Class ResponseBox_3AFC
 
          ' The file is read when the SecondaryBuffer is constructed, so device and buffer are
          ' rebuilt for every trial. SetCooperativeLevel needs this form's Handle.
+         If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+         SoundDevice.Dispose()
          SoundDevice = New Device
          SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
 
@@ -205,6 +209,8 @@ Public Class ResponseBox_3AFC
 
       If SoundCardResolution = 24 Then
          Directory.SetCurrentDirectory(ApplicationRootDirectory)
+         If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+         SoundDevice.Dispose()
          SoundDevice = New Device
          SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
          Dim bufferDescription1 As BufferDescription = New BufferDescription
@@ -742,6 +748,8 @@ Public Class ResponseBox_3AFC
 
          If SoundCardResolution = 16 Then
 
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+            SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
 
@@ -769,6 +777,8 @@ Public Class ResponseBox_3AFC
          If SoundCardResolution = 24 Then
             Directory.SetCurrentDirectory(ApplicationRootDirectory)
             Me.Refresh()
+            If Not (SignalBuffer Is Nothing) Then SignalBuffer.Dispose()
+            SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Handle, CooperativeLevel.Priority)
             Dim bufferDescription1 As BufferDescription = New BufferDescription
@@ -937,14 +947,16 @@ Public Class ResponseBox_3AFC
 
       If My.Computer.Keyboard.NumLock = False Then
          Start = TempDirectory & "\numlock.exe"
-         Process.Start(Start, "on")
+         Using NumLockProcess As Process = Process.Start(Start, "on")
+         End Using
          KeyboardButton.ForeColor = Color.Green
          KeyboardButtonPressed = True
          MainStartup.KeyBoardActive = True
       Else
          If Flag = False Then
             Start = TempDirectory & "\numlock.exe"
-            Process.Start(Start, "off")
+            Using NumLockProcess As Process = Process.Start(Start, "off")
+            End Using
             KeyboardButton.ForeColor = Color.Black
             KeyboardButtonPressed = False
             MainStartup.KeyBoardActive = False
@@ -965,7 +977,8 @@ Public Class ResponseBox_3AFC
          ' switched back on here if it was turned off.
          If My.Computer.Keyboard.NumLock = False Then
             Dim Start As String = TempDirectory & "\numlock.exe"
-            Process.Start(Start, "on")
+            Using NumLockProcess As Process = Process.Start(Start, "on")
+            End Using
          End If
 
          If (e.KeyCode = Keys.NumPad1) Then
@@ -978,6 +991,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
             ' Uses the same InitialPairs count as the mouse handlers, so mouse and numpad answers
             ' can be mixed within a run.
             MainStartup.InitialPairs = MainStartup.InitialPairs - 1
@@ -1021,6 +1035,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
 
             If MainStartup.SignalInterval = 2 Then
                For j = 1 To 3
@@ -1059,6 +1074,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
 
             If MainStartup.SignalInterval = 3 Then
                For j = 1 To 3
