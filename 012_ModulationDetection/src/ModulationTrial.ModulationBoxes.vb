@@ -264,8 +264,8 @@ Handles QuitBackButton.Click
         End If
 
         Select Case MainStartup.Ear
-            ' Only "R" and "L" pass this check.
-            Case "r".ToUpper, "l".ToUpper
+            ' R and L pass this check in either case, as in InputDataValidation.
+            Case "r".ToUpper, "l".ToUpper, "r", "l"
             Case Else
                 Convert.ToDouble("")
         End Select
