@@ -24,11 +24,10 @@ Public Class FM_DD_SignalGeneration
         NrOfPeriods = System.Math.Round(System.Math.Round(MainStartup.SignalDuration * MainStartup.FMModulationRate, 0) + 2)
         ' Phase0 is added only to the first segment of each period.
         Phase0 = 0
-        ' The buffer is sized from FMModulationRate but filled up to NrOfPeriods * j1, which
-        ' depends only on the transition and steady durations. 2 * transition + 2 * steady ms
-        ' should equal one modulation period. If it is longer, writes run past the 200-sample
-        ' margin; if it is shorter, the tail stays zero.
-        ModulatorLength = System.Math.Round((System.Math.Round(NrOfPeriods * (1 / MainStartup.FMModulationRate) * MainStartup.SamplingRate, 0)) + 200)
+        ' The buffer holds NrOfPeriods whole periods of j1 samples, the rounded segment lengths
+        ' filled below (two half transitions, two steady parts and a full transition), plus a
+        ' 200-sample margin.
+        ModulatorLength = NrOfPeriods * (2 * System.Math.Round(0.5 * (MainStartup.FMTransitionDuration / 1000) * MainStartup.SamplingRate) + 2 * System.Math.Round(MainStartup.FMSteadyStateDuration * MainStartup.SamplingRate / 1000) + System.Math.Round((MainStartup.FMTransitionDuration / 1000) * MainStartup.SamplingRate)) + 200
 
         ' This array and FMTrapezoidalModulation are reallocated on every call, so a caller must
         ' copy what it needs before calling again.
