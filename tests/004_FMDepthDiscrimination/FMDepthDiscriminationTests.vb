@@ -118,6 +118,28 @@ Namespace FMDepthDiscriminationTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A run with the ear typed in lower case, which the ear box and validation accept, ends in the
+        ''' results window and the set-up form again.</summary>
+        <Fact>
+        Public Sub RunWithLowerCaseEarEndsInTheResultsAndTheSetup()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Rob")
+                    form.EarTextBox.Text = "r"
+                    form.StartButton.PerformClick()
+                    Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                    For pair As Integer = 1 To 30
+                        Assert.True(WaitFor(Function() box.ResponseButton1.Enabled))
+                        If Main().SignalInterval = 1 Then box.ResponseButton1.PerformClick() Else box.ResponseButton2.PerformClick()
+                    Next
+                    Dim results = Application.OpenForms.OfType(Of FinalRes)().Single()
+                    Assert.True(File.Exists(Path.Combine(AppRoot, "Out_Data", "Rob", Main().Nazwa)))
+                    results.Button1.PerformClick()
+                    Assert.True(form.Enabled)
+                    Assert.Equal("r", form.EarTextBox.Text)
+                End Sub)
+        End Sub
+
         <Fact>
         Public Sub QuitBackShowsTheMenuWhoseLabelReopensTheSetup()
             Run(Sub()
