@@ -167,6 +167,21 @@ Namespace ModulationDetectionTests
             Assert.Contains("Stimulus duration ................... = 300 ms", out)
         End Sub
 
+        ''' <summary>A run with the ear typed in lower case, which the ear box and validation accept, opens its
+        ''' response box, writes its results and returns to the set-up form.</summary>
+        <Fact>
+        Public Sub RunWithLowerCaseEarWritesResultsAndCloseReturns()
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       EnterAM(form, "NNear")
+                       form.EarTextBox.Text = "l"
+                       form.StartButton.PerformClick()
+                       Answer().Button1.PerformClick()
+                       Assert.True(form.Visible AndAlso form.Enabled)
+                   End Sub)
+            Assert.Single(Directory.GetFiles(Path.Combine(Root, "OUT_data", "NNear"), "NNear_*_1.out"))
+        End Sub
+
         ''' <summary>The noise-band carrier's centre-frequency and bandwidth boxes are not covered by the Method box, and
         ''' a run plays the band typed into them.</summary>
         <Fact>
