@@ -298,7 +298,7 @@ Public Class FreqSelMain
         ApplicationRootDirectory = Directory.GetCurrentDirectory()
         '
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Microsoft.VisualBasic.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Microsoft.VisualBasic.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
                 TempDirectorySignals = "C:\Users\zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\FreqSel\FreqSel\bin\Debug\Freq_Sel"
             Else
@@ -306,7 +306,7 @@ Public Class FreqSelMain
                 TempDirectorySignals = "C:\Users\Public\PSYCHO\Freq_Sel"
             End If
         Else
-            If Microsoft.VisualBasic.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Microsoft.VisualBasic.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_LORRATO\Psychoacoustics\PSYCHOACOUSTICS\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -320,6 +320,7 @@ Public Class FreqSelMain
         '
         '
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         '
         DalroLix.TurnOffSystemSounds()
         '
@@ -508,8 +509,8 @@ Public Class FreqSelMain
                 SystemMixer = System.Environment.GetFolderPath(Environment.SpecialFolder.System) & "\sndvol.exe"
         End Select
 
-        ' Close and Application.Exit below do not stop the caller. Control returns to POCZ and the
-        ' sound card search still runs.
+        ' Close and Application.Exit below do not stop the caller. Control returns to POCZ, which
+        ' sees the empty OSName and stops before the sound card search.
         If OSName <> "WIN-VISTA" And OSName <> "WIN7" And OSName <> "WINXP" And OSName <> "WIN2000" And OSName <> "WIN8.1" _
             And OSName <> "WINDOWS 8" And OSName <> "WINDOWS 10" And OSName <> "WINDOWS 11" Then
 
