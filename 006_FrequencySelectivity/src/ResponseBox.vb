@@ -74,7 +74,8 @@ Public Class ResponseBox
         End If
         Dim NumerLock As String = FreqSelMain.TempDirectory + "\numlock.exe"
         ' NumLock starts off, so keyboard mode stays disabled until KeyboardButton is clicked.
-        System.Diagnostics.Process.Start(NumerLock, "off")
+        Using Numlock As Process = System.Diagnostics.Process.Start(NumerLock, "off")
+        End Using
         CalrelinF2.pause(100)
         ' The first trial plays inside this Load handler and blocks until it ends, so the form is
         ' shown explicitly first.
@@ -104,7 +105,8 @@ Public Class ResponseBox
         FreqSelMain.SuccesfullyFinished = False
         DalroLixF.pause(5)
         Dim NumerLock As String = FreqSelMain.TempDirectory + "\numlock.exe"
-        System.Diagnostics.Process.Start(NumerLock, "off")
+        Using Numlock As Process = System.Diagnostics.Process.Start(NumerLock, "off")
+        End Using
         PattersonMethodTrial.Show()
         PattersonMethodTrial.Refresh()
         PattersonMethodTrial.Enabled = True
@@ -742,8 +744,13 @@ Public Class ResponseBox
         TodaysFiles = SubjectDirectory.GetFiles(FreqSelMain.Subject + "_" + DayStr + MonthStr + YearStr + "_*.out")
         Console.WriteLine(FreqSelMain.NotchedNoiseMethod.NoiseLevelSpecificationComboBox.SelectedIndex)
         ' Reports are numbered per subject and day. With two files matching Subject_DDMMYY_*.out
-        ' already present, the new name ends in _3.out.
-        FreqSelMain.Nazwa = FreqSelMain.Subject + "_" + DayStr + MonthStr + YearStr + "_" + Convert.ToString(TodaysFiles.Length + 1) + ".out"
+        ' already present, the new name ends in _3.out; a number already in use is passed over,
+        ' so no earlier report is replaced.
+        Dim Number As Integer = TodaysFiles.Length + 1
+        While System.IO.File.Exists(FreqSelMain.Subject + "_" + DayStr + MonthStr + YearStr + "_" + Convert.ToString(Number) + ".out")
+            Number = Number + 1
+        End While
+        FreqSelMain.Nazwa = FreqSelMain.Subject + "_" + DayStr + MonthStr + YearStr + "_" + Convert.ToString(Number) + ".out"
         MethodDescription = " using " + FreqSelMain.Method + " and " + FreqSelMain.Procedure + "  decision rule."
         Lines(0) = "Notched Noise software by JRD and LORRATO run at " & DateTime.Now
         Lines(1) = "Threshold  determination for a sinewave presented in a notched noise" + MethodDescription
@@ -820,7 +827,8 @@ Public Class ResponseBox
         ' NumLock may not have changed yet when this handler returns.
         If My.Computer.Keyboard.NumLock = False Then
             Dim NumerLockOn As String = FreqSelMain.TempDirectory + "\numlock.exe"
-            System.Diagnostics.Process.Start(NumerLockOn, "on")
+            Using Numlock As Process = System.Diagnostics.Process.Start(NumerLockOn, "on")
+            End Using
             KeyboardButton.ForeColor = System.Drawing.Color.Green
             KeyboardButtonPressed = True
             KeyboardActive = True
@@ -829,7 +837,8 @@ Public Class ResponseBox
             ' NumLock already on, leaves keyboard mode unchanged.
             If Flag = False Then
                 Dim NumerLockOff As String = FreqSelMain.TempDirectory + "\numlock.exe"
-                System.Diagnostics.Process.Start(NumerLockOff, "off")
+                Using Numlock As Process = System.Diagnostics.Process.Start(NumerLockOff, "off")
+                End Using
                 KeyboardButton.ForeColor = System.Drawing.Color.Black
                 KeyboardButtonPressed = False
                 KeyboardActive = False
@@ -851,7 +860,8 @@ Public Class ResponseBox
             ' was off.
             If My.Computer.Keyboard.NumLock = False Then
                 Dim NumerLock As String = FreqSelMain.TempDirectory + "\numlock.exe"
-                System.Diagnostics.Process.Start(NumerLock, "on")
+                Using Numlock As Process = System.Diagnostics.Process.Start(NumerLock, "on")
+                End Using
             End If
 
             If e.KeyCode = Keys.NumPad1 Then
