@@ -79,7 +79,8 @@ Public Class ResponseBox_3AFC
         NumlockDirectory = FreqSelMain.TempDirectory & "\numlock.exe"
         ' NumLock starts off, so the keypad gives no responses until the Keyboard button turns
         ' keyboard mode on. Process.Start throws if numlock.exe is missing from TempDirectory.
-        Process.Start(NumlockDirectory, "off")
+        Using Numlock As Process = Process.Start(NumlockDirectory, "off")
+        End Using
         Page.pause(100)
 
         ' Load runs before the form is first shown. FiveInitials plays and polls synchronously, so
@@ -114,7 +115,8 @@ Public Class ResponseBox_3AFC
         Strona.pause(5)
         Dim NumlockDirectory As String
         NumlockDirectory = FreqSelMain.TempDirectory & "\numlock.exe"
-        Process.Start(NumlockDirectory, "off")
+        Using Numlock As Process = Process.Start(NumlockDirectory, "off")
+        End Using
         PattersonMethodTrial.Show()
         PattersonMethodTrial.Refresh()
         PattersonMethodTrial.Enabled = True
@@ -753,7 +755,8 @@ Public Class ResponseBox_3AFC
         If My.Computer.Keyboard.NumLock = False Then
             Dim NumlockDirectory As String
             NumlockDirectory = FreqSelMain.TempDirectory & "\numlock.exe"
-            Process.Start(NumlockDirectory, "on")
+            Using Numlock As Process = Process.Start(NumlockDirectory, "on")
+            End Using
             KeyboardButton.ForeColor = System.Drawing.Color.Green
             KeyboardButtonPressed = True
             KeyboardActive = True
@@ -763,7 +766,8 @@ Public Class ResponseBox_3AFC
             If Flag = False Then
                 Dim NumlockDirectory As String
                 NumlockDirectory = FreqSelMain.TempDirectory & "\numlock.exe"
-                Process.Start(NumlockDirectory, "off")
+                Using Numlock As Process = Process.Start(NumlockDirectory, "off")
+                End Using
                 KeyboardButton.ForeColor = System.Drawing.Color.Black
                 KeyboardButtonPressed = False
                 KeyboardActive = False
@@ -787,7 +791,8 @@ Public Class ResponseBox_3AFC
             If My.Computer.Keyboard.NumLock = False Then
                 Dim NumlockDirectory As String
                 NumlockDirectory = FreqSelMain.TempDirectory & "\numlock.exe"
-                Process.Start(NumlockDirectory, "on")
+                Using Numlock As Process = Process.Start(NumlockDirectory, "on")
+                End Using
             End If
 
             If e.KeyCode = Keys.NumPad1 Then
