@@ -35,7 +35,8 @@ Public Class FinalRes
         PattersonMethodTrial.StartButton.Enabled = True
         PattersonMethodTrial.StartButton.Visible = True
         Dim strstr As String = FreqSelMain.TempDirectory + "\numlock.exe"
-        Process.Start(strstr, "off")
+        Using Numlock As Process = Process.Start(strstr, "off")
+        End Using
 
     End Sub
 End Class
