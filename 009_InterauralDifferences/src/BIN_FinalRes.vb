@@ -229,7 +229,8 @@ Public Class BIN_FinalRes
         Dim prog As String = InitialChoiceIA.TempDirectory + "\numlock.exe"
         ' Process.Start throws if numlock.exe is not in TempDirectory, and the main window then is
         ' not restored.
-        Process.Start(prog, "off")
+        Using Numlock As Process = Process.Start(prog, "off")
+        End Using
 
         ' Shows the values from the last run in the main window's fields, so the next run starts
         ' from them.
