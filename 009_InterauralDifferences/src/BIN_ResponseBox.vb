@@ -64,7 +64,8 @@ Public Class BIN_ResponseBox
         path = InitialChoiceIA.TempDirectory & "\numlock.exe"
         ' numlock.exe is started with "off" on every load, so keypad mode begins switched off
         ' until KeyBoardButton_Click turns it on.
-        Process.Start(path, "off")
+        Using Numlock As Process = Process.Start(path, "off")
+        End Using
 
         ' Clears turnpoint markers left on BIN_MAIN by an earlier run before the first trial.
         IADiffGreenSliderOff()
@@ -73,7 +74,8 @@ Public Class BIN_ResponseBox
     Private Sub BreakButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BreakButton.Click
         Dim path As String
         path = InitialChoiceIA.TempDirectory & "\numlock.exe"
-        Process.Start(path, "off")
+        Using Numlock As Process = Process.Start(path, "off")
+        End Using
         BIN_NoiseGeneration.GetRandomArray(InitialChoiceIA.SamplingRate, BIN_MAIN.sig_dur_TFS_LF)
         InitialChoiceIA.KeyBoardActive = False
         KeyboardButtonPressed = False
@@ -906,7 +908,8 @@ Public Class BIN_ResponseBox
             ResponseButton2.Enabled = False
             Dim path As String
             path = InitialChoiceIA.TempDirectory & "\numlock.exe"
-            Process.Start(path, "off")
+            Using Numlock As Process = Process.Start(path, "off")
+            End Using
             InitialChoiceIA.KeyBoardActive = False
             KeyboardButtonPressed = False
             BIN_MAIN.OverTextBox.Visible = False
@@ -924,14 +927,16 @@ Public Class BIN_ResponseBox
         Dim path, path1 As String
         If My.Computer.Keyboard.NumLock = False Then
             path = InitialChoiceIA.TempDirectory & "\numlock.exe"
-            Process.Start(path, "on")
+            Using Numlock As Process = Process.Start(path, "on")
+            End Using
             KeyBoardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
             InitialChoiceIA.KeyBoardActive = True
         Else
             If Flag = False Then
                 path1 = InitialChoiceIA.TempDirectory & "\numlock.exe"
-                Process.Start(path1, "off")
+                Using Numlock As Process = Process.Start(path1, "off")
+                End Using
                 KeyBoardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
                 InitialChoiceIA.KeyBoardActive = False
@@ -947,7 +952,8 @@ Public Class BIN_ResponseBox
             Dim path As String
             If My.Computer.Keyboard.NumLock = False Then
                 path = InitialChoiceIA.TempDirectory & "\numlock.exe"
-                Process.Start(path, "on")
+                Using Numlock As Process = Process.Start(path, "on")
+                End Using
             End If
             BIN_NoiseGeneration.GetRandomArray(InitialChoiceIA.SamplingRate, BIN_MAIN.sig_dur_TFS_LF)
             If e.KeyCode = Keys.NumPad1 Then 'PIERWSZA
