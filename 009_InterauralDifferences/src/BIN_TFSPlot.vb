@@ -18,7 +18,8 @@ Public Class BIN_TFSPlot
     ''' Returns to BIN_MAIN, refilled from the stored settings, as the result window's Back does.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackToTFS1Button.Click
-        Process.Start(InitialChoiceIA.TempDirectory + "\numlock.exe", "off")
+        Using Numlock As Process = Process.Start(InitialChoiceIA.TempDirectory + "\numlock.exe", "off")
+        End Using
         BIN_MAIN.ToneFrequencyTextBox.Text = Convert.ToString(BIN_MAIN.ToneFrequency)
         BIN_MAIN.SubjectTextBox.Text = Convert.ToString(BIN_MAIN.Subject)
         BIN_MAIN.SignalLevelInLeftEarTextBox.Text = Convert.ToString(BIN_MAIN.SignalLevelInLeftEar)
@@ -218,6 +219,9 @@ Public Class BIN_TFSPlot
         ' be showing and not covered. TopMost on the form keeps it in front.
         g2.CopyFromScreen(CInt(Me.Location.X * BIN_MAIN.sclX), CInt(Me.Location.Y * BIN_MAIN.sclY), 0, 0, bmp.Size, CopyPixelOperation.SourceCopy)
         bmp.Save(BIN_FinalRes.JPEG_Name.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg) ' GDI+ under Mono takes no "\" in a path
+        g2.Dispose()
+        bmp.Dispose()
+        g1.Dispose()
 
     End Sub
     ''' <summary>
