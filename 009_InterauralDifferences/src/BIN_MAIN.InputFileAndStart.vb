@@ -326,10 +326,10 @@ Partial Public Class BIN_MAIN
             ' Subject is used unchanged as both folder and file name.
             FileNameText = Subject + ".in"
 
-            ' Saving under an example subject name is refused. DataHasBeenSaved stays False, which
-            ' stops StartButton_Click from going on.
-            If FileNameText = "ExampleILDsin.in" Or FileNameText = "ExampleILDBN.in" Or FileNameText = "ExampleILDNB.in" Or _
-               FileNameText = "ExampleITDsin.in" Or FileNameText = "ExampleITDBN.in" Or FileNameText = "ExampleITDNB.in" Then
+            ' Saving under an example subject name, in any letter case, is refused. DataHasBeenSaved
+            ' stays False, which stops StartButton_Click from going on.
+            If FileNameText.ToUpperInvariant = "EXAMPLEILDSIN.IN" Or FileNameText.ToUpperInvariant = "EXAMPLEILDBN.IN" Or FileNameText.ToUpperInvariant = "EXAMPLEILDNB.IN" Or _
+               FileNameText.ToUpperInvariant = "EXAMPLEITDSIN.IN" Or FileNameText.ToUpperInvariant = "EXAMPLEITDBN.IN" Or FileNameText.ToUpperInvariant = "EXAMPLEITDNB.IN" Then
                 MsgBox("File " + FileNameText + " is protected, ReadOnly file." + vbCrLf + _
                        "Choose any other name for subject to run experiment.")
                 InitialChoiceIA.DataHasBeenSaved = False
