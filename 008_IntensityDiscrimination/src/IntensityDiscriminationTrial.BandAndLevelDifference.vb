@@ -271,8 +271,9 @@ Partial Public Class IntensityDiscriminationTrial
             NBGroupBox.Visible = False : SignalFrequencyTextBox.Enabled = True : NumberOfComponentsTextBox.Enabled = True : FrequencyRovingTextBox.Enabled = True
         End If
         Select Case MainStartup.Ear
-            ' Ear must be exactly "R" or "L" in upper case, otherwise the restore throws.
-            Case "r".ToUpper, "l".ToUpper
+            ' R and L pass in either case, as the ear box and validation take them; anything
+            ' else throws.
+            Case "r".ToUpper, "l".ToUpper, "r", "l"
             Case Else : Convert.ToDouble("")
         End Select
     End Sub
