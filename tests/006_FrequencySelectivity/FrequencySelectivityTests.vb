@@ -177,6 +177,28 @@ Namespace FrequencySelectivityTests
                    End Sub)
         End Sub
 
+        ''' <summary>The report of a run takes the next number of the subject's day that no file holds: with _2.out
+        ''' left after _1.out was removed, it is _3.out, and the earlier _2.out stays.</summary>
+        <Fact>
+        Public Sub ReportPassesOverANumberInUse()
+            Dim folder = Path.Combine(UI.Suite, "Freq_Sel", "NotchedNoise", "NNnumber")
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            Directory.CreateDirectory(folder)
+            Dim day = Now.ToString("ddMMyy")
+            Dim earlier = Path.Combine(folder, "NNnumber_" & day & "_2.out")
+            File.WriteAllText(earlier, "earlier")
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       EnterRun(form, "NNnumber")
+                       FreqSelMain.TotalNofTurnpoints = 8
+                       ReDim FreqSelMain.Turnpoints(8)
+                       Global.Frequency_Selectivity.My.MyProject.Forms.ResponseBox.SaveResults()
+                       Assert.Equal("NNnumber_" & day & "_3.out", FreqSelMain.Nazwa)
+                   End Sub)
+            Assert.Equal("earlier", File.ReadAllText(earlier))
+            Assert.True(File.Exists(Path.Combine(folder, "NNnumber_" & day & "_3.out")))
+        End Sub
+
         ''' <summary>FinalCalculation averages the last 8 of 10 turnpoints and of 12, and the last 6 of 8.</summary>
         <Fact>
         Public Sub FinalCalculationOmitsTheFirstTwoOrFour()
