@@ -171,6 +171,22 @@ Namespace IntensityDiscriminationTests
             Assert.Contains(File.ReadAllLines(results(0)), Function(l) l.StartsWith("Threshold (geometric mean of last 6 turnpoints)"))
         End Sub
 
+        ''' <summary>A lower-case ear, which the ear box and the validation take, starts a run: the response box
+        ''' restores the setup form from it as it opens, and the first trial is played.</summary>
+        <Fact>
+        Public Sub RunStartsWithALowerCaseEar()
+            Run(Sub()
+                    Dim form = Setup()
+                    FillSine(form, "Tom")
+                    form.EarTextBox.Text = "l"
+                    form.StartButton.PerformClick()
+                    Dim box = Application.OpenForms.OfType(Of ResponseBox)().Single()
+                    Assert.NotNull(box.SignalBuffer)
+                    Assert.Equal("l", form.EarTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>The noise example in 3 AFC, answered on the numeric keypad by a listener who hears
         ''' differences above 2 dB.</summary>
         <Fact>
