@@ -207,6 +207,7 @@ Public Class MASK
         ' decimal separator.
         Call DalroLix.DecimalPointShapeChange()
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         Call DalroLix.TurnOffSystemSounds()
         ' Without a usable card, none of the calibration, mixer or level steps run.
         If SoundCardFinding() = True Then 'we got here the sound card name and secret code
