@@ -145,7 +145,7 @@ Public Class GetMixerReady
             NNGG(24).Gain = MyMixerObject.GetOutAnyVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, &H50030003)
             NNGG(25).Gain = MyMixerObject.GetOutAnyVolume(MixerNumber, MIXERLINE_COMPONENTTYPE_SRC_WAVEOUT, &H50030004)
 
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(MixerNumber)
 
         End If
 
@@ -175,7 +175,7 @@ Public Class GetMixerReady
                 End If
             Next
             Debug.WriteLine("--------------------------------------------------------------")
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(MixerNumber)
         End If
     End Sub
 
@@ -210,7 +210,7 @@ Public Class GetMixerReady
                     ' MIXERCONTROL instead of the previous entry's.
                     Dim MyMixControl34 As New MixerControl.MIXERCONTROL, ControlValue As Integer
                     MixerControl.GetVolumeControl(MixerNumber, NNGG(I).Value, &H20010002, MyMixControl34, ControlValue)
-                    MixerControl.SetVolumeControl(MixerNumber, MyMixControl34, 0)
+                    MixerControl.SetVolumeControl(MixerNumber, MyMixControl34, 1)
 
                 End If
             Next
