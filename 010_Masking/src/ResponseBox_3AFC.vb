@@ -49,7 +49,8 @@ Public Class ResponseBox_3AFC
         FilePath = MASK.TempDirectory & "\numlock.exe"
         ' The helper is started without waiting for it. It switches NumLock off so keyboard mode
         ' begins off, matching KeyboardButtonPressed False.
-        Process.Start(FilePath, "off")
+        Using NumLockProcess As Process = Process.Start(FilePath, "off")
+        End Using
 
         OvermodulationButton.Visible = False
 
@@ -94,7 +95,8 @@ Public Class ResponseBox_3AFC
         FilePath = MASK.TempDirectory & "\numlock.exe"
         ' NumLock is turned off and keyboard mode is cleared, so the next measurement starts with
         ' mouse input.
-        Process.Start(FilePath, "off")
+        Using NumLockProcess As Process = Process.Start(FilePath, "off")
+        End Using
         KeyboardButton.Enabled = False
         KeyboardButtonPressed = False
     End Sub
@@ -1369,7 +1371,8 @@ Public Class ResponseBox_3AFC
             FilePath = MASK.TempDirectory & "\numlock.exe"
             ' Process.Start returns without waiting, so NumLock can change after this handler has
             ' finished.
-            Process.Start(FilePath, "on")
+            Using NumLockProcess As Process = Process.Start(FilePath, "on")
+            End Using
             KeyboardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
             MASK.KeyBoardActive = True
@@ -1377,7 +1380,8 @@ Public Class ResponseBox_3AFC
             If Flag = False Then
                 Dim FilePath As String
                 FilePath = MASK.TempDirectory & "\numlock.exe"
-                Process.Start(FilePath, "off")
+                Using NumLockProcess As Process = Process.Start(FilePath, "off")
+                End Using
 
                 KeyboardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
@@ -1401,7 +1405,8 @@ Public Class ResponseBox_3AFC
             If My.Computer.Keyboard.NumLock = False Then
                 Dim FilePath As String
                 FilePath = MASK.TempDirectory & "\numlock.exe"
-                Process.Start(FilePath, "on")
+                Using NumLockProcess As Process = Process.Start(FilePath, "on")
+                End Using
             End If
             'Except simbols on numpad 
             If e.KeyCode = Keys.NumPad1 Then
@@ -1411,6 +1416,7 @@ Public Class ResponseBox_3AFC
                 MASK.Response = 1
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 MASK.InitialPairs = MASK.InitialPairs - 1
 
                 GUIDelay = 50
@@ -1449,6 +1455,7 @@ Public Class ResponseBox_3AFC
                 MASK.Response = 2
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 If MASK.SignalInterval = 2 Then
                     For i = 1 To 3
                         DalroLixObject.pause(GUIDelay)
@@ -1484,6 +1491,7 @@ Public Class ResponseBox_3AFC
                 MASK.Response = 3
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 If MASK.SignalInterval = 3 Then
                     For i = 1 To 3
                         DalroLixObject.pause(GUIDelay)
