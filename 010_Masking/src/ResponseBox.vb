@@ -30,7 +30,8 @@ Public Class ResponseBox
         ' Windows reports NumPad1 and NumPad2 key codes only while NumLock is on. With NumLock
         ' off, keypad answers are impossible until keypad mode is switched on. Process.Start does
         ' not wait for numlock.exe to finish.
-        Process.Start(MaskProgDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As Process = Process.Start(MaskProgDirectory & "\numlock.exe", "off")
+        End Using
 
         OvermodulationButton.Visible = False
 
@@ -83,7 +84,8 @@ Public Class ResponseBox
 
         If My.Computer.Keyboard.NumLock = True Then
             msg = MASK.TempDirectory
-            Process.Start(msg & "\numlock.exe", "off")
+            Using NumLockProcess As Process = Process.Start(msg & "\numlock.exe", "off")
+            End Using
         End If
 
         KeyboardButton.Enabled = False
@@ -1205,7 +1207,8 @@ no_signal_generation:
         ' old state.
         If My.Computer.Keyboard.NumLock = False Then
             msg = MASK.TempDirectory
-            Process.Start(msg & "\numlock.exe", "on")
+            Using NumLockProcess As Process = Process.Start(msg & "\numlock.exe", "on")
+            End Using
 
             KeyboardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
@@ -1214,7 +1217,8 @@ no_signal_generation:
             If Flag = False Then
 
                 msg = MASK.TempDirectory
-                Process.Start(msg & "\numlock.exe", "off")
+                Using NumLockProcess As Process = Process.Start(msg & "\numlock.exe", "off")
+                End Using
                 KeyboardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
                 MASK.KeyBoardActive = False
@@ -1240,7 +1244,8 @@ no_signal_generation:
 
             If My.Computer.Keyboard.NumLock = False Then
                 msg = MASK.TempDirectory
-                Process.Start(msg & "\numlock.exe", "on")
+                Using NumLockProcess As Process = Process.Start(msg & "\numlock.exe", "on")
+                End Using
             End If
 
             KeyboardButton.ForeColor = Color.Green
