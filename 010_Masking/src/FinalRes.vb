@@ -50,7 +50,8 @@ Public Class FinalRes
         Trial.StartButton.Enabled = True
         Trial.StartButton.Visible = True
         Dim strstr As String = MASK.TempDirectory + "\numlock.exe"
-        Process.Start(strstr, "off")
+        Using NumLockProcess As Process = Process.Start(strstr, "off")
+        End Using
 
     End Sub
 End Class
