@@ -444,8 +444,8 @@ Partial Public Class Trial
             'Writing data in file
             InputDataFileName = MASK.Subject & ".in"
 
-            ' This comparison is exact and case-sensitive.
-            If InputDataFileName = "MASKExample.in" Then
+            ' The comparison ignores letter case, so "MASKExample.in" in any casing is refused.
+            If String.Equals(InputDataFileName, "MASKExample.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & InputDataFileName & " is protected, ReadOnly file." & vbCrLf &
                    "Choose any other name for subject to run experiment.")
                 ' Leaving this False stops StartButton_Click from opening a response box.
@@ -577,9 +577,8 @@ Partial Public Class Trial
 
             Str4 = MASK.Ear
             Select Case Str4
-                ' "r".ToUpper and "l".ToUpper give "R" and "L", so a loaded file must use an
-                ' upper-case ear letter. InputDataValidation also accepts lower case.
-                Case "r".ToUpper, "l".ToUpper
+                ' R and L pass here in either case, as in InputDataValidation.
+                Case "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else
                     Convert.ToDouble("")
             End Select
