@@ -277,6 +277,7 @@ Public Class MainStartup
         DalroLix.DecimalPointShapeChange()
         ' Must run before SoundCardFinding, whose multi-device branches depend on OSName.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
         ' Without a usable card none of the set-up below runs and the application exits.
         If SoundCardFinding() = True Then
@@ -467,7 +468,8 @@ Public Class MainStartup
         End Select
         If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' OSName keeps its previous value when no case matched, so an unlisted system ends up
-        ' here. Close and Exit do not leave this method early, and the caller continues.
+        ' here. Close and Exit do not leave this method early; the caller sees the empty OSName
+        ' and stops.
         If Not OSName = "WIN-VISTA" And Not OSName = "WIN7" And Not OSName = "WINXP" And Not OSName = "WIN2000" And Not OSName = "WINDOWS 8" And Not OSName = "WIN8.1" And Not OSName = "WINDOWS 10" And Not OSName = "WINDOWS 11" Then
             Dim ProductName_AndVersion As String = Me.ProductName + " software, version  " + Me.ProductVersion
             MsgBox(ProductName_AndVersion & ", has not been compiled for " & OperatingSystemFullName & ". " & vbCrLf & "You may use it with  Win 11, Win 10, Win 8.1, Win 8, Win 7, Win XP or Wind 2000. " & vbCrLf & "Application will exit now.", , "MDI message")
