@@ -88,7 +88,8 @@ Public Class ResponseBox_3AFC
       Dim OL As DalroLix
       ' NumLock is turned off at start, so the run begins in mouse mode.
       Dim Appname As String = TempDirectory & "\numlock.exe"
-      Process.Start(Appname, "off")
+      Using NumLockProcess As Process = Process.Start(Appname, "off")
+      End Using
       ' The form must be visible and own a handle before FiveInitials creates the sound device on
       ' it.
       Me.Show()
@@ -128,7 +129,8 @@ Public Class ResponseBox_3AFC
 
       OL.pause(5)
       Dim Appname As String = TempDirectory & "\numlock.exe"
-      Process.Start(Appname, "off")
+      Using NumLockProcess As Process = Process.Start(Appname, "off")
+      End Using
 
    End Sub
 
@@ -926,14 +928,16 @@ Public Class ResponseBox_3AFC
 
       If My.Computer.Keyboard.NumLock = False Then
          Start = TempDirectory & "\numlock.exe"
-         Process.Start(Start, "on")
+         Using NumLockProcess As Process = Process.Start(Start, "on")
+         End Using
          KeyboardButton.ForeColor = Color.Green
          KeyboardButtonPressed = True
          MainStartup.KeyBoardActive = True
       Else
          If Flag = False Then
             Start = TempDirectory & "\numlock.exe"
-            Process.Start(Start, "off")
+            Using NumLockProcess As Process = Process.Start(Start, "off")
+            End Using
             KeyboardButton.ForeColor = Color.Black
             KeyboardButtonPressed = False
             MainStartup.KeyBoardActive = False
@@ -954,7 +958,8 @@ Public Class ResponseBox_3AFC
          ' switched back on here if it was turned off.
          If My.Computer.Keyboard.NumLock = False Then
             Dim Start As String = TempDirectory & "\numlock.exe"
-            Process.Start(Start, "on")
+            Using NumLockProcess As Process = Process.Start(Start, "on")
+            End Using
          End If
 
          If (e.KeyCode = Keys.NumPad1) Then
@@ -967,6 +972,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
             ' Uses the same InitialPairs count as the mouse handlers, so mouse and numpad answers
             ' can be mixed within a run.
             MainStartup.InitialPairs = MainStartup.InitialPairs - 1
@@ -1010,6 +1016,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
 
             If MainStartup.SignalInterval = 2 Then
                For j = 1 To 3
@@ -1048,6 +1055,7 @@ Public Class ResponseBox_3AFC
 
             ResponseButton1.Enabled = False
             ResponseButton2.Enabled = False
+            ResponseButton3.Enabled = False
 
             If MainStartup.SignalInterval = 3 Then
                For j = 1 To 3
