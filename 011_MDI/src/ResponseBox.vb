@@ -91,7 +91,8 @@ Public Class ResponseBox
         olHelper.pause(5)
         Dim numlock As String
         numlock = MainStartup.TempDirectory & "\numlock.exe"
-        System.Diagnostics.Process.Start(numlock, "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(numlock, "off")
+        End Using
     End Sub
 
     Public Sub CanCantHear_Click(ByVal sender As System.Object, _
@@ -1037,7 +1038,8 @@ Public Class ResponseBox
         If My.Computer.Keyboard.NumLock = False Then
 
             numlock = MainStartup.TempDirectory & "\numlock.exe"
-            System.Diagnostics.Process.Start(numlock, "on")
+            Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(numlock, "on")
+            End Using
         End If
     End Sub
 
@@ -1056,7 +1058,8 @@ Public Class ResponseBox
             ' NumPad2. Switching it on here affects later key presses, not the current one.
             If My.Computer.Keyboard.NumLock = False Then
                 numlock = MainStartup.TempDirectory & "\numlock.exe"
-                System.Diagnostics.Process.Start(numlock, "on")
+                Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(numlock, "on")
+                End Using
             End If
             If e.KeyCode = Keys.NumPad1 Then
                 MainStartup.KeyBoardActive = False
