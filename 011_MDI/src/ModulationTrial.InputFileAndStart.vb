@@ -71,7 +71,7 @@ Partial Class ModulationTrial
             SubjectFile = MainStartup.Subject & ".in"
             ' DataHasBeenSaved = False here makes Start return to this form instead of opening a
             ' response window.
-            If SubjectFile = "Example.in" Then 'in order to conserve Example.in file
+            If String.Equals(SubjectFile, "Example.in", StringComparison.OrdinalIgnoreCase) Then 'in order to conserve Example.in file
                 MsgBox("File " & SubjectFile & " is protected, ReadOnly file." & ControlChars.NewLine & "Choose any other name for subject to run experiment.", MsgBoxStyle.SystemModal, "On Top")
                 Me.Refresh()
                 MainStartup.DataHasBeenSaved = False
@@ -233,8 +233,8 @@ Partial Class ModulationTrial
                 AMFMPhaseShiftTextBox.Enabled = True
             End If
             Select Case MainStartup.Ear
-                ' Only uppercase "R" or "L" passes.
-                Case "r".ToUpper, "l".ToUpper
+                ' R and L pass here in either case.
+                Case "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else
                     Convert.ToDouble("")
             End Select
