@@ -41,6 +41,7 @@ Public Class MainStartup
         End With
 
         Call OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
 
         With DalroLix
             .TurnOffSystemSounds()
@@ -151,6 +152,7 @@ Public Class MainStartup
         End With
 
         Call OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
 
         With DalroLix
             .TurnOffSystemSounds()
