@@ -66,13 +66,13 @@ Public Class AMDepthDiscriminationTrial
                 ' The name becomes a folder and file name in SaveInputData, so each character is
                 ' checked against the listed character-code ranges and space. Convert.ToInt16
                 ' throws for characters above 32767, and the Catch then clears the box.
-                If (System.Convert.ToInt16(s(a)) < 48 Or System.Convert.ToInt16(s(a)) > 57) And (System.Convert.ToInt16(s(a)) < 65 Or System.Convert.ToInt16(s(a)) > 90) And (System.Convert.ToInt16(s(a)) < 97 Or System.Convert.ToInt16(s(a)) > 123) And System.Convert.ToInt16(s(a)) <> 32 Then
+                If (System.Convert.ToInt16(s(a)) < 48 Or System.Convert.ToInt16(s(a)) > 57) And (System.Convert.ToInt16(s(a)) < 65 Or System.Convert.ToInt16(s(a)) > 90) And (System.Convert.ToInt16(s(a)) < 97 Or System.Convert.ToInt16(s(a)) > 122) And System.Convert.ToInt16(s(a)) <> 32 Then
 
                     MsgBox(s(a) & "  -  invalid character in the name", , "Warning message")
-                    ' The last character is dropped on the assumption that it was the one just
-                    ' typed. Assigning Text re-raises TextChanged, so the shortened name is
-                    ' checked again.
-                    SubjectTextBox.Text = s.Substring(0, s.Length - 1)
+                    ' The character that failed the check is dropped. Assigning Text re-raises
+                    ' TextChanged, so the shortened name is checked again.
+                    SubjectTextBox.Text = s.Remove(a, 1)
+                    Exit For
                 Else : MainStartup.Subject = s
                 End If
             Next a
@@ -925,7 +925,7 @@ Public Class AMDepthDiscriminationTrial
         End If
 
         Select Case MainStartup.Ear
-            Case "r".ToUpper, "l".ToUpper
+            Case "r".ToUpper, "l".ToUpper, "r", "l"
             Case Else
                 Dim qq As Double
                 qq = Convert.ToDouble("")
