@@ -14,7 +14,8 @@ Public Class ResponseBox
     Private Sub ResponseBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "Response Box : " & MainStartup.Method
         ' NumLock on, so the keypad's 1 and 2 answer; FinalRes and Stop turn it off again.
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "on")
+        End Using
     End Sub
 
     Private Sub ResponseBox_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -45,6 +46,7 @@ Public Class ResponseBox
         Dim SignalPreparation As New ModulationTypeDiscriminationSignalGeneration
         SignalPreparation.ModulationTypeDiscriminationSignalPreparation(MainStartup.SignalInterval)
 
+        If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
         SoundDevice = New DirectSound.Device
         SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
         Dim SignalBufferDesc As New DirectSound.BufferDescription
@@ -110,18 +112,23 @@ Public Class ResponseBox
         Me.Close()
         ModulationTypeDiscriminationTrial.Enabled = True
         ModulationTypeDiscriminationTrial.ControlButtonGroupBox.Visible = True
-        System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(MainStartup.TempDirectory & "\numlock.exe", "off")
+        End Using
     End Sub
 
     ''' <summary>
     ''' Writes the setup and the table of FMDDFinalRes to Out_Data\Subject\Nazwa, where Nazwa is
-    ''' Subject_DDMMYY_n.out with n one above the number of that day's files.
+    ''' Subject_DDMMYY_n.out with n one above the number of that day's files, raised past any name
+    ''' already in use.
     ''' </summary>
     Public Sub SaveResults()
         Dim OutDirectory As String = MainStartup.ApplicationRootDirectory & "\Out_Data\" & MainStartup.Subject
         Directory.CreateDirectory(OutDirectory)
         Dim DateString As String = Format(Now, "ddMMyy")
         Dim n As Integer = Directory.GetFiles(OutDirectory, MainStartup.Subject & "_" & DateString & "_*.out").Length + 1
+        While File.Exists(OutDirectory & "\" & MainStartup.Subject & "_" & DateString & "_" & n.ToString & ".out")
+            n = n + 1
+        End While
         MainStartup.Nazwa = MainStartup.Subject & "_" & DateString & "_" & n.ToString & ".out"
 
         Dim Results As New List(Of String)
