@@ -54,7 +54,8 @@ Public Class FinalRes
     NumLockScriptExe = MainStartup.TempDirectory & "\numlock.exe"
     ' This runs whatever the flag. Process.Start throws if numlock.exe is missing, and it does not
     ' wait for the program to exit.
-    System.Diagnostics.Process.Start(NumLockScriptExe, "off")
+    Using NumLockProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(NumLockScriptExe, "off")
+    End Using
 
   End Sub
 End Class
