@@ -256,6 +256,9 @@ Public Class ModulationTypeDiscriminationSignalGeneration
             ReDim FallTime(((MainStartup.ModDisTransitionDuration / 1000) * MainStartup.SamplingRate))
             ReDim LowerSteadyState((MainStartup.ModDisSteadyStateDuration * MainStartup.SamplingRate) / 1000)
             SinglePeriodLength = RiseTime.Length + UpperSteadyState.Length + FallTime.Length + LowerSteadyState.Length + RiseTime.Length - 5
+            ' The pieces are rounded to whole samples, so nPeriods periods can pass the size taken
+            ' from ModulationRate (by 172 samples at 86 Hz for 5 s); the arrays then take the longer.
+            If nPeriods * SinglePeriodLength > BinsInSinglePeriod Then BinsInSinglePeriod = nPeriods * SinglePeriodLength : ReDim Preserve MainStartup.FM_TrapesoidalModulator(BinsInSinglePeriod)
 
             For i = 1 To RiseTime.Length - 1
                 ' The term deviation/f × (1 − cos(2πft)) with f = 1/(2 × transition) is the
