@@ -120,6 +120,42 @@ Namespace ModulationIdentificationTests
         End Sub
 
         <Fact>
+        Public Sub LongPairAtAHighRateKeepsTheFMTrapezoidInsideItsArray()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       form.SubjectTextBox.Text = "NN"
+                       form.SignalDurationTextBox.Text = "5000"
+                       form.ISITextBox.Text = "500"
+                       form.ModulationRateTextBox.Text = "86"
+                       form.SteadyStateDurationTextBox.Text = "0.5"
+                       Assert.True(form.InputDataValidation())
+                       ' 432 periods of 1 / 86 s and 200 spare samples size the FM phase at 241316; the rounded trapezoids fill 432 x 559 = 241488.
+                       Dim pair = New ModulationTypeDiscriminationSignalGeneration().ModulationTypeDiscriminationSignalPreparation(2)
+                       Assert.Equal(504001, pair.Length)
+                   End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SavingResultsKeepsAnEarlierFileOfTheDay()
+            UI.Run(Sub()
+                       Dim form = OpenSetup()
+                       form.SubjectTextBox.Text = "NN"
+                       Assert.True(form.InputDataValidation())
+                       ' File 1 of the day was removed, file 2 is still there.
+                       Dim outFolder = Path.Combine(Folder, "Modulation_Identification", "Out_Data", "NN")
+                       Directory.CreateDirectory(outFolder)
+                       Dim earlier = Path.Combine(outFolder, "NN_" & Format(Now, "ddMMyy") & "_2.out")
+                       File.WriteAllText(earlier, "earlier session")
+                       Dim box As New ResponseBox
+                       box.SaveResults()
+                       Assert.Equal("earlier session", File.ReadAllText(earlier))
+                       Assert.Equal("NN_" & Format(Now, "ddMMyy") & "_3.out", Main.Nazwa)
+                       Assert.Equal(2, Directory.GetFiles(outFolder).Length)
+                       box.Dispose()
+                   End Sub)
+        End Sub
+
+        <Fact>
         Public Sub SampleTooLoudForSixteenBitsIsRefusedAndTheFileCanBeWrittenAgain()
             UI.Run(Sub()
                        OpenSetup()
