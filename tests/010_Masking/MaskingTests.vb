@@ -109,6 +109,24 @@ Namespace MaskingTests
             Assert.Equal("Your input file is wrong.", Messages(1))
         End Sub
 
+        ''' <summary>A file saved with a lower-case ear, which the ear box and the check accept, loads back.</summary>
+        <Fact>
+        Public Sub AFileSavedWithALowerCaseEarLoadsBack()
+            Dim saved As String = Path.Combine(AppRoot, "Input_data", "Ann", "Ann.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann", 0, 0)
+                    form.EarTextBox.Text = "r"
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.True(MASK.DataHasBeenSaved)
+                    form.SubjectTextBox.Text = "Bob"
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("Ann", form.SubjectTextBox.Text)
+                    Assert.Equal("r", form.EarTextBox.Text)
+                End Sub, files:={saved})
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>A result file takes the next number not in use, so it never replaces an earlier one of the day, also
         ''' where an earlier number is missing.</summary>
         <Fact>
