@@ -106,6 +106,25 @@ Namespace MDITests
             Assert.Equal("Your input file is wrong", Messages(1))
         End Sub
 
+        ''' <summary>A file saved with a lower-case ear, which the ear box and the check accept, loads back.</summary>
+        <Fact>
+        Public Sub AFileSavedWithALowerCaseEarLoadsBack()
+            Dim saved As String = Path.Combine(AppRoot, "Input_data", "Ann", "Ann.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    LoadExampleAs(form, "Ann")
+                    form.EarTextBox.Text = "r"
+                    form.SaveInDtataButton.PerformClick()
+                    Assert.Equal("True", MainStartup.DataHasBeenSaved)
+                    form.SubjectTextBox.Text = "Bob"
+                    Files.Enqueue(saved)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("Ann", form.SubjectTextBox.Text)
+                    Assert.Equal("r", form.EarTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub FlankersAreLoadedCheckedAndSaved()
             Run(Sub()
