@@ -224,6 +224,7 @@ Public Class PSYCHOACOUSTICS_Main
         ' Must run before SoundCardFinding, whose branches depend on OSName. With more than two
         ' devices, an OSName that matches neither list leaves the result False.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
         Me.Text = "PSYCHOACOUSTICS"
         MainGroupBox.Visible = False
@@ -289,11 +290,10 @@ Public Class PSYCHOACOUSTICS_Main
             End If
 
             DalroLixC.CalcUZero()
-            ' MaxLevelForSine is first truncated with Int, and the Min levels, MaxLevelForNoise
-            ' and UZeroDigital are all derived from that truncated value. Only afterwards is it
-            ' replaced by the rounded value. For example, a level of 102.6 gives 102 here. With a
-            ' 24-bit card, MinLevelForSine is then 2, MinLevelForSine_TRUE is -36 and
-            ' MaxLevelForNoise is 90, and MaxLevelForSine ends as 103.
+            ' MaxLevelForSine is truncated with Int, and the Min levels, MaxLevelForNoise and
+            ' UZeroDigital are all derived from that truncated value. For example, a level of
+            ' 102.6 gives 102 here. With a 24-bit card, MinLevelForSine is then 2,
+            ' MinLevelForSine_TRUE is -36 and MaxLevelForNoise is 90.
             MaxLevelForSine = Int(DalroLixC.LevelCalc(MeasuredVoltage))
             ' 24-bit cards get a wider span below the maximum: 100 dB usable and 138 dB absolute,
             ' against 90 and 96 for 16 bit.
@@ -308,9 +308,8 @@ Public Class PSYCHOACOUSTICS_Main
             ' 1/sqrt(2) times the linear amplitude ratio for MaxLevelForSine dB. With 102 this is
             ' 0.7071 × 10^(-5.1), about 5.6e-6.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' Overwrites the truncated value with the rounded one; the values computed above keep
-            ' the truncated basis.
-            MaxLevelForSine = Math.Round(DalroLixC.LevelCalc(MeasuredVoltage), 0)
+            ' Sets the maximum again from the same floored level, so it matches the values above.
+            MaxLevelForSine = Math.Floor(DalroLixC.LevelCalc(MeasuredVoltage))
             ' START is still 0 on the first load, so these assignments do not launch anything.
             SWPTCComboBox.SelectedIndex = 0
             TFSComboBox.SelectedIndex = 0
