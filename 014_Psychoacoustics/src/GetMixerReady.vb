@@ -167,7 +167,7 @@ Public Class GetMixerReady
 
 
 
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(PSYCHOACOUSTICS_Main.MixerNumber)
         End If
 
     End Sub
@@ -194,7 +194,7 @@ Public Class GetMixerReady
             Next
 
             Debug.WriteLine("--------------------------------------------------------------")
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(PSYCHOACOUSTICS_Main.MixerNumber)
 
         End If
 
@@ -241,7 +241,7 @@ Public Class GetMixerReady
                     ' Fills Mcontrol with the mute control of this line. SetVolumeControl then
                     ' writes to whichever control was found.
                     MixerControl.GetVolumeControl(PSYCHOACOUSTICS_Main.MixerNumber, PSYCHOACOUSTICS_Main.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                    MixerControl.SetVolumeControl(PSYCHOACOUSTICS_Main.MixerNumber, Mcontrol, 0)
+                    MixerControl.SetVolumeControl(PSYCHOACOUSTICS_Main.MixerNumber, Mcontrol, 1)
 
                 End If
             Next
