@@ -41,6 +41,7 @@ Public Class Win7Mixer
     Public Function GetActiveCurrentMixerLinesWin7() As Object
         Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator()
         Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
+        ReDim MixerLines(endPoints.Count - 1)
         Dim MixerNames As String = ""
         Dim MixeLine As Integer = 0
         For i = 0 To endPoints.Count - 1
