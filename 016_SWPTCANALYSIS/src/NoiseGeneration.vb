@@ -57,7 +57,10 @@ Public Class NoiseGeneration
                 sr.Close()
                 fs.Close()
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
+                Return False
             End Try
         End With
         Return True
