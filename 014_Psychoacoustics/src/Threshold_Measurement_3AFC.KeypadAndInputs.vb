@@ -531,10 +531,10 @@ Partial Public Class Threshold_Measurement_3AFC
             With ThSubjectTextBox.Text
                 For i = 0 To .Length - 1
                     ' Convert.ToInt16 on a Char gives its UTF-16 code. Accepted codes are digits
-                    ' 48-57, 65-90, 97-123, space 32 and the listed ranges above 200. A code above
+                    ' 48-57, 65-90, 97-122, space 32 and the listed ranges above 200. A code above
                     ' 32767 overflows Int16 and ends in the Catch, which clears the box.
                     Dim Asciinumber As Int16 = Convert.ToInt16(.Chars(i)) 'validate if subject`s certificates have numbers 0..9, letters A..Z and regional letters
-                    If (Asciinumber < 48 Or Asciinumber > 57) And (Asciinumber < 65 Or Asciinumber > 90) And (Asciinumber < 97 Or Asciinumber > 123) And (Asciinumber < 280 Or Asciinumber > 281) And (Asciinumber < 260 Or Asciinumber > 263) And (Asciinumber < 321 Or Asciinumber > 324) And (Asciinumber < 377 Or Asciinumber > 380) And (Asciinumber < 321 Or Asciinumber > 324) And (Asciinumber < 346 Or Asciinumber > 347) And (Asciinumber < 243 Or Asciinumber > 243) And (Asciinumber < 211 Or Asciinumber > 211) And Asciinumber <> 32 Then
+                    If (Asciinumber < 48 Or Asciinumber > 57) And (Asciinumber < 65 Or Asciinumber > 90) And (Asciinumber < 97 Or Asciinumber > 122) And (Asciinumber < 280 Or Asciinumber > 281) And (Asciinumber < 260 Or Asciinumber > 263) And (Asciinumber < 321 Or Asciinumber > 324) And (Asciinumber < 377 Or Asciinumber > 380) And (Asciinumber < 321 Or Asciinumber > 324) And (Asciinumber < 346 Or Asciinumber > 347) And (Asciinumber < 243 Or Asciinumber > 243) And (Asciinumber < 211 Or Asciinumber > 211) And Asciinumber <> 32 Then
                         MsgBox(Convert.ToString(.Chars(i)) & "  -  invalid character in the name", , "Hearing test")
                     Else
                         ' A rejected character only raises a message for each occurrence. Subject
