@@ -114,9 +114,9 @@ Partial Public Class Threshold_Measurement_3AFC
 
             OutDataFileName = Subject & ".in"
 
-            ' CreateInputFile marks this file ReadOnly, so overwriting it is refused here rather
-            ' than attempted.
-            If OutDataFileName = "THExample.in" Then
+            ' CreateInputFile marks this file ReadOnly, so overwriting it is refused here, in any
+            ' letter case, rather than attempted.
+            If String.Equals(OutDataFileName, "THExample.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & OutDataFileName & " is protected, ReadOnly file." & vbCrLf & _
                     "Choose any other name for subject to run experiment.")
                 DataHasBeenSaved = False : StopButton.Visible = False : StartButton.Visible = True
