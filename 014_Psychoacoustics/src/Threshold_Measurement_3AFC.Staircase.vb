@@ -34,6 +34,8 @@ Partial Public Class Threshold_Measurement_3AFC
 
             If PSYCHOACOUSTICS_Main.SoundCardResolution = 16 Then
 
+                If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                 SoundDevice = New Device
 
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
@@ -66,6 +68,8 @@ Partial Public Class Threshold_Measurement_3AFC
                 Me.Refresh()
 
 
+                If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+                If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
                 SoundDevice = New Device
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
 
@@ -569,11 +573,16 @@ Partial Public Class Threshold_Measurement_3AFC
 
         Dim di As IO.DirectoryInfo = New IO.DirectoryInfo(IO.Directory.GetCurrentDirectory)
 
-        ' The run number is the count of existing .out files for this subject and day, plus one.
-        ' It gives names like Subject_DDMMYY_3_AbsTh.out.
+        ' The run number starts at the count of existing .out files for this subject and day,
+        ' plus one, and is raised past any name already in use. It gives names like
+        ' Subject_DDMMYY_3_AbsTh.out.
         Dim FileInfoArray As IO.FileInfo() = di.GetFiles(PSYCHOACOUSTICS_Main.Subject + "_" + Day + Month + Year + "_*.out")
 
-        FileOUTData = PSYCHOACOUSTICS_Main.Subject + "_" + Day + Month + Year + "_" + Convert.ToString(FileInfoArray.Length + 1) + "_AbsTh.out"
+        Dim RunNumber As Integer = FileInfoArray.Length + 1
+        While IO.File.Exists(PSYCHOACOUSTICS_Main.Subject + "_" + Day + Month + Year + "_" + Convert.ToString(RunNumber) + "_AbsTh.out")
+            RunNumber = RunNumber + 1
+        End While
+        FileOUTData = PSYCHOACOUSTICS_Main.Subject + "_" + Day + Month + Year + "_" + Convert.ToString(RunNumber) + "_AbsTh.out"
 
         TempOutputArray(0) = "AbsTh software run for threshold measurement at " + CStr(System.DateTime.Now)
         TempOutputArray(1) = "Headphones give ..................... = " + CStr(PSYCHOACOUSTICS_Main.HeadphonesEmits) + " dB SPL   for " + Convert.ToString(PSYCHOACOUSTICS_Main.Voltage) + " V RMS"
