@@ -64,6 +64,8 @@ Partial Public Class Threshold_Measurement_3AFC
 
         If (SoundCardResolution = 16) Then
 
+            If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+            If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim SoundBufferDescription As New BufferDescription
@@ -89,6 +91,8 @@ Partial Public Class Threshold_Measurement_3AFC
             Directory.SetCurrentDirectory(PSYCHOACOUSTICS_Main.ApplicationRootDirectory)
             Refresh()
 
+            If SignalBuffer IsNot Nothing Then SignalBuffer.Dispose()
+            If SoundDevice IsNot Nothing Then SoundDevice.Dispose()
             SoundDevice = New Device
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim SoundBufferDescription As New BufferDescription
