@@ -171,7 +171,7 @@ Public Class MELTENOR
         ApplicationRootDirectory = Directory.GetCurrentDirectory()
 
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
                 ' define directory for Laptop64
@@ -179,7 +179,7 @@ Public Class MELTENOR
 
             End If
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -191,6 +191,7 @@ Public Class MELTENOR
 
         DalroLix.DecimalPointShapeChange()
         DalroLix.OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
 
         ''''''''''''''''''''''''''''''
@@ -232,21 +233,22 @@ Public Class MELTENOR
         Try
 
             text = SubjectTextBox.Text
-            ' The accepted character codes are 48 to 57, 65 to 90, 97 to 123 and space. A rejected
-            ' character is reported, and the last character of the text is dropped.
+            ' The accepted character codes are 48 to 57, 65 to 90, 97 to 122 and space. A rejected
+            ' character is reported and dropped.
             For i = 0 To text.Length - 1
 
                 ''' Wrong letters for filename regarding 
 
                 If (Convert.ToInt16(text.Chars(i)) < 48 Or Convert.ToInt16(text.Chars(i)) > 57) And _
                 (Convert.ToInt16(text.Chars(i)) < 65 Or Convert.ToInt16(text.Chars(i)) > 90) And _
-                (Convert.ToInt16(text.Chars(i)) < 97 Or Convert.ToInt16(text.Chars(i)) > 123) And _
+                (Convert.ToInt16(text.Chars(i)) < 97 Or Convert.ToInt16(text.Chars(i)) > 122) And _
                 Convert.ToInt16(text.Chars(i)) <> 32 Then
 
                     MsgBox(text.Chars(i) & "  -  invalid character in the name", , Msg)
                     ' Setting Text raises TextChanged again, so the shortened text is checked once
                     ' more.
-                    SubjectTextBox.Text = text.Substring(0, text.Length() - 1)
+                    SubjectTextBox.Text = text.Remove(i, 1)
+                    Exit For
                 Else
                     Subject = text
                 End If
@@ -619,7 +621,7 @@ Public Class MELTENOR
             ''' Any changes made in this file will persist in future sessions. to avoid mistakelly input procedure the user input file
             ''' is protected and each attempt to save data under existing name is possible to avoid it if the Visualstudio
             ''' handle file is accidentally selected.
-            If InputfileCopy = "AFExample.in" Then
+            If String.Equals(InputfileCopy, "AFExample.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & InputfileCopy & " is protected, ReadOnly file." & Chr(13) & Chr(10) & "Choose any other name for subject to proceed.")
                 DataHasBeenSaved = False
             Else
