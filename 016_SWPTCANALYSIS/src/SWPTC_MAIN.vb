@@ -70,6 +70,7 @@ Public Class SWPTC_MAIN
 
         DalroLix.DecimalPointShapeChange()
         DalroLix.OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
 
         If SoundCardFinding() = True Then
@@ -156,7 +157,7 @@ Public Class SWPTC_MAIN
         bufferdesc.ControlPositionNotify = True
         bufferdesc.ControlVolume = True
         bufferdesc.CanGetCurrentPosition = True
-        Dim SB As Microsoft.DirectX.DirectSound.SecondaryBuffer
+        Dim SB As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
         Try
             SB = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\sound_24bit.wav", bufferdesc, d)
             SB.Volume = -9999
@@ -165,6 +166,8 @@ Public Class SWPTC_MAIN
         Catch ex As Exception
             SoundCardResolution = 16
         End Try
+        If SB IsNot Nothing Then SB.Dispose()
+        d.Dispose()
         File.WriteAllText(TempDirectory & "\Resolution.txt", SoundCardResolution.ToString & vbCrLf)
     End Sub
 
