@@ -43,9 +43,9 @@ Namespace PsychoacousticsTests
             MakeRoot(True)
             UI.Run(Sub()
                        Main.Show()
-                       ' 3 V at 1 V per 100 dB SPL is 109.54 dB: the range below the maximum is taken from Int (109),
-                       ' the maximum itself ends rounded (110).
-                       Assert.Equal(110, PSYCHOACOUSTICS_Main.MaxLevelForSine)
+                       ' 3 V at 1 V per 100 dB SPL is 109.54 dB: the maximum and the range below it are both
+                       ' taken from the floored level (109).
+                       Assert.Equal(109, PSYCHOACOUSTICS_Main.MaxLevelForSine)
                        Assert.Equal(16, PSYCHOACOUSTICS_Main.SoundCardResolution)
                        Assert.Equal(19, PSYCHOACOUSTICS_Main.MinLevelForSine)
                        Assert.Equal(13, PSYCHOACOUSTICS_Main.MinLevelForSine_TRUE)
