@@ -244,6 +244,28 @@ Namespace PsychoacousticsTests
                    End Sub)
         End Sub
 
+        ''' <summary>A run number left free by a deleted result file of the day is not taken again: the new file follows the
+        ''' highest and the later one is kept.</summary>
+        <Fact>
+        Public Sub AbsoluteThresholdResultAfterAGapKeepsTheLaterFile()
+            MakeRoot(True)
+            UI.Run(Sub()
+                       Main.Show()
+                       UI.Raise(Main.AbsoluteThresholdDeterminationLabel, "Click")
+                       Dim th = OpenForm(Of Threshold_Measurement_3AFC)()
+                       UI.Enter(th.ThSubjectTextBox, "Tom")
+                       Dim dayName = "Tom_" & Now.ToString("ddMMyy") & "_"
+                       Dim kept = Path.Combine(Folder, "AbsTh", "OUT_data", "Tom", dayName & "2_AbsTh.out")
+                       Directory.CreateDirectory(Path.GetDirectoryName(kept))
+                       File.WriteAllText(kept, "kept")
+                       th.ThSaveResults()
+                       Assert.True(File.Exists(Path.Combine(Folder, "AbsTh", "OUT_data", "Tom", dayName & "3_AbsTh.out")))
+                       Assert.Equal("kept", File.ReadAllText(kept))
+                       th.ThQuit.PerformClick()
+                       Assert.True(Main.Visible)
+                   End Sub)
+        End Sub
+
         ''' <summary>With a 24-bit card (sound_24bit.wav opens) the range below the maximum is 100 dB and the trial's tone is
         ''' written as 24-bit samples; STOP ends the run and BACK, with no retry, gives the launcher back.</summary>
         <Fact>
