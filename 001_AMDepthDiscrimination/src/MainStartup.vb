@@ -44,6 +44,7 @@ Public Class MainStartup
         End With
 
         Call OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
 
         With DalroLix
             .TurnOffSystemSounds()
@@ -132,10 +133,9 @@ Public Class MainStartup
                 ' maximum of 100 dB gives 0.7071 * 1e-5 = 7.07e-6.
                 UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
 
-                ' This runs after the minimums, the noise cap and UZeroDigital were taken from the
-                ' floored value, so those keep the floor. For example, 93.6 gives 93 for them but
-                ' 94 here.
-                MaxLevelForSine = Math.Round(.LevelCalc(MeasuredVoltage), 0)
+                ' This sets the maximum again from the same floored level, so it matches the
+                ' minimums, the noise cap and UZeroDigital. For example, 93.6 gives 93.
+                MaxLevelForSine = Math.Floor(.LevelCalc(MeasuredVoltage))
             End With
 
         Else
