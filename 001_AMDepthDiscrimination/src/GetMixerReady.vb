@@ -167,7 +167,7 @@ Public Class GetMixerReady
 
 
 
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(MainStartup.MixerNumber)
         End If
 
     End Sub
@@ -194,7 +194,7 @@ Public Class GetMixerReady
             Next
 
             Debug.WriteLine("--------------------------------------------------------------")
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(MainStartup.MixerNumber)
 
         End If
 
@@ -241,7 +241,7 @@ Public Class GetMixerReady
                     ' Fills Mcontrol with the mute control of this line. SetVolumeControl then
                     ' writes to whichever control was found.
                     MixerControl.GetVolumeControl(MainStartup.MixerNumber, MainStartup.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                    MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 0)
+                    MixerControl.SetVolumeControl(MainStartup.MixerNumber, Mcontrol, 1)
 
                 End If
             Next
