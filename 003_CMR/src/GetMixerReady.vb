@@ -167,7 +167,7 @@ Public Class GetMixerReady
 
 
 
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(CMR.MixerNumber)
         End If
 
     End Sub
@@ -194,7 +194,7 @@ Public Class GetMixerReady
             Next
 
             Debug.WriteLine("--------------------------------------------------------------")
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(CMR.MixerNumber)
 
         End If
 
