@@ -141,15 +141,18 @@ Public Class NoiseGeneration
                 sr.Close()
                 fs.Close()
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
+                Return False
             End Try
         End With
         Return True
     End Function
     Function GenerateBandNoise(ByVal SpmlingRate As Integer, ByVal LFrequency As Double, ByVal HFrequency As Double, ByVal BandOfNoiseNPTS As Integer) As Double()
         Dim i As Double = CDbl(SpmlingRate / 2) '' Nyquist Frequency
-        ' The message does not stop generation. A LowF that rounds to 0 still writes the mirror at
-        ' NPTS_2+1, beyond the array.
+        ' The message does not stop generation. A LowF that rounds to 0 is raised to 1, so the
+        ' mirror index stays within the array.
         If LFrequency < 1 Or HFrequency >= i Then
             MsgBox("Low cutoff frequency should be greater than 1 Hz and high cutoff frequency should be less than " & Convert.ToString(i - 1) & " Hz.", MsgBoxStyle.OkOnly, "AM FM warning message")
         End If
@@ -171,6 +174,7 @@ Public Class NoiseGeneration
         K1 = LFrequency
         K2 = HFrequency
         LowF = CInt(K1 * F_S_2 / i)
+        If LowF < 1 Then LowF = 1
         HighF = CInt(K2 * F_S_2 / i)
 
 
@@ -343,6 +347,8 @@ Public Class NoiseGeneration
                 Return True
 
             Catch
+                sr.Close()
+                fs.Close()
                 MsgBox("Level you requested cannot be acheived without increasing" & vbCrLf & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "Warning message")
                 Return False
             End Try
