@@ -190,6 +190,7 @@ Public Class CMR
         ' This sets OSName, which SoundCardFinding reads to choose its branch, so it must run
         ' first.
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         DalroLix.TurnOffSystemSounds()
         If SoundCardFinding() Then
             Sound_Card_Resolution_Check_Up()
@@ -246,9 +247,9 @@ Public Class CMR
             ' This is the digital RMS for 0 dB. A full-scale sine has RMS 1/√2, and that is scaled
             ' down by the maximum level. With a maximum of 100 dB it is 0.7071 × 10^-5 ≈ 7.07e-6.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' The rounded value replaces the floored one (107.6 gives 108) only after everything
-            ' derived from it has been set, so those values keep the floored basis.
-            MaxLevelForSine = Math.Round(MyDalroLix.LevelCalc(MeasuredVoltage), 0)
+            ' This sets the maximum again from the same floored level, so it matches the values
+            ' derived from it above (107.6 gives 107).
+            MaxLevelForSine = Math.Floor(MyDalroLix.LevelCalc(MeasuredVoltage))
         Else
             Application.Exit()
         End If
