@@ -48,6 +48,7 @@ Public Class ResponseBox
             AM_DD_SignalGeneration.AM_DD_MakeSignal(MainStartup.SignalInterval)
         End If
 
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
         SoundDevice = New DirectSound.Device
         SoundDevice.SetCooperativeLevel(Me.Handle, DirectSound.CooperativeLevel.Priority)
         Dim SignalBufferDesc As New DirectSound.BufferDescription
@@ -160,7 +161,13 @@ Public Class ResponseBox
 
         Dim Dzien As String = Date.Now.ToString("ddMMyy")
         Dim Files() As FileInfo = New DirectoryInfo(Directory.GetCurrentDirectory).GetFiles(MainStartup.Subject & "_" & Dzien & "_*.out")
-        MainStartup.Nazwa = MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Files.Length + 1) & ".out"
+        ' N starts at the count of the day's files plus one and is raised past any name already in
+        ' use, so no earlier file is replaced.
+        Dim Number As Integer = Files.Length + 1
+        While File.Exists(MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Number) & ".out")
+            Number = Number + 1
+        End While
+        MainStartup.Nazwa = MainStartup.Subject & "_" & Dzien & "_" & Convert.ToString(Number) & ".out"
 
         Dim Wyniki As New List(Of String)
         Wyniki.Add("AM depth discrimination (psychometric function, " & MainStartup.Method & ") run at " & Date.Now)
