@@ -1103,14 +1103,19 @@ Public Class ResponseBox
         End If
         System.IO.Directory.SetCurrentDirectory(BMLD_1.Subject)
         Dim Katalog As New System.IO.DirectoryInfo(System.IO.Directory.GetCurrentDirectory())
-        ' The number of same-day files for this subject sets the run number. With two such files
-        ' already present, the new name ends in "_3.out".
+        ' The number of same-day files for this subject plus one starts the run number, raised past
+        ' any name already in use. With two such files already present, "_1.out" and "_2.out", the
+        ' new name ends in "_3.out".
         Dim Pliki() As System.IO.FileInfo = Katalog.GetFiles(BMLD_1.Subject & "_" & Day & Month & Year & "_" & "*.out")
 
         For Each Plik As System.IO.FileInfo In Pliki
         Next
 
-        BMLD_1.Nazwa = BMLD_1.Subject & "_" & Day & Month & Year & "_" & Convert.ToString(Pliki.Length + 1) & ".out"
+        Dim Number As Integer = Pliki.Length + 1
+        While System.IO.File.Exists(BMLD_1.Subject & "_" & Day & Month & Year & "_" & Convert.ToString(Number) & ".out")
+            Number = Number + 1
+        End While
+        BMLD_1.Nazwa = BMLD_1.Subject & "_" & Day & Month & Year & "_" & Convert.ToString(Number) & ".out"
 
         Dim b As String = "(Signal Level [dB SPL] at turnpoints)"
         Dim a As String = " using " & BMLD_1.Method & " and " & BMLD_1.Procedure & " decision rule."
