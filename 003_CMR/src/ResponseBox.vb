@@ -152,6 +152,7 @@ Public Class ResponseBox
         If DalroLix.FindMax(FinalSignals_FINAL) > 1.0! Then MsgBox("Levels are too high") : StopButton.PerformClick() : GoTo no_signal_generation
 
         'AND HERE HEADPHONES!
+        ReleaseSound()
 
         noisesGeneration = New NoiseGeneration
         If CMR.SoundCardResolution = 16 Then
@@ -709,6 +710,7 @@ no_signal_generation:
 
         'GENERATE SIGNAL
         If CMR.TurnpointNumber < CMR.TotalNofTurnpoints Then
+            ReleaseSound()
             noisesGeneration = New NoiseGeneration
             If CMR.SoundCardResolution = 16 Then
                 If CMR.Ear.ToUpper = "L" Then noisesGeneration.SaveSignalToWaveFile(FinalSignals_FINAL, ZEROS_FINAL, "#.wav", CMR.SamplingRate, "B")
@@ -1081,9 +1083,13 @@ no_signal_generation:
         For Each file In filelist
         Next file
 
-        ' N is the count of matching files plus one, not the highest number in use plus one.
-        ' WriteAllLines replaces any file that already has the resulting name.
-        CMR.Nazwa = CMR.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(filelist.Length + 1) & ".out"
+        ' N starts at the count of matching files plus one and is raised past any name already
+        ' in use, so no earlier file is replaced.
+        Dim number As Integer = filelist.Length + 1
+        While System.IO.File.Exists(CMR.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(number) & ".out")
+            number = number + 1
+        End While
+        CMR.Nazwa = CMR.Subject & "_" & Dec & Mont & Yr & "_" & Convert.ToString(number) & ".out"
 
         Dim measure As String
         If CMR_Trial.MaskingTypeComboBox.SelectedIndex = 1 Then
@@ -1179,6 +1185,13 @@ no_signal_generation:
         ' against it.
         System.IO.Directory.SetCurrentDirectory(CMR.ApplicationRootDirectory)
 
+    End Sub
+
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        SignalBuffer = Nothing
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+        SoundDevice = Nothing
     End Sub
 
     Sub DisplayFinalResult()
