@@ -163,6 +163,7 @@ Public Class ResponseBox_3AFC
             MsgBox("Levels are too high")
             StopButton.PerformClick()
         Else
+            ReleaseSound()
             Dim NoiseGenerationObject As New NoiseGeneration
             Dim WaveFileName As String
             ' Only resolutions 16 and 24 write a file and build a buffer below, and only Ear
@@ -954,6 +955,7 @@ Public Class ResponseBox_3AFC
             Else
 
 
+                ReleaseSound()
                 Dim NoiseGenerationObject As New NoiseGeneration
                 Dim WaveFileName As String
 
@@ -1420,6 +1422,7 @@ Public Class ResponseBox_3AFC
                 CMR.Response = 1
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 CMR.InitialPairs = CMR.InitialPairs - 1
 
                 GUIDelay = 50
@@ -1458,6 +1461,7 @@ Public Class ResponseBox_3AFC
                 CMR.Response = 2
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 If CMR.SignalInterval = 2 Then
                     For i = 1 To 3
                         DalroLixObject.pause(GUIDelay)
@@ -1493,6 +1497,7 @@ Public Class ResponseBox_3AFC
                 CMR.Response = 3
                 ResponseButton1.Enabled = False
                 ResponseButton2.Enabled = False
+                ResponseButton3.Enabled = False
                 If CMR.SignalInterval = 3 Then
                     For i = 1 To 3
                         DalroLixObject.pause(GUIDelay)
@@ -1576,5 +1581,12 @@ Public Class ResponseBox_3AFC
 
         ReDim ZEROS_FINAL(SIGNAL.Length)
         FinalSignals_FINAL = SIGNAL
+    End Sub
+
+    Private Sub ReleaseSound()
+        If Not SignalBuffer Is Nothing Then SignalBuffer.Dispose()
+        SignalBuffer = Nothing
+        If Not SoundDevice Is Nothing Then SoundDevice.Dispose()
+        SoundDevice = Nothing
     End Sub
 End Class
