@@ -49,7 +49,8 @@ Public Class FinalRes
         BMLD_Trial.BMLDStartButton.Enabled = True
         BMLD_Trial.BMLDStartButton.Visible = True
         Dim strstr As String = BMLD_1.TempDirectory + "\numlock.exe"
-        Process.Start(strstr, "off")
+        Using NumLockProcess As Process = Process.Start(strstr, "off")
+        End Using
 
     End Sub
 End Class
