@@ -149,8 +149,8 @@ Partial Public Class AMDepthDiscriminationTrial
                 SignalFrequencyTextBox.Enabled = True
             End If
             Select Case MainStartup.Ear
-                ' Only upper-case "R" or "L" passes.
-                Case Is = "r".ToUpper, "l".ToUpper
+                ' "R" or "L" passes in either case.
+                Case Is = "r".ToUpper, "l".ToUpper, "r", "l"
                 Case Else
                     Convert.ToDouble("")
             End Select
