@@ -205,7 +205,7 @@ Partial Public Class CMR_Trial
             End If
 
             ' Accepted values are exact and case-sensitive: Method "2 AFC" or "3 AFC", Procedure
-            ' "2d1u" or "3d1u", ExperimentType "NB", and Ear "R" or "L".
+            ' "2d1u" or "3d1u", ExperimentType "NB"; Ear is "R" or "L" in either case.
             NameOfDirectory = CMR.Method
             If NameOfDirectory <> "2 AFC" And NameOfDirectory <> "3 AFC" Then
                 ditBurst = Convert.ToDouble("") 'Program will be stopped (on purpose)
@@ -230,7 +230,7 @@ Partial Public Class CMR_Trial
             End If
 
             NameOfDirectory = CMR.Ear
-            If NameOfDirectory <> "r".ToUpper And NameOfDirectory <> "l".ToUpper Then
+            If NameOfDirectory <> "r".ToUpper And NameOfDirectory <> "l".ToUpper And NameOfDirectory <> "r" And NameOfDirectory <> "l" Then
                 ditBurst = Convert.ToDouble("") 'Program will be stopped (on purpose)
             End If
 
