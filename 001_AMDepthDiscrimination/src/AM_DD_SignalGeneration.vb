@@ -69,13 +69,12 @@ Public Class AM_DD_SignalGeneration
         Next i
 
         ' Two periods beyond the signal length leave room for the random start offset k, which can
-        ' reach a whole period. Example: 0.5 s at 16 Hz gives 8 + 2 = 10 periods. Round(x, 0)
-        ' rounds halves to even.
-        Dim AMModulatorLimit As Integer = Round(Round(SignalDuration * AMModulationRate, 0) + 2)
-        ' The buffer is sized as if one period were SamplingRate / AMModulationRate samples, but
-        ' each tile is 2 × TransitionDuration + 2 × SteadyStateDuration long. A 60 ms tile matches
-        ' about 16.7 Hz; a tile period longer than 1 / AMModulationRate writes past the end.
-        ReDim AMTrapezoidalModulator(AMModulatorLimit * (1 / AMModulationRate) * SamplingRate)
+        ' reach a whole period. Example: 0.5 s with a 60 ms period gives 9 + 2 = 11 periods.
+        ' Ceiling counts a partial period as a whole one.
+        Dim AMModulatorLimit As Integer = Ceiling(SignalDuration * SamplingRate / AMSinglePeriodModulatorLength) + 2
+        ' The buffer holds AMModulatorLimit whole tiles, each 2 × TransitionDuration + 2 ×
+        ' SteadyStateDuration long.
+        ReDim AMTrapezoidalModulator(AMModulatorLimit * AMSinglePeriodModulatorLength)
         For i = 1 To AMModulatorLimit
             For j = 1 To AMSinglePeriodModulator.Length - 1
                 ' The stride is Length - 1, which equals AMSinglePeriodModulatorLength, so the
