@@ -164,6 +164,24 @@ Namespace AMDepthDiscriminationTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>At 11 Hz with a 25 ms steady state the trapezoid rounds to more samples than 1 / 11 s holds at 48 kHz;
+        ''' the pair is still made.</summary>
+        <Fact>
+        Public Sub RateWhoseTrapezoidOutlastsItsPeriodStillMakesAPair()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    Enter(form.AMModulationRateTextBox, "11")
+                    Enter(form.AMSteadyStateDurationTextBox, "25")
+                    Enter(form.SignalDurationTextBox, "500")
+                    Enter(form.ISITextBox, "500")
+                    Assert.True(form.InputDataValidation())
+                    Dim pair = New AM_DD_SignalGeneration().AM_DD_MakeSignal(1)
+                    Assert.Equal(72001, pair.Length)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub StartRunsThePsychometricFunctionAndShowsTheTable()
             Run(Sub()
