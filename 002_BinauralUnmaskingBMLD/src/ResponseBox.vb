@@ -56,7 +56,7 @@ Public Class ResponseBox
         End If
         Dim TempNumlock As String = BMLD_1.TempDirectory & "\numlock.exe"
 
-        Process.Start(TempNumlock, "off")
+        Process.Start(TempNumlock, "off").Dispose()
         KeyboardButton.Enabled = False
         KeyboardButtonPressed = False
 
@@ -926,7 +926,7 @@ Public Class ResponseBox
     Private Sub KeyboardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KeyboardButton.Click
         If Not My.Computer.Keyboard.NumLock Then
             Dim TempNumlock As String = BMLD_1.TempDirectory & "\numlock.exe"
-            Process.Start(TempNumlock, "on")
+            Process.Start(TempNumlock, "on").Dispose()
             KeyboardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
             BMLD_1.KeyBoardActive = True
@@ -934,7 +934,7 @@ Public Class ResponseBox
         Else
             If Flag = False Then
                 Dim TempNumlock As String = BMLD_1.TempDirectory & "\numlock.exe"
-                Process.Start(TempNumlock, "off")
+                Process.Start(TempNumlock, "off").Dispose()
                 KeyboardButton.ForeColor = Color.Black
 
                 KeyboardButtonPressed = False
@@ -954,7 +954,7 @@ Public Class ResponseBox
             Dim CzasIcona, Czas As Integer
             If My.Computer.Keyboard.NumLock = False Then
                 Dim TempNumlock As String = BMLD_1.TempDirectory & "\numlock.exe"
-                Process.Start(TempNumlock, "on")
+                Process.Start(TempNumlock, "on").Dispose()
 
             End If
             If e.KeyCode = Keys.NumPad1 Then
