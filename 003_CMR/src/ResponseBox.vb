@@ -41,7 +41,7 @@ Public Class ResponseBox
         ' Windows reports NumPad1 and NumPad2 key codes only while NumLock is on. With NumLock
         ' off, keypad answers are impossible until keypad mode is switched on. Process.Start does
         ' not wait for numlock.exe to finish.
-        Process.Start(MaskProgDirectory & "\numlock.exe", "off")
+        Process.Start(MaskProgDirectory & "\numlock.exe", "off").Dispose()
 
         OvermodulationButton.Visible = False
 
@@ -94,7 +94,7 @@ Public Class ResponseBox
 
         If My.Computer.Keyboard.NumLock = True Then
             msg = CMR.TempDirectory
-            Process.Start(msg & "\numlock.exe", "off")
+            Process.Start(msg & "\numlock.exe", "off").Dispose()
         End If
 
         KeyboardButton.Enabled = False
@@ -1216,7 +1216,7 @@ no_signal_generation:
         ' old state.
         If My.Computer.Keyboard.NumLock = False Then
             msg = CMR.TempDirectory
-            Process.Start(msg & "\numlock.exe", "on")
+            Process.Start(msg & "\numlock.exe", "on").Dispose()
 
             KeyboardButton.ForeColor = Color.Green
             KeyboardButtonPressed = True
@@ -1225,7 +1225,7 @@ no_signal_generation:
             If Flag = False Then
 
                 msg = CMR.TempDirectory
-                Process.Start(msg & "\numlock.exe", "off")
+                Process.Start(msg & "\numlock.exe", "off").Dispose()
                 KeyboardButton.ForeColor = Color.Black
                 KeyboardButtonPressed = False
                 CMR.KeyBoardActive = False
@@ -1251,7 +1251,7 @@ no_signal_generation:
 
             If My.Computer.Keyboard.NumLock = False Then
                 msg = CMR.TempDirectory
-                Process.Start(msg & "\numlock.exe", "on")
+                Process.Start(msg & "\numlock.exe", "on").Dispose()
             End If
 
             KeyboardButton.ForeColor = Color.Green
