@@ -137,14 +137,14 @@ Public Class InitialChoice
 
 
         If My.Computer.Name.ToUpper = "LAPTOP64" Then
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Zenlenix\Documents\Visual Studio 2010\Projects\Psychoacoustics\PSYCHO\Psycho\bin\Debug"
             Else
 
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
             End If
         Else
-            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 13) = "C:\USERS\CALRELIN" Then
+            If Strings.Left(Directory.GetCurrentDirectory.ToUpper, 17) = "C:\USERS\CALRELIN" Then
                 TempDirectory = "C:\Users\Calrelin\Documents\Visual Studio 2010\Projects\PSYCHOACOUSTICS_LORRATO\Psychoacoustics\PSYCHOACOUSTICS\Psycho\bin\Debug"
             Else
                 TempDirectory = "C:\Users\Public\PSYCHOACOUSTICS"
@@ -156,6 +156,7 @@ Public Class InitialChoice
         ExtraFunctions.DecimalPointShapeChange()
 
         OperatingSystemDetection()
+        If OSName = "" Then Exit Sub
         ExtraFunctions.TurnOffSystemSounds()
         Dim Success = SoundCardFinding()
         If Success Then
@@ -228,13 +229,11 @@ Public Class InitialChoice
 
             MaxLevelForNoise = MaxLevelForSine - 12
             ' This is the RMS of a unit-amplitude sine (1/√2) lowered by MaxLevelForSine dB. For
-            ' 97 dB: 0.7071 × 10^(-4.85) ≈ 9.99e-6. It must run before MaxLevelForSine is rounded
-            ' again below.
+            ' 97 dB: 0.7071 × 10^(-4.85) ≈ 9.99e-6.
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
-            ' MaxLevelForSine is set again here, now rounded instead of floored. MinLevelForSine,
-            ' MinLevelForSine_TRUE, MaxLevelForNoise and UZeroDigital all keep the floored value
-            ' from above. For example, 97.6 gives 97 there and 98 here.
-            MaxLevelForSine = Math.Round(MYEXFU.LevelCalc(MeasuredVoltage), 0)
+            ' This sets the maximum again from the same floored level, so it matches the limits
+            ' above and UZeroDigital. Example: 97.6 gives 97.
+            MaxLevelForSine = Math.Floor(MYEXFU.LevelCalc(MeasuredVoltage))
 
             InputFileCreation()
         Else
@@ -359,7 +358,7 @@ Public Class InitialChoice
 
         If OperatingSystemFullName = "Unix" Then SystemMixer = My.Application.Info.DirectoryPath & "\sndvol.exe"
         ' Any version not matched above leaves OSName unchanged (empty at start-up) and ends the
-        ' program.
+        ' program. Close and Exit both return; POCZ sees the empty OSName and stops.
         If (OSName <> "WIN-VISTA") And (OSName <> "WIN7") And (OSName <> "WINXP") And (OSName <> "WIN2000") And (OSName <> "WINDOWS 8") And (OSName <> "WIN8.1") And (OSName <> "WINDOWS 10") And (OSName <> "WINDOWS 11") Then
             Dim ProgramName As String = Me.ProductName & " software, version  " & Me.ProductVersion
             MsgBox(ProgramName & ", has not been compiled for " & OperatingSystemFullName & ". " & CR & "You may use it with Windows 11, Windows 7, Windows 8, Windows 8.1, Windows XP or Windows 2000." _
@@ -447,7 +446,7 @@ Public Class InitialChoice
         buffer_description.ControlPositionNotify = True
         buffer_description.ControlVolume = True
         buffer_description.CanGetCurrentPosition = True
-        Dim Test_Buffer As Microsoft.DirectX.DirectSound.SecondaryBuffer
+        Dim Test_Buffer As Microsoft.DirectX.DirectSound.SecondaryBuffer = Nothing
         Try
             Test_Buffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(TempDirectory & "\" & "sound_24bit.wav", buffer_description, SoundDevice)
             ' DirectSound volume is in hundredths of a dB, so -9999 is about -100 dB. The test
@@ -469,6 +468,10 @@ Public Class InitialChoice
             SoundCardResolution = 16
             System.IO.File.WriteAllLines(TempDirectory & "\Resolution.txt", Resolution)
         End Try
+        If Not (Test_Buffer Is Nothing) Then
+            Test_Buffer.Dispose()
+        End If
+        SoundDevice.Dispose()
     End Sub
 
 
