@@ -163,7 +163,7 @@ Public Class GetMixerReady
 
 
 
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(InitialChoice.MixerNumber)
         End If
 
     End Sub
@@ -190,7 +190,7 @@ Public Class GetMixerReady
             Next
 
             Debug.WriteLine("--------------------------------------------------------------")
-            MixerControl.mixerClose(0)
+            MixerControl.mixerClose(InitialChoice.MixerNumber)
 
         End If
 
@@ -237,7 +237,7 @@ Public Class GetMixerReady
                     ' Fills Mcontrol with the mute control of this line. SetVolumeControl then
                     ' writes to whichever control was found.
                     MixerControl.GetVolumeControl(InitialChoice.MixerNumber, InitialChoice.NNGG(k).Value, MixerControl.MIXERCONTROL_CONTROLTYPE_MUTE, Mcontrol, index)
-                    MixerControl.SetVolumeControl(InitialChoice.MixerNumber, Mcontrol, 0)
+                    MixerControl.SetVolumeControl(InitialChoice.MixerNumber, Mcontrol, 1)
 
                 End If
             Next
