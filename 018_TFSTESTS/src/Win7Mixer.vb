@@ -40,6 +40,7 @@ Public Class Win7Mixer
     Public Function GetActiveCurrentMixerLinesWin7() As Object
         Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator()
         Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
+        ReDim MixerLines(endPoints.Count - 1)
         Dim MixerNames As String = ""
         Dim MixeLine As Integer = 0
         For i = 0 To endPoints.Count - 1
@@ -112,7 +113,7 @@ Public Class Win7Mixer
                 GetActiveCurrentMixerLinesWin7()
                 Dim deviceEnumerator = New CoreAudioApi.MMDeviceEnumerator
                 Dim endPoints = deviceEnumerator.EnumerateAudioEndPoints(CoreAudioApi.EDataFlow.eAll, CoreAudioApi.EDeviceState.All)
-                For k = 0 To MixerVolumeData.Length - 1
+                For k = 0 To Math.Min(MixerVolumeData.Length, MixerLines.Length) - 1
                     ' Assumes the active endpoints and their order are the same as when the file
                     ' was saved.
                     Dim device = endPoints.Item(MixerLines(k).LineIndex)
