@@ -46,7 +46,7 @@ Module FiltersAndFFT
         Dim Signal() As Double = iDFT(Spectrum)
         Dim FinalCoefficients(N) As Double
         For i = 1 To N
-            FinalCoefficients(i) = Signal(i) * 0.5 * (1.0# - Math.Cos(2 * Math.PI * i / (N - 1)))
+            FinalCoefficients(i) = Signal(i) * 0.5 * (1.0# - Math.Cos(2 * Math.PI * (i - 1) / (N - 1)))
         Next
         Return FinalCoefficients
     End Function
