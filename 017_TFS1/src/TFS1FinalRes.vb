@@ -159,15 +159,19 @@ Public Class TFS1FinalRes
         For Each SingleFile In FilesInFolder
         Next
         'each time when results are saved in the same folder the serial number for a given date is one unit greater than
-        'the number of all files with the same date that are in the folder.
-        FILE_NAME = TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
+        'the number of all files with the same date that are in the folder, raised past any name already in use.
+        Dim number As Integer = FilesInFolder.Length + 1
+        While System.IO.File.Exists(TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out")
+            number = number + 1
+        End While
+        FILE_NAME = TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
         ' Built from the same serial number as FILE_NAME, so the plot image and the .out file
         ' share a base name.
-        JPEG_Name = Convert.ToString(System.IO.Directory.GetCurrentDirectory) + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".jpg"
-        JPEG_Name_INFO = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".jpg"
+        JPEG_Name = Convert.ToString(System.IO.Directory.GetCurrentDirectory) + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".jpg"
+        JPEG_Name_INFO = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".jpg"
         TextBox1.ReadOnly = False
-        TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
-        TFS1.TFS1_Type1_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
+        TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
+        TFS1.TFS1_Type1_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
         TextBox1.ReadOnly = True
 
         ' making the contents of output data file
@@ -352,10 +356,14 @@ Public Class TFS1FinalRes
         For Each SingleFile In FilesInFolder
         Next
         'each time when results are saved in the same folder the serial number for a given date is one unit greater than
-        'the number of all files with the same date that are in the folder.
-        FILE_NAME = TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
-        TFS1.TFS1_Type2_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
-        TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(FilesInFolder.Length + 1) + ".out"
+        'the number of all files with the same date that are in the folder, raised past any name already in use.
+        Dim number As Integer = FilesInFolder.Length + 1
+        While System.IO.File.Exists(TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out")
+            number = number + 1
+        End While
+        FILE_NAME = TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
+        TFS1.TFS1_Type2_nazwa = InitialChoice.ApplicationRootDirectory + "\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
+        TextBox1.Text = "...\TFS1\output_data\" + TFS1.Subject + "\" + TFS1.Subject + "_" + dt + Month_String + Year_String + "_" + Convert.ToString(number) + ".out"
         ' making the contents of output data file
 
         Line(0) = "TFS software by KLW and RTN run at " & Date.Now & ":" & Date.Now.Millisecond
