@@ -236,7 +236,7 @@ Public Class BIN_TFSFinalRes
         DiskInfo = New System.IO.DirectoryInfo(System.IO.Directory.GetCurrentDirectory())
         ' The new file number is one more than the count of files already saved for this subject
         ' on this date. If subject_ddmmyy_1.out and subject_ddmmyy_2.out exist, the new file is
-        ' subject_ddmmyy_3.out. File.WriteAllLines overwrites any file with that name.
+        ' subject_ddmmyy_3.out, or the next number whose file does not exist.
         ListOfFiles = DiskInfo.GetFiles(BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_*.out")
 
         For Each TFS_FILE In ListOfFiles
@@ -245,28 +245,32 @@ Public Class BIN_TFSFinalRes
 
         '
         ' The number of files with the same date
-        ' gives the number of the new file
+        ' gives the number of the new file, raised past any name already in use
         '
 
-        FileName = BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+        Dim number As Integer = ListOfFiles.Length + 1
+        While System.IO.File.Exists(BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out"))
+            number = number + 1
+        End While
+        FileName = BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
 
         ' This is the absolute path of the plot image. It shares the .out file's number so the two
         ' files pair up, and it is set only on threshold runs.
-        JPEG_Name = Convert.ToString(System.IO.Directory.GetCurrentDirectory()) + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".jpg")
+        JPEG_Name = Convert.ToString(System.IO.Directory.GetCurrentDirectory()) + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".jpg")
 
         If InitialChoice.LORRATOChristian = "FrequencyAsAnAdaptive" Then
 
-            JPEG_Name_INFO = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".jpg")
+            JPEG_Name_INFO = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".jpg")
             TextBox1.ReadOnly = False
-            TextBox1.Text = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
-            BIN_MAIN.BIN_Nazwa = InitialChoice.ApplicationRootDirectory + "\TFS1\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+            TextBox1.Text = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
+            BIN_MAIN.BIN_Nazwa = InitialChoice.ApplicationRootDirectory + "\TFS1\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
             TextBox1.ReadOnly = True
         Else
-            JPEG_Name_INFO = "...\Output_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".jpg")
+            JPEG_Name_INFO = "...\Output_data\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".jpg")
             TextBox1.ReadOnly = False
-            TextBox1.Text = "...\Output_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+            TextBox1.Text = "...\Output_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
             ' BIN_Nazwa records the full path of the .out file just named.
-            BIN_MAIN.BIN_Nazwa = InitialChoice.ApplicationRootDirectory + "\Output_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+            BIN_MAIN.BIN_Nazwa = InitialChoice.ApplicationRootDirectory + "\Output_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
             TextBox1.ReadOnly = True
         End If
 
@@ -419,13 +423,17 @@ Public Class BIN_TFSFinalRes
 
         '
         ' The number of files with the same date
-        ' gives the number of the new file
+        ' gives the number of the new file, raised past any name already in use
         '
 
-        FileName = BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+        Dim number As Integer = ListOfFiles.Length + 1
+        While System.IO.File.Exists(BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out"))
+            number = number + 1
+        End While
+        FileName = BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
 
-        TextBox1.Text = "...\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
-        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDirectory + "\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString((ListOfFiles.Length + 1)) + Convert.ToString(".out")
+        TextBox1.Text = "...\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
+        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDirectory + "\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + DayString + MonthString + YearString + "_" + Convert.ToString(number) + Convert.ToString(".out")
 
         Data(0) = "TFSLF software J. Doe and R. Roe run at " + CStr(Date.Now) + ":" + Convert.ToString(Date.Now.Millisecond)
         Data(1) = "Headphones give ..................... = " + CStr(My.Forms.InitialChoice.HeadphonesEmits) + " dB SPL" + "   for " + CStr(My.Forms.InitialChoice.Voltage) + " V RMS"
@@ -499,7 +507,8 @@ Public Class BIN_TFSFinalRes
         ' resumed. Process.Start throws if that file is missing, and it does so before any
         ' BIN_MAIN state below is restored.
         Dim miFun As String = InitialChoice.TempDirectory + "\numlock.exe"
-        System.Diagnostics.Process.Start(miFun, "off")
+        Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(miFun, "off")
+        End Using
 
         If InitialChoice.BINPracticingButtonPressed = True Then
 
