@@ -91,7 +91,8 @@ Public Class TFS1Plot
 
 
         Dim numlockstring As String = InitialChoice.TempDirectory + "\" + "numlock.exe"
-        Process.Start(numlockstring, "off")
+        Using Numlock As Process = Process.Start(numlockstring, "off")
+        End Using
 
         TFS1.Refresh()
         ' The form is hidden, not closed, so this instance stays in existence.
@@ -274,6 +275,9 @@ Public Class TFS1Plot
         ' be showing and not covered. TopMost on the form keeps it in front.
         g2.CopyFromScreen(CInt(Me.Location.X * TFS1.sclX), CInt(Me.Location.Y * TFS1.sclY), 0, 0, bmp.Size, CopyPixelOperation.SourceCopy)
         bmp.Save(TFS1FinalRes.JPEG_Name.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg) ' GDI+ under Mono takes no "\" in a path
+        g2.Dispose()
+        bmp.Dispose()
+        g1.Dispose()
 
     End Sub
     ''' <summary>
