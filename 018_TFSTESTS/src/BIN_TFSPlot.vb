@@ -69,7 +69,8 @@ Public Class BIN_TFSPlot
         End If
 
         Dim numlockstring As String = InitialChoice.TempDirectory + "\" + "numlock.exe"
-        Process.Start(numlockstring, "off")
+        Using Numlock As Process = Process.Start(numlockstring, "off")
+        End Using
 
         BIN_MAIN.Refresh()
         ' The form is hidden, not closed, so this instance stays in existence.
@@ -256,6 +257,9 @@ Public Class BIN_TFSPlot
         ' be showing and not covered. TopMost on the form keeps it in front.
         g2.CopyFromScreen(CInt(Me.Location.X * BIN_MAIN.sclX), CInt(Me.Location.Y * BIN_MAIN.sclY), 0, 0, bmp.Size, CopyPixelOperation.SourceCopy)
         bmp.Save(BIN_TFSFinalRes.JPEG_Name.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg) ' GDI+ under Mono takes no "\" in a path
+        g2.Dispose()
+        bmp.Dispose()
+        g1.Dispose()
 
     End Sub
     ''' <summary>
