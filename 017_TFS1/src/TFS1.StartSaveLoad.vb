@@ -159,7 +159,8 @@ KEYBOARD:
                 NumLockCommand = InitialChoice.TempDirectory + "\numlock.exe"
                 ' Process.Start returns without waiting, so NumLock may still be on when
                 ' validation begins.
-                System.Diagnostics.Process.Start(NumLockCommand, "off")
+                Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(NumLockCommand, "off")
+                End Using
             End If
             '
             CorrectResponcesType2 = 0
@@ -404,7 +405,7 @@ pause201:
                 Ex_nonpract = Subject + ".in"
             End If
             '
-            If Ex_nonpract = "Example.in" Then
+            If String.Equals(Ex_nonpract, "Example.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File Example.in is protected, ReadOnly file." + vbNewLine + "Choose any other name for subject to run experiment.")
                 InitialChoice.DataHasBeenSaved = False
             Else
