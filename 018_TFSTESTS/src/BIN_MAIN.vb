@@ -538,7 +538,7 @@ Partial Public Class BIN_MAIN
             ToSave(7) = Convert.ToString(StartingPhaseShift)
             ToSave(8) = "End"
             DataFileName = Subject & ".in"
-            If DataFileName = "Example.in" Then
+            If String.Equals(DataFileName, "Example.in", StringComparison.OrdinalIgnoreCase) Then
                 MsgBox("File " & DataFileName & " is protected, ReadOnly file." & Chr(13) & "Choose any other name for subject to run experiment.", 4096, "On Top")
                 InputDataChecked = False
                 ' Converting a blank string throws, which jumps to the Catch. The protected
