@@ -809,8 +809,9 @@ Public Class ResponseBox
         Application.DoEvents() ' take any commands from joystick or menus
 
         If InitialChoice.SoundCardResolution = 16 Then
-            ' A new device and buffer are made for every trial, and the buffer is disposed after
-            ' playback.
+            ' A new device and buffer are made for every trial; the previous device is disposed
+            ' first, and the buffer after playback.
+            SoundDevice.Dispose()
             SoundDevice = New Microsoft.DirectX.DirectSound.Device()
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim Desc As New BufferDescription()
@@ -833,6 +834,7 @@ Public Class ResponseBox
         End If
 
         If InitialChoice.SoundCardResolution = 24 Then
+            SoundDevice.Dispose()
             SoundDevice = New Microsoft.DirectX.DirectSound.Device()
             SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
             Dim Desc As New BufferDescription()
@@ -1163,6 +1165,7 @@ Public Class ResponseBox
             Response = 0
 
             If InitialChoice.SoundCardResolution = 16 Then
+                SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim Desc As New BufferDescription()
@@ -1183,6 +1186,7 @@ Public Class ResponseBox
             End If
 
             If InitialChoice.SoundCardResolution = 24 Then
+                SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim Desc As New BufferDescription()
@@ -1358,7 +1362,8 @@ Public Class ResponseBox
             binary_filename2 = InitialChoice.TempDirectory + "\numlock.exe"
             ' Num Lock is switched off again when the run ends, whether here, in GenerateSignals
             ' or on STOP.
-            System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+            Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+            End Using
 
             KeyboardActive = False
             KeyboardButtonPressed = False
@@ -1417,6 +1422,7 @@ Public Class ResponseBox
             '--------------------------------------------------------------------------
 
             If InitialChoice.SoundCardResolution = 16 Then
+                SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim Desc As New BufferDescription()
@@ -1437,6 +1443,7 @@ Public Class ResponseBox
             End If
 
             If InitialChoice.SoundCardResolution = 24 Then
+                SoundDevice.Dispose()
                 SoundDevice = New Microsoft.DirectX.DirectSound.Device()
                 SoundDevice.SetCooperativeLevel(Me.Handle, CooperativeLevel.Priority)
                 Dim Desc As New BufferDescription()
@@ -1605,7 +1612,8 @@ Public Class ResponseBox
             ResponseButton2.Visible = False
             Dim binary_filename2 As String
             binary_filename2 = InitialChoice.TempDirectory + "\numlock.exe"
-            System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+            Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+            End Using
 
             KeyboardActive = False
             KeyboardButtonPressed = False
@@ -1731,7 +1739,8 @@ Public Class ResponseBox
         '---------------------------------------------------------------------------------
         Dim binary_filename2 As String
         binary_filename2 = InitialChoice.TempDirectory + "\numlock.exe"
-        System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+        Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(binary_filename2, "off") 'This turns the Num Lock off for the test
+        End Using
         KeyboardActive = False
         KeyboardButtonPressed = False
 
@@ -2064,7 +2073,8 @@ Public Class ResponseBox
             If Not My.Computer.Keyboard.NumLock Then 'This turns the NumLock ON
                 Dim binary_filename As String
                 binary_filename = InitialChoice.TempDirectory + "\numlock.exe"
-                System.Diagnostics.Process.Start(binary_filename, "on")
+                Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(binary_filename, "on")
+                End Using
             End If
 
             If e.KeyCode = Keys.NumPad1 Then
@@ -2219,7 +2229,8 @@ Public Class ResponseBox
         If Not My.Computer.Keyboard.NumLock Then 'This turns the NumLock ON
             Dim binary_filename As String
             binary_filename = InitialChoice.TempDirectory + "\numlock.exe"
-            System.Diagnostics.Process.Start(binary_filename, "on")
+            Using numlock_proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(binary_filename, "on")
+            End Using
             KeyboardActive = True
             KeyboardButtonPressed = True
         End If
