@@ -60,7 +60,8 @@ Public Class BIN_ResponseBox
         TempProgram.Append("\")
         TempProgram.Append("numlock.exe")
         ArgString = "off"
-        Call Process.Start(TempProgram.ToString, ArgString)
+        Using Numlock As Process = Process.Start(TempProgram.ToString, ArgString)
+        End Using
         KeyboardActive = False
         KeyboardButtonPressed = False
         BIN_MAIN.OverTextBox.Visible = False
@@ -552,6 +553,7 @@ Public Class BIN_ResponseBox
 
         If InitialChoice.SoundCardResolution = 16 Then
 
+            Sounddevice.Dispose()
             Sounddevice = New Microsoft.DirectX.DirectSound.Device
             ' Priority level is tied to this form's window handle, so the form must already be
             ' shown before the first trial.
@@ -578,6 +580,7 @@ Public Class BIN_ResponseBox
         If InitialChoice.SoundCardResolution = 24 Then
 
 
+            Sounddevice.Dispose()
             Sounddevice = New Microsoft.DirectX.DirectSound.Device
             Sounddevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
             Dim BufferDescription As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -955,6 +958,7 @@ Public Class BIN_ResponseBox
 
             If InitialChoice.SoundCardResolution = 16 Then
 
+                Sounddevice.Dispose()
                 Sounddevice = New Microsoft.DirectX.DirectSound.Device
                 Sounddevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BufferDescription As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -978,6 +982,7 @@ Public Class BIN_ResponseBox
 
             If InitialChoice.SoundCardResolution = 24 Then
 
+                Sounddevice.Dispose()
                 Sounddevice = New Microsoft.DirectX.DirectSound.Device
                 Sounddevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BufferDescription As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -1433,6 +1438,7 @@ Public Class BIN_ResponseBox
 
             If InitialChoice.SoundCardResolution = 16 Then
 
+                Sounddevice.Dispose()
                 Sounddevice = New Microsoft.DirectX.DirectSound.Device
                 Sounddevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BufferDescription As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -1456,6 +1462,7 @@ Public Class BIN_ResponseBox
 
             If InitialChoice.SoundCardResolution = 24 Then
 
+                Sounddevice.Dispose()
                 Sounddevice = New Microsoft.DirectX.DirectSound.Device
                 Sounddevice.SetCooperativeLevel(Me.Handle, Microsoft.DirectX.DirectSound.CooperativeLevel.Priority)
                 Dim BufferDescription As New Microsoft.DirectX.DirectSound.BufferDescription
@@ -1619,7 +1626,8 @@ Public Class BIN_ResponseBox
             TempProgram.Append("\")
             TempProgram.Append("numlock.exe")
             ArgString = "off"
-            Call Process.Start(TempProgram.ToString, ArgString)
+            Using Numlock As Process = Process.Start(TempProgram.ToString, ArgString)
+            End Using
             KeyboardActive = False
             KeyboardButtonPressed = False
             BIN_MAIN.OverTextBox.Visible = False
@@ -1644,7 +1652,8 @@ Public Class BIN_ResponseBox
             TempProgram.Append("\")
             TempProgram.Append("numlock.exe")
             ArgString = "on"
-            Call Process.Start(TempProgram.ToString, ArgString)
+            Using Numlock As Process = Process.Start(TempProgram.ToString, ArgString)
+            End Using
             KeyboardActive = True
             KeyboardButtonPressed = True
         End If
@@ -1666,7 +1675,8 @@ Public Class BIN_ResponseBox
                 TempProgram.Append("\")
                 TempProgram.Append("numlock.exe")
                 ArgString = "on"
-                Call Process.Start(TempProgram.ToString, ArgString)
+                Using Numlock As Process = Process.Start(TempProgram.ToString, ArgString)
+                End Using
             End If
 
             Dim i As Integer
