@@ -212,6 +212,22 @@ Namespace TFSLFTests
                    End Sub, files:={file1})
         End Sub
 
+        ''' <summary>Start with the mixer volumes saved for more active outputs than there are now (a headset unplugged
+        ''' since Settings) sets the output that is there and starts the run.</summary>
+        <Fact>
+        Public Sub Start_MixerSavedForMoreOutputs_StartsTheRun()
+            Dim dir = Prepare()
+            File.WriteAllLines(Path.Combine(dir, "Win7MixerVolume.txt"), {"0", "0"})
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.SubjectTextBox, "Tina")
+                       f.StartButton.PerformClick()
+                       Dim rb = OpenForm(Of Global.TFS_TESTS.BIN_ResponseBox)()
+                       Assert.NotNull(rb)
+                       rb.BreakButton.PerformClick()
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub Help_AboutShowsAboutBox2_BackCloses()
             Dim dir = Prepare()
