@@ -175,6 +175,27 @@ Namespace TFSLFTests
                    End Sub)
         End Sub
 
+        ''' <summary>With an earlier result file of the day deleted, the new run's file takes the next free number and
+        ''' the later file that stands keeps its results.</summary>
+        <Fact>
+        Public Sub FixedLevelRun_AfterADeletedResultFile_KeepsTheLaterOne()
+            Dim dir = Prepare()
+            Dim today = Date.Now.ToString("ddMMyy", Globalization.CultureInfo.InvariantCulture)
+            Dim later = Path.Combine(dir, "TFS_LF", "OUT_LF_data", "Fix", "Fix_" & today & "_2.out")
+            Directory.CreateDirectory(Path.GetDirectoryName(later))
+            File.WriteAllText(later, "earlier session")
+            UI.Run(Sub()
+                       Dim f = Start(dir)
+                       Enter(f.SubjectTextBox, "Fix")
+                       Enter(f.StimulusDurationTextBox, "50")
+                       Enter(f.ISITextBox, "50")
+                       f.StartButton.PerformClick()
+                       Dim res = Answer(Function(i) i >= 2 AndAlso i < 4 OrElse i Mod 2 = 0)
+                       Assert.Equal("earlier session", File.ReadAllText(later))
+                       Assert.Equal("...\OUT_LF_data\Fix\Fix_" & today & "_3.out", res.TextBox1.Text)
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub LoadInput_TwoBlocks_GiveTwoRuns_EachStartTakesItsBlock()
             Dim dir = Prepare()
