@@ -132,10 +132,6 @@ Public Class MainStartup
                 ' A sine of amplitude 1 has RMS 1/sqrt 2, scaled down by the maximum level. A
                 ' maximum of 100 dB gives 0.7071 * 1e-5 = 7.07e-6.
                 UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
-
-                ' This sets the maximum again from the same floored level, so it matches the
-                ' minimums, the noise cap and UZeroDigital. For example, 93.6 gives 93.
-                MaxLevelForSine = Math.Floor(.LevelCalc(MeasuredVoltage))
             End With
 
         Else

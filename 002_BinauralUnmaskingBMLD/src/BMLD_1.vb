@@ -323,10 +323,6 @@ Public Class BMLD_1
             ' the floored value, so it stays ahead of the reassignment below.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-(MaxLevelForSine / 20)))
 
-            ' This sets the maximum again from the same floored level, so it matches the limits
-            ' above and UZeroDigital. Example: 99.6 gives 99.
-            MaxLevelForSine = Math.Floor(DalroLixInstance.LevelCalc(MeasuredVoltage))
-
             BMLDExperimentType = 1
 
 

@@ -247,9 +247,6 @@ Public Class CMR
             ' This is the digital RMS for 0 dB. A full-scale sine has RMS 1/√2, and that is scaled
             ' down by the maximum level. With a maximum of 100 dB it is 0.7071 × 10^-5 ≈ 7.07e-6.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' This sets the maximum again from the same floored level, so it matches the values
-            ' derived from it above (107.6 gives 107).
-            MaxLevelForSine = Math.Floor(MyDalroLix.LevelCalc(MeasuredVoltage))
         Else
             Application.Exit()
         End If

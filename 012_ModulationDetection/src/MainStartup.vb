@@ -268,9 +268,6 @@ Public Class MainStartup
             ' sine lowered by MaxLevelForSine dB. For example, 100 dB gives 0.7071 × 10^-5 ≈
             ' 7.07e-6.
             MaxLevelForNoise = MaxLevelForSine - 12.0# : UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' This sets the maximum again from the same floored level, so it matches the values
-            ' derived above. For example, 97.6 dB gives 97.
-            MaxLevelForSine = Math.Floor(olFunction.LevelCalc(MeasuredVoltage))
         Else
             Application.Exit()
         End If

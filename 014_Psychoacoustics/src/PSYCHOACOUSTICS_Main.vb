@@ -308,8 +308,6 @@ Public Class PSYCHOACOUSTICS_Main
             ' 1/sqrt(2) times the linear amplitude ratio for MaxLevelForSine dB. With 102 this is
             ' 0.7071 × 10^(-5.1), about 5.6e-6.
             UZeroDigital = OneOverSqrtTwo * (10 ^ (-MaxLevelForSine / 20))
-            ' Sets the maximum again from the same floored level, so it matches the values above.
-            MaxLevelForSine = Math.Floor(DalroLixC.LevelCalc(MeasuredVoltage))
             ' START is still 0 on the first load, so these assignments do not launch anything.
             SWPTCComboBox.SelectedIndex = 0
             TFSComboBox.SelectedIndex = 0

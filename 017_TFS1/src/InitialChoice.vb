@@ -236,9 +236,6 @@ Public Class InitialChoice
             ' This is the RMS of a unit-amplitude sine (1/√2) lowered by MaxLevelForSine dB. For
             ' 97 dB: 0.7071 × 10^(-4.85) ≈ 9.99e-6.
             UZeroDigital = OneOverSqrtTwo * 10 ^ (-MaxLevelForSine / 20)
-            ' This sets the maximum again from the same floored level, so it matches the limits
-            ' above and UZeroDigital. Example: 97.6 gives 97.
-            MaxLevelForSine = Math.Floor(MYEXFU.LevelCalc(MeasuredVoltage))
 
             InputFileCreation()
         Else
