@@ -126,7 +126,7 @@ Partial Public Class CMR_Trial
             ' from 2. Starting k at 1 skips only the header's first character, and the header is
             ' never read back.
             For k = 1 To allText.Length - 1 'Control characters mark the end of a line
-                If Convert.ToSByte(allText(k)) >= 32 Then
+                If AscW(allText(k)) >= 32 Then
                     txtLine = txtLine & allText.Chars(k)
                 ElseIf txtLine <> "" Then
                     inputString(Countr) = txtLine

@@ -77,6 +77,24 @@ Namespace CMRTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A file whose subject name holds a letter beyond ASCII loads; the name box then drops the letter
+        ''' as it does when one is typed.</summary>
+        <Fact>
+        Public Sub LoadTakesAFileWithAnAccentedLetter()
+            Dim zoe As String = Path.Combine(Program, "Input_data", "Zoe", "Zoe.in")
+            Run(Sub()
+                    Dim setup = Start()
+                    Dim lines = File.ReadAllLines(ExampleFile)
+                    lines(3) = "Zoë"
+                    Directory.CreateDirectory(Path.GetDirectoryName(zoe))
+                    File.WriteAllLines(zoe, lines)
+                    setup.LoadInDataButton.PerformClick()
+                    Assert.Equal("Zo", setup.SubjectTextBox.Text)
+                    Assert.Equal("300", setup.ISITextBox.Text)
+                End Sub, files:={zoe})
+            Assert.Contains("invalid character", Assert.Single(Messages))
+        End Sub
+
         ''' <summary>Save writes the subject's file and refuses the example's name; 3 AFC is refused for forward
         ''' masking, which leaves 2 AFC in the combo and in CMR.Method alike.</summary>
         <Fact>
