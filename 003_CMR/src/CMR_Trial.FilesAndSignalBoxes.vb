@@ -169,6 +169,9 @@ Partial Public Class CMR_Trial
                 CMR.LNN = False
             End If
 
+        Else
+            Directory.SetCurrentDirectory(CMR.ApplicationRootDirectory)
+            Exit Sub
         End If
 
         Try

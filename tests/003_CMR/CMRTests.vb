@@ -95,6 +95,24 @@ Namespace CMRTests
             Assert.Contains("invalid character", Assert.Single(Messages))
         End Sub
 
+        ''' <summary>Cancelling the load dialog leaves the form as it was, the number of turnpoints among it.</summary>
+        <Fact>
+        Public Sub CancelledLoadLeavesTheFormAsItWas()
+            Run(Sub()
+                    Dim setup = Start()
+                    setup.LoadInDataButton.PerformClick()
+                    setup.NoOfTurnpointsComboBox.SelectedIndex = 2
+                    Dim cancel As New System.Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler cancel.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+                    cancel.Start()
+                    setup.LoadInDataButton.PerformClick()
+                    cancel.Stop()
+                    Assert.Equal(2, setup.NoOfTurnpointsComboBox.SelectedIndex)
+                    Assert.Equal(12, Forms.CMR.TotalNofTurnpoints)
+                End Sub, files:={ExampleFile})
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>Save writes the subject's file and refuses the example's name; 3 AFC is refused for forward
         ''' masking, which leaves 2 AFC in the combo and in CMR.Method alike.</summary>
         <Fact>
