@@ -494,9 +494,9 @@ Public Class AMDepthDiscriminationTrial
             Dim g As Double
             g = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelTextBox.Text))
 
-            ' The sine range applies to AM and FM types. The second check below applies the noise
+            ' The sine range applies to AM, FM and SS types. The second check below applies the noise
             ' maximum to BN and NB, keeping the sine minimum.
-            If (MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM") And (g > MainStartup.MaxLevelForSine Or g < MainStartup.MinLevelForSine) Then
+            If (MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "SS") And (g > MainStartup.MaxLevelForSine Or g < MainStartup.MinLevelForSine) Then
 
                 ReDim s(4)
                 s(0) = "Number from a range of ("

@@ -167,6 +167,21 @@ Namespace ModulationIdentificationTests
             Assert.Contains("cannot be acheived", UI.Messages(0))
         End Sub
 
+        ''' <summary>The AM depth set-up (no label opens it) refuses a sine-carrier level above the calibrated maximum.</summary>
+        <Fact>
+        Public Sub AMDepthSetupRefusesASineLevelAboveTheMaximum()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Dim form = Global.Modulation_Identification.My.MyProject.Forms.AMDepthDiscriminationTrial
+                       form.Show()
+                       UI.Enter(form.ExperimentTypeTextBox, "SS")
+                       UI.Enter(form.SignalLevelTextBox, "120")
+                       Assert.Equal("", form.SignalLevelTextBox.Text)
+                   End Sub)
+            Assert.Single(UI.Messages)
+            Assert.EndsWith(": 99) expected!!", UI.Messages(0))
+        End Sub
+
         <Fact>
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
