@@ -182,6 +182,22 @@ Namespace ModulationIdentificationTests
             Assert.EndsWith(": 99) expected!!", UI.Messages(0))
         End Sub
 
+        ''' <summary>A lower-case ear, which its box and the validation take, survives the AM depth set-up's restoration
+        ''' after a session.</summary>
+        <Fact>
+        Public Sub AMDepthRestorationKeepsALowerCaseEar()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Dim form = Global.Modulation_Identification.My.MyProject.Forms.AMDepthDiscriminationTrial
+                       form.Show()
+                       UI.Enter(form.ExperimentTypeTextBox, "SS")
+                       form.EarTextBox.Text = "l"
+                       form.AMDepthDiscriminationDataRestoration()
+                       Assert.Equal("l", form.EarTextBox.Text)
+                   End Sub)
+            Assert.Empty(UI.Messages)
+        End Sub
+
         <Fact>
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
