@@ -661,9 +661,7 @@ Public Class MELTENOR
             ' follows it. File.WriteAllLines ends every line with one, so the last line is kept.
             For i = 1 To mystring.Length - 1
 
-                ' Convert.ToSByte throws for characters above code 127, and this loop runs before
-                ' the Try below.
-                If (Convert.ToSByte(mystring(i))) >= 32 Then
+                If AscW(mystring(i)) >= 32 Then
 
                     CopyOfLoadedFile = CopyOfLoadedFile & mystring(i)
                 Else

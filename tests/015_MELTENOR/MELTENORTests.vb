@@ -89,6 +89,21 @@ Namespace MELTENORTests
                    End Sub)
         End Sub
 
+        ''' <summary>A file of the user's own whose title has an accented letter loads like the example.</summary>
+        <Fact>
+        Public Sub LoadTakesAFileWithAnAccentedTitle()
+            UI.Run(Sub()
+                       Start()
+                       Dim own = Path.Combine(Root, "Input_Data", "Zoe", "Zoe.in")
+                       Directory.CreateDirectory(Path.GetDirectoryName(own))
+                       File.WriteAllText(own, File.ReadAllText(Example).Replace("Input data to", "Données de").Replace("AFExample", "Zoe"))
+                       UI.Files.Enqueue(own)
+                       Main.LoadButton.PerformClick()
+                       Assert.Equal("Zoe", Main.SubjectTextBox.Text)
+                       Assert.Equal(25.2, Global.MELTENOR.MELTENOR.Threshold(15))
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesSubjectFileAndItsCopyButRefusesTheExampleName()
             UI.Run(Sub()
