@@ -609,7 +609,7 @@ Public Class MELTENOR
             InputFile(8) = "For subject " & Subject & ""
 
             ''''''''''''''''''''''
-            If Ear = "L" Then
+            If UCase(Ear) = "L" Then
                 Laterality = "LEFT"
             Else
                 Laterality = "RIGHT"

@@ -120,6 +120,21 @@ Namespace MELTENORTests
                    End Sub)
         End Sub
 
+        ''' <summary>A left ear written in lower case, as the ear box takes it, is saved as the left ear.</summary>
+        <Fact>
+        Public Sub SaveKeepsALowerCaseLeftEar()
+            UI.Run(Sub()
+                       Start()
+                       Dim own = Path.Combine(Root, "Input_Data", "AB", "AB.in")
+                       Directory.CreateDirectory(Path.GetDirectoryName(own))
+                       File.WriteAllText(own, File.ReadAllText(Example).Replace("AFExample", "AB").Replace("LEFT", "left"))
+                       UI.Files.Enqueue(own)
+                       Main.LoadButton.PerformClick()
+                       Main.SaveInDataButton.PerformClick()
+                       Assert.Contains("Tested ear: LEFT", File.ReadAllLines(own))
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub PlotFilterFitsTheDataWithTheFittingProgramAndDrawsTheFilter()
             UI.Run(Sub()
