@@ -130,8 +130,8 @@ Public Class SignalsForward
           Next
         End If
 
-        Dim SIGNALS_Left(Int((2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
-        Dim SIGNALS_Right(Int((2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
+        Dim SIGNALS_Left(Int(2 * RightEarSignalDelay + (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
+        Dim SIGNALS_Right(Int(2 * RightEarSignalDelay + (2 * BMLDMaskerDuration + 2 * SignalDelayAheadMasker + 2 * BMLDSignalDuration + BMLDisi) / 1000 * SamplingRate)) As Double
         For k = 1 To LeftEarProbeSignal.Length - 1
           SIGNALS_Left(k) = NOISE_SIGNAL_FORWARD(1, k)
           SIGNALS_Right(k) = NOISE_SIGNAL_FORWARD(2, k)

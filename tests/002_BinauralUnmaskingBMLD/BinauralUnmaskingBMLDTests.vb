@@ -296,6 +296,24 @@ Namespace BinauralUnmaskingBMLDTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>Forward masking with a tone as signal, loaded from a file that keeps the time-shifted probe type
+        ''' (1000 µs): the tone probe is written to S#.wav.</summary>
+        <Fact>
+        Public Sub ForwardToneProbeWithATimeShiftIsWritten()
+            Dim tone = Path.Combine(Program, "Tone.in")
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    Dim lines = File.ReadAllLines(Example("BMLDExampleFORNoise"))
+                    lines(7) = "Bob" : lines(36) = "0" : lines(43) = "1" : lines(44) = "1000"
+                    File.WriteAllLines(tone, lines)
+                    setup.LoadInDataButton.PerformClick()
+                    setup.SaveInDtataButton.PerformClick()
+                    Forms.SignalsForward.CalculateSineForBMLD_FORWARD(1)
+                    Assert.True(File.Exists(Path.Combine(Program, "S#.wav")))
+                End Sub, files:={tone})
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>NmR: the right ear of the played sound holds the typed right-ear masker band (2000/400 Hz), not the
         ''' left-ear one (1000/300 Hz).</summary>
         <Fact>
