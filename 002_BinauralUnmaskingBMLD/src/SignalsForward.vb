@@ -312,8 +312,8 @@ Public Class SignalsForward
           Next
 
         End If
-        Dim SIGNALS_Left(NumberOfSamples3AFC) As Double
-        Dim SIGNALS_Right(NumberOfSamples3AFC) As Double
+        Dim SIGNALS_Left(3 * RightEarSignalDelay + NumberOfSamples3AFC) As Double
+        Dim SIGNALS_Right(3 * RightEarSignalDelay + NumberOfSamples3AFC) As Double
         For kk = 1 To LeftEarProbeSignal.Length - 1
           SIGNALS_Left(kk) = NOISE_SIGNAL_FORWARD(1, kk)
           SIGNALS_Right(kk) = NOISE_SIGNAL_FORWARD(2, kk)

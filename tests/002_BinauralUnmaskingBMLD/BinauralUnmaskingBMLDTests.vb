@@ -297,7 +297,7 @@ Namespace BinauralUnmaskingBMLDTests
         End Sub
 
         ''' <summary>Forward masking with a tone as signal, loaded from a file that keeps the time-shifted probe type
-        ''' (1000 µs): the tone probe is written to S#.wav.</summary>
+        ''' (1000 µs): the tone probe is written to S#.wav, in 2 AFC and in 3 AFC.</summary>
         <Fact>
         Public Sub ForwardToneProbeWithATimeShiftIsWritten()
             Dim tone = Path.Combine(Program, "Tone.in")
@@ -307,9 +307,13 @@ Namespace BinauralUnmaskingBMLDTests
                     lines(7) = "Bob" : lines(36) = "0" : lines(43) = "1" : lines(44) = "1000"
                     File.WriteAllLines(tone, lines)
                     setup.LoadInDataButton.PerformClick()
-                    setup.SaveInDtataButton.PerformClick()
-                    Forms.SignalsForward.CalculateSineForBMLD_FORWARD(1)
-                    Assert.True(File.Exists(Path.Combine(Program, "S#.wav")))
+                    For Each method In {0, 1}
+                        setup.MethodComboBox.SelectedIndex = method
+                        setup.SaveInDtataButton.PerformClick()
+                        File.Delete(Path.Combine(Program, "S#.wav"))
+                        Forms.SignalsForward.CalculateSineForBMLD_FORWARD(1)
+                        Assert.True(File.Exists(Path.Combine(Program, "S#.wav")), setup.MethodComboBox.Text)
+                    Next
                 End Sub, files:={tone})
             Assert.Empty(Messages)
         End Sub
