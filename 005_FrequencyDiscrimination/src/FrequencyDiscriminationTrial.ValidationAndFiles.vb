@@ -296,9 +296,7 @@ Partial Public Class FrequencyDiscriminationTrial
             ' the header loses it. Any character below 32 ends a token, and runs of such
             ' characters make no entry, so blank lines are dropped and tabs also split fields.
             For i = 1 To NewFileRelation.Length - 1 Step 1
-                ' The file must be plain ASCII. ToSByte throws OverflowException on any character
-                ' above 127, and this loop runs outside the Try below.
-                If Convert.ToSByte(NewFileRelation(i)) >= 32 Then
+                If AscW(NewFileRelation(i)) >= 32 Then
                     Differentiator = Differentiator + NewFileRelation(i)
                 Else
                     ' The last token is stored only when a control character follows it, so the

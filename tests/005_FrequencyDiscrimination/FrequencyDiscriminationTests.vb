@@ -120,6 +120,22 @@ Namespace FrequencyDiscriminationTests
             Assert.Empty(Messages)
         End Sub
 
+        <Fact>
+        Public Sub LoadTakesAFileWithAnAccentedName()
+            Dim zoe As String = Path.Combine(Root, "FreqDiscrimination", "Input_data", "Zoe", "Zoe.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim lines = File.ReadAllLines(Path.Combine(Root, "FreqDiscrimination", "Input_data", "SineExample", "SineExample.in"))
+                    lines(3) = "Zoë"
+                    Directory.CreateDirectory(Path.GetDirectoryName(zoe))
+                    File.WriteAllLines(zoe, lines)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("1000", form.SignalFrequencyTextBox.Text)
+                    Assert.Equal("Zo", form.SubjectTextBox.Text)
+                End Sub, files:={zoe})
+            Assert.Equal({"ë  -  invalid character in the name"}, Messages)
+        End Sub
+
         ''' <summary>A listener who hears differences above 10 Hz: the track comes down from 40 Hz and turns
         ''' round 10 Hz until 8 turnpoints; the threshold is saved and shown, and CLOSE restores the setup.</summary>
         <Fact>
