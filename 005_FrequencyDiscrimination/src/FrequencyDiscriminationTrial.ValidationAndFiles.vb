@@ -290,6 +290,9 @@ Partial Public Class FrequencyDiscriminationTrial
         Else
             Dim NewFileRelation As String = My.Computer.FileSystem.ReadAllText(FileDialogSelect.FileName)
 
+            ' Values assigned to MainStartup before a failure stay loaded; only the form fields
+            ' are cleared.
+            Try
             Differentiator = ""
             LineNumber = 1
             ' The loop starts at index 1, so the first character of the file is never copied; only
@@ -334,8 +337,7 @@ Partial Public Class FrequencyDiscriminationTrial
                 MainStartup.NBBandwidth = inputdata(15)
                 MainStartup.Method = inputdata(16)
                 MainStartup.Procedure = inputdata(17)
-                ' This must be -1 or a valid index of the combo box list, and it runs outside the
-                ' Try.
+                ' This must be -1 or a valid index of the combo box list.
                 NoOfTurnpointsComboBox.SelectedIndex = inputdata(18)
             Else
                 MainStartup.Method = inputdata(16)
@@ -343,11 +345,6 @@ Partial Public Class FrequencyDiscriminationTrial
                 NoOfTurnpointsComboBox.SelectedIndex = inputdata(18)
             End If
             MainStartup.RiseDecayTime = inputdata(19)
-
-            ' Values assigned to MainStartup above stay loaded when this block fails; only the
-            ' form fields are cleared.
-            Try
-
 
                 ExperimentTypeTextBox.Text = MainStartup.ExperimentType
                 ExperimentTypeComboBox.Text = MainStartup.ExperimentType

@@ -136,6 +136,21 @@ Namespace FrequencyDiscriminationTests
             Assert.Equal({"ë  -  invalid character in the name"}, Messages)
         End Sub
 
+        <Fact>
+        Public Sub LoadReportsATruncatedFileAsWrong()
+            Dim cut As String = Path.Combine(Root, "FreqDiscrimination", "Input_data", "Cut", "Cut.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim lines = File.ReadAllLines(Path.Combine(Root, "FreqDiscrimination", "Input_data", "SineExample", "SineExample.in"))
+                    Directory.CreateDirectory(Path.GetDirectoryName(cut))
+                    File.WriteAllLines(cut, lines.Take(1))
+                    form.LoadInDataButton.PerformClick()
+                    Assert.True(form.Visible)
+                    Assert.Equal("", form.SignalFrequencyTextBox.Text)
+                End Sub, files:={cut})
+            Assert.Equal({"Your input file is wrong"}, Messages)
+        End Sub
+
         ''' <summary>A listener who hears differences above 10 Hz: the track comes down from 40 Hz and turns
         ''' round 10 Hz until 8 turnpoints; the threshold is saved and shown, and CLOSE restores the setup.</summary>
         <Fact>
