@@ -154,11 +154,11 @@ Partial Public Class FrequencyDiscriminationTrial
                 ' The difference is split evenly around the signal frequency. At 1000 Hz with
                 ' difference 10 and no roving, the tones are 995 and 1005 Hz; both must stay
                 ' within 20 to 20000 Hz.
-                If 0.5 * HalfInitialFrequencyChange + MainStartup.SignalFrequency + (MainStartup.FrequencyRoving / 100.0) * 0.5 > 20000 Then
+                If 0.5 * HalfInitialFrequencyChange + MainStartup.SignalFrequency + (MainStartup.FrequencyRoving / 100.0) * 0.5 * MainStartup.SignalFrequency > 20000 Then
                     InitialFrequencyDifferenceTextBox.Text = "  "
                     MsgBox("The frequency of a higher pulse is to high", MsgBoxStyle.OkOnly, MainStartup.Msg)
                     Dim err4 As String = Convert.ToDouble("")
-                ElseIf MainStartup.SignalFrequency - 0.5 * HalfInitialFrequencyChange - (MainStartup.FrequencyRoving / 100.0) * 0.5 < 20 Then
+                ElseIf MainStartup.SignalFrequency - 0.5 * HalfInitialFrequencyChange - (MainStartup.FrequencyRoving / 100.0) * 0.5 * MainStartup.SignalFrequency < 20 Then
                     InitialFrequencyDifferenceTextBox.Text = "  "
                     MsgBox("The frequency of a lower pulse is to low", MsgBoxStyle.OkOnly, MainStartup.Msg)
                     Dim err5 As String = Convert.ToDouble("")

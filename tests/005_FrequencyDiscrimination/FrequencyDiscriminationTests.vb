@@ -106,6 +106,19 @@ Namespace FrequencyDiscriminationTests
             Assert.Contains("The frequency of a higher pulse is to high", Messages)
         End Sub
 
+        ''' <summary>10 % roving moves a 19500 Hz tone up to 20475 Hz, above the 20000 Hz limit.</summary>
+        <Fact>
+        Public Sub SineFrequencyCheckCountsTheRovingInPercent()
+            Run(Sub()
+                    Dim form = Setup()
+                    FillSine(form, "Tom")
+                    Enter(form.SignalFrequencyTextBox, "19500")
+                    form.FrequencyRovingTextBox.Text = "10"
+                    Assert.False(form.FreqencyDisciminationInputDataValidation())
+                End Sub)
+            Assert.Contains("The frequency of a higher pulse is to high", Messages)
+        End Sub
+
         <Fact>
         Public Sub LoadFillsTheFormFromAnInputFile()
             Run(Sub()
