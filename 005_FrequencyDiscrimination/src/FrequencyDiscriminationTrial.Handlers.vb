@@ -177,7 +177,7 @@ Partial Public Class FrequencyDiscriminationTrial
             If (MainStartup.ExperimentType.ToUpper = "SS" Or MainStartup.ExperimentType.ToUpper = "HC") And (TempxposE > MainStartup.MaxLevelForSine Or TempxposE < MainStartup.MinLevelForSine) Then
                 MsgBox("Number from a range of (" & MainStartup.MinLevelForSine.ToString & " : " & MainStartup.MaxLevelForSine.ToString & ") expected!!", , MainStartup.Msg)
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf MainStartup.ExperimentType.ToUpper = "SS" Or MainStartup.ExperimentType.ToUpper = "HC" Then
                 MainStartup.SignalLevel = TempxposE
 
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
@@ -185,7 +185,7 @@ Partial Public Class FrequencyDiscriminationTrial
             If (MainStartup.ExperimentType.ToUpper = "BN" Or MainStartup.ExperimentType.ToUpper = "NB") And (TempxposE > MainStartup.MaxLevelForNoise Or TempxposE < MainStartup.MinLevelForSine) Then
                 MsgBox("Number from a range of (" & MainStartup.MinLevelForSine.ToString & " : " & MainStartup.MaxLevelForNoise.ToString & ") expected!!", , MainStartup.Msg)
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf MainStartup.ExperimentType.ToUpper <> "SS" And MainStartup.ExperimentType.ToUpper <> "HC" Then
                 MainStartup.SignalLevel = TempxposE
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If

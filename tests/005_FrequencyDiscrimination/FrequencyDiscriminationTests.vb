@@ -74,6 +74,24 @@ Namespace FrequencyDiscriminationTests
             Assert.Equal(2, Messages.Count)
         End Sub
 
+        ''' <summary>A level above the tone's (100 dB) or the noise band's (88 dB) limit is refused and the
+        ''' level entered before it kept.</summary>
+        <Fact>
+        Public Sub RefusedLevelKeepsTheLevelBefore()
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim menu = Global.Frequency_Discrimination.My.MyProject.Forms.MainStartup
+                    Enter(form.SignalLevelTextBox, "60")
+                    Enter(form.SignalLevelTextBox, "150")
+                    Assert.Equal("", form.SignalLevelTextBox.Text)
+                    Assert.Equal(60.0, menu.SignalLevel)
+                    form.ExperimentTypeComboBox.SelectedIndex = 1
+                    Enter(form.SignalLevelTextBox, "95")
+                    Assert.Equal(60.0, menu.SignalLevel)
+                End Sub)
+            Assert.Equal(2, Messages.Count)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesTheSubjectsInputFileAndRefusesTheExamples()
             Dim saved As String = Path.Combine(Root, "FreqDiscrimination", "Input_data", "Tom", "Tom.in")
