@@ -27,7 +27,7 @@ Partial Public Class AMDepthDiscriminationTrial
             ' runs of them give no empty rows. Reading starts at index 1, so the first character
             ' of the file is never looked at.
             For i = 1 To DataString.Length - 1
-                If Convert.ToSByte(DataString(i)) >= 32 Then
+                If AscW(DataString(i)) >= 32 Then
                     DataStringTemp = DataStringTemp & DataString(i)
                 Else
                     If Not (DataStringTemp = "") Then

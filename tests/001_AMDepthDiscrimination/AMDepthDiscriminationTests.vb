@@ -104,6 +104,24 @@ Namespace AMDepthDiscriminationTests
             Assert.Equal("Your input file is wrong", Messages(1))
         End Sub
 
+        ''' <summary>A file with a letter above code 127 (in its heading) loads as any other.</summary>
+        <Fact>
+        Public Sub AFileWithAnAccentedLetterLoads()
+            Dim saved As String = Path.Combine(AppRoot, "Input_Data", "Zoe", "Zoe.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Zoe")
+                    form.SaveInDtataButton.PerformClick()
+                    Dim lines = File.ReadAllLines(saved)
+                    lines(0) &= " für Zoë"
+                    File.WriteAllLines(saved, lines)
+                    Enter(form.AMModulationRateTextBox, "4")
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal(10.0, MainStartup.AMModulationRate)
+                End Sub, files:={saved})
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub ShownCarrierAndSpacingAreSavedAndLoadBack()
             Run(Sub()
