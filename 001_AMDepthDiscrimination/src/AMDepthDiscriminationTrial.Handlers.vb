@@ -18,6 +18,7 @@ Partial Public Class AMDepthDiscriminationTrial
         Ofd.Filter = "Files|*.in"
         Ofd.InitialDirectory = System.IO.Directory.GetCurrentDirectory
         Ofd.Title = "Loading input data form .in file"
+        Try
         If (Ofd.ShowDialog = Windows.Forms.DialogResult.OK) Then
             'get all file:
             DataString = My.Computer.FileSystem.ReadAllText(Ofd.FileName)
@@ -81,7 +82,6 @@ Partial Public Class AMDepthDiscriminationTrial
         End If
         ' This block runs even when the dialog is cancelled. It then checks and shows whatever
         ' values MainStartup already holds.
-        Try
             ExperimentTypeTextBox.Text = MainStartup.ExperimentType
             SubjectTextBox.Text = MainStartup.Subject
             EarTextBox.Text = MainStartup.Ear

@@ -122,6 +122,23 @@ Namespace AMDepthDiscriminationTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A file whose carrier frequency was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim saved As String = Path.Combine(AppRoot, "Input_Data", "Ann", "Ann.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    form.SaveInDtataButton.PerformClick()
+                    Dim lines = File.ReadAllLines(saved)
+                    lines(8) = "1 kHz"
+                    File.WriteAllLines(saved, lines)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("", form.SubjectTextBox.Text)
+                End Sub, files:={saved})
+            Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
+        End Sub
+
         <Fact>
         Public Sub ShownCarrierAndSpacingAreSavedAndLoadBack()
             Run(Sub()
