@@ -274,8 +274,9 @@ Partial Public Class FMDepthDiscriminationTrial
         OpenFIle.Filter = "Files|*.in"
         OpenFIle.InitialDirectory = System.IO.Directory.GetCurrentDirectory()
         OpenFIle.Title = "Loading input data form .in file"
-        ' If the dialog is cancelled, parsing is skipped, but the Try below still refills the form
+        ' If the dialog is cancelled, parsing is skipped, but the form is still refilled below
         ' from the current MainStartup values.
+        Try
         If OpenFIle.ShowDialog() = DialogResult.OK Then
             Dim InputDataFile, InputDataText As String
             Dim I, J As Integer
@@ -343,7 +344,6 @@ Partial Public Class FMDepthDiscriminationTrial
             FMSpacingTypeComboBox.SelectedIndex = CInt(InDataStrArrays(28))
         End If
 
-        Try
             ExperimentTypeTextBox.Text = MainStartup.ExperimentType
             SubjectTextBox.Text = MainStartup.Subject
             EarTextBox.Text = MainStartup.Ear

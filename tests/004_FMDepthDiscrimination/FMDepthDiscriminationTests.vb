@@ -89,6 +89,23 @@ Namespace FMDepthDiscriminationTests
             Assert.Equal("Your input file is wrong", Messages(1))
         End Sub
 
+        ''' <summary>A file whose carrier level was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim saved As String = Path.Combine(AppRoot, "Input_data", "Bob", "Bob.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Bob")
+                    form.SaveInDtataButton.PerformClick()
+                    Dim lines = File.ReadAllLines(saved)
+                    lines(9) = "70 dB"
+                    File.WriteAllLines(saved, lines)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("", form.SubjectTextBox.Text)
+                End Sub, files:={saved})
+            Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
+        End Sub
+
         <Fact>
         Public Sub StartRunsThePsychometricFunctionAndShowsTheTable()
             Dim saved As String = Path.Combine(AppRoot, "Input_data", "Bob", "Bob.in")
