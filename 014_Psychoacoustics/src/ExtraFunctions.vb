@@ -58,8 +58,8 @@ Public Class ExtraFunctions
                 openFileDialog1.FileName)
             N = 1
             ' Any character below code 32 ends a line and empty lines are skipped. A line is
-            ' stored only when a control character follows it, so the file must end with a line
-            ' break.
+            ' stored when a control character follows it, and the last line after the loop, so
+            ' the file need not end with a line break.
             For j = 0 To FileContents.Length - 1
                 If Convert.ToInt16(FileContents.Chars(j)) >= 32 Then
                     currentCharacter = currentCharacter & FileContents.Chars(j)
@@ -71,6 +71,7 @@ Public Class ExtraFunctions
                     End If
                 End If
             Next
+            If currentCharacter <> "" Then ReadFrequencies(N) = currentCharacter : N = N + 1
         End If
 
         ReDim Preserve ReadFrequencies(N - 1)

@@ -193,8 +193,8 @@ Public Class Settings
             FileText = My.Computer.FileSystem.ReadAllText(Filename)
             j = 1
             ' Every character below code 32 ends a line, so tabs split lines too and runs of
-            ' breaks give no empty lines. Text after the last control character is never stored,
-            ' so the file must end with a line break.
+            ' breaks give no empty lines. Text after the last control character is stored after
+            ' the loop, so the last line needs no line break.
             For i = 0 To FileText.Length - 1
                 If Convert.ToInt16(FileText.Chars(i)) >= 32 Then
                     TextLine = TextLine & FileText.Chars(i)
@@ -206,6 +206,7 @@ Public Class Settings
                     TextLine = ""
                 End If
             Next
+            If TextLine <> "" Then TextFromFile(j) = TextLine : j = j + 1
 
             ' Trim so that Length - 1 equals the number of stored lines.
             ReDim Preserve TextFromFile(0 To j - 1)
