@@ -27,7 +27,7 @@ Partial Public Class Threshold_Measurement_3AFC
             ' of blank lines yield no empty tokens. The header line becomes InData(1), so saved
             ' line k lands in InData(k+1): OutData(2), the frequency, is read back as InData(3).
             For I = 1 To FileContent.Length - 1
-                If Convert.ToSByte(FileContent(I)) >= &H20 Then
+                If AscW(FileContent(I)) >= &H20 Then
                     TempData = TempData & FileContent(I)
                 ElseIf TempData <> Nothing Then
                     InData(I0) = TempData : I0 = I0 + 1 : TempData = ""

@@ -340,13 +340,13 @@ Namespace PsychoacousticsTests
         End Sub
 
         ''' <summary>The checks the threshold window's input rests on: a frequency outside 30..16000 Hz and the protected
-        ''' THExample are refused, a bad turnpoint index in a loaded .in falls back to the first item, and a second
-        ''' calculation averages its own turnpoints only.</summary>
+        ''' THExample are refused, a loaded .in keeps an accented subject name and a bad turnpoint index in it falls back
+        ''' to the first item, and a second calculation averages its own turnpoints only.</summary>
         <Fact>
         Public Sub AbsoluteThresholdInputRulesAndMean()
             MakeRoot(True)
             Dim inFile = Path.Combine(Folder, "Bad.in")
-            File.WriteAllLines(inFile, {" Input data for absolute threshold measurement", "Ann", "1000", "40", "R", "2", "500", "300", "5", "1", "20"})
+            File.WriteAllLines(inFile, {" Input data for absolute threshold measurement", "Zoë", "1000", "40", "R", "2", "500", "300", "5", "1", "20"})
             UI.Run(Sub()
                        Main.Show()
                        UI.Raise(Main.AbsoluteThresholdDeterminationLabel, "Click")
@@ -365,7 +365,7 @@ Namespace PsychoacousticsTests
 
                        UI.Files.Enqueue(inFile)
                        th.LoadInputThButton.PerformClick()
-                       Assert.Equal("Ann", th.ThSubjectTextBox.Text)
+                       Assert.Equal("Zoë", th.ThSubjectTextBox.Text)
                        Assert.Equal("3AFC/2d1u", th.MethodDecisonRoleComboBox.Text)
                        Assert.Equal("8", th.ThTotalNumberOfTurnpointsComboBox.Text)
 
