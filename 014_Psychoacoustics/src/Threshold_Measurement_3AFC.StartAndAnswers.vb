@@ -85,9 +85,9 @@ Partial Public Class Threshold_Measurement_3AFC
     End Sub
 
     Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
-        ' The correction depends on the tone frequency, so ToneFrequency must hold text CDbl can
-        ' parse.
-        HeadphoneLevelCorrection = My.Forms.ExtraFunctions.HeadPhoneToneCorrection(CDbl(ToneFrequency))
+        ' The correction depends on the tone frequency. An empty or refused frequency box leaves
+        ' ToneFrequency empty, which Val reads as 0; the validation below then refuses the box.
+        HeadphoneLevelCorrection = My.Forms.ExtraFunctions.HeadPhoneToneCorrection(Val(ToneFrequency))
         My.Forms.PSYCHOACOUSTICS_Main.DisableStartingForm()
         ThTrialNumber = 0
         ' The first three responses go back to ThreeInitials. After that, every response goes to

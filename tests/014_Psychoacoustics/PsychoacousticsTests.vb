@@ -341,7 +341,8 @@ Namespace PsychoacousticsTests
 
         ''' <summary>The checks the threshold window's input rests on: a frequency outside 30..16000 Hz and the protected
         ''' THExample are refused, a loaded .in keeps an accented subject name and a bad turnpoint index in it falls back
-        ''' to the first item, and a second calculation averages its own turnpoints only.</summary>
+        ''' to the first item, a second calculation averages its own turnpoints only, and START with a frequency box
+        ''' emptied as invalid is refused.</summary>
         <Fact>
         Public Sub AbsoluteThresholdInputRulesAndMean()
             MakeRoot(True)
@@ -376,6 +377,12 @@ Namespace PsychoacousticsTests
                            Dim last8 = Enumerable.Range(5, 8).Select(Function(i) Threshold_Measurement_3AFC.ThTurnpoints(i)).Average()
                            Assert.Equal(last8, th.Threshold, 9)
                        Next
+
+                       UI.Messages.Clear()
+                       UI.Enter(th.FrequencyTextBox, "abc")
+                       th.StartButton.PerformClick()
+                       Assert.Single(UI.Messages)
+                       Assert.True(th.StartButton.Visible)
                    End Sub)
         End Sub
 
