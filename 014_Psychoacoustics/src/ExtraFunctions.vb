@@ -61,7 +61,7 @@ Public Class ExtraFunctions
             ' stored when a control character follows it, and the last line after the loop, so
             ' the file need not end with a line break.
             For j = 0 To FileContents.Length - 1
-                If Convert.ToInt16(FileContents.Chars(j)) >= 32 Then
+                If AscW(FileContents.Chars(j)) >= 32 Then
                     currentCharacter = currentCharacter & FileContents.Chars(j)
                 Else
                     If currentCharacter <> "" Then

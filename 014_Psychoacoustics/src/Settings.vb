@@ -196,7 +196,7 @@ Public Class Settings
             ' breaks give no empty lines. Text after the last control character is stored after
             ' the loop, so the last line needs no line break.
             For i = 0 To FileText.Length - 1
-                If Convert.ToInt16(FileText.Chars(i)) >= 32 Then
+                If AscW(FileText.Chars(i)) >= 32 Then
                     TextLine = TextLine & FileText.Chars(i)
                 ElseIf TextLine <> "" Then
                     ' TextFromFile is 1-based and holds at most 200 lines; a longer file throws

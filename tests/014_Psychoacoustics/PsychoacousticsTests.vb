@@ -77,15 +77,16 @@ Namespace PsychoacousticsTests
                    End Sub)
         End Sub
 
-        ''' <summary>Settings on a first run: Flat.txt is taken, a response file without 1000 Hz is refused, one whose last
-        ''' line has no line break is read whole, and Calibrate stores the sensitivity and voltage entered.</summary>
+        ''' <summary>Settings on a first run: Flat.txt is taken, a response file without 1000 Hz is refused, one saved as
+        ''' ANSI with an accented header and no line break after its last line is read whole, and Calibrate stores the
+        ''' sensitivity and voltage entered.</summary>
         <Fact>
         Public Sub SettingsTakesHeadphoneResponseAndStoresSensitivity()
             MakeRoot(False)
             Dim bad = Path.Combine(Folder, "Headphones", "No1000.txt")
             File.WriteAllText(bad, "% no 1000 Hz" & vbCrLf & "500 3" & vbCrLf & "2000 5" & vbCrLf)
             Dim good = Path.Combine(Folder, "Headphones", "HDA200.txt")
-            File.WriteAllText(good, "% HDA200" & vbCrLf & "90 105" & vbCrLf & "1000  100" & vbCrLf & "16000 90")
+            File.WriteAllText(good, "% HDA200 Kopfhörer" & vbCrLf & "90 105" & vbCrLf & "1000  100" & vbCrLf & "16000 90", Text.Encoding.GetEncoding(1252))
             UI.Run(Sub()
                        Main.Show()
                        UI.Raise(Main.SettingsLabel, "Click")
