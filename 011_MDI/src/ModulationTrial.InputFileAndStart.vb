@@ -114,7 +114,7 @@ Partial Class ModulationTrial
             For i = 1 To BigStr.Length - 1
                 ' Any character below 32, such as CR, LF or tab, ends the current field. A run of
                 ' them counts as one break, so empty lines produce no entry.
-                If (Convert.ToSByte(BigStr(i)) >= 32) Then
+                If (AscW(BigStr(i)) >= 32) Then
                     SmallStr = SmallStr + BigStr(i)
                 Else
                     If SmallStr <> "" Then

@@ -166,6 +166,23 @@ Namespace MDITests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>An input file with a character above code 127 (a degree sign in its heading) loads as any other.</summary>
+        <Fact>
+        Public Sub InputDataLoadFromAFileWithADegreeSign()
+            Dim degrees As String = Path.Combine(AppRoot, "Input_data", "Example", "Degrees.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim lines = File.ReadAllLines(Example)
+                    lines(0) &= " at 20 °C"
+                    File.WriteAllLines(degrees, lines)
+                    Files.Enqueue(degrees)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("Example", form.SubjectTextBox.Text)
+                    Assert.Equal("900", form.SignalDurationTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub A2AFCAMRunWithAFlankerSavesTheResultAndShowsIt()
             Run(Sub()
