@@ -512,13 +512,13 @@ Partial Class ModulationTrial
                 Msg(4) = ") expected!!"
                 MsgBox(Msg(0) & Msg(1) & Msg(2) & Msg(3) & Msg(4), Title:="MDI warning message")
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf MainStartup.SignalType.ToUpper <> "N" Then
                 MainStartup.SignalLevel = z
 
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If
 
-            ' This check runs whatever the first check decided. Noise uses MinLevelForSine as its
+            ' A noise carrier's level is stored by this check alone. Noise uses MinLevelForSine as its
             ' lower bound and MaxLevelForNoise as its upper bound.
             If MainStartup.SignalType = "N" And ((z > MainStartup.MaxLevelForNoise) Or (z < MainStartup.MinLevelForSine)) Then
                 ReDim Msg(4)
@@ -529,7 +529,7 @@ Partial Class ModulationTrial
                 Msg(4) = ") expected!!"
                 MsgBox(Msg(0) & Msg(1) & Msg(2) & Msg(3) & Msg(4), Title:="MDI warning message")
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf MainStartup.SignalType.ToUpper = "N" Then
                 MainStartup.SignalLevel = z
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If

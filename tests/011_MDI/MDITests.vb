@@ -125,6 +125,21 @@ Namespace MDITests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A level refused for the tone, or for the noise carrier, is not kept.</summary>
+        <Fact>
+        Public Sub ARefusedLevelIsNotKept()
+            Run(Sub()
+                    Dim form = Setup()
+                    LoadExampleAs(form, "Ann")
+                    Enter(form.SignalLevelTextBox, "120")
+                    Assert.Equal(65.0, Main().SignalLevel)
+                    form.SignalTypeTextBox.Text = "N"
+                    Enter(form.SignalLevelTextBox, "95")
+                    Assert.Equal(65.0, Main().SignalLevel)
+                End Sub)
+            Assert.Equal(2, Messages.Count)
+        End Sub
+
         <Fact>
         Public Sub FlankersAreLoadedCheckedAndSaved()
             Run(Sub()
