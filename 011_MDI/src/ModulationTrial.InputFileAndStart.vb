@@ -520,7 +520,7 @@ Partial Class ModulationTrial
 
             ' A noise carrier's level is stored by this check alone. Noise uses MinLevelForSine as its
             ' lower bound and MaxLevelForNoise as its upper bound.
-            If MainStartup.SignalType = "N" And ((z > MainStartup.MaxLevelForNoise) Or (z < MainStartup.MinLevelForSine)) Then
+            If MainStartup.SignalType.ToUpper = "N" And ((z > MainStartup.MaxLevelForNoise) Or (z < MainStartup.MinLevelForSine)) Then
                 ReDim Msg(4)
                 Msg(0) = "Number from a range of ("
                 Msg(1) = MainStartup.MinLevelForSine.ToString

@@ -140,6 +140,25 @@ Namespace MDITests
             Assert.Equal(2, Messages.Count)
         End Sub
 
+        ''' <summary>A file with its noise carrier in lower case, which the loader accepts, keeps the noise range.</summary>
+        <Fact>
+        Public Sub ALowerCaseNoiseCarrierKeepsTheNoiseRange()
+            Dim lower As String = Path.Combine(AppRoot, "Input_data", "Example", "Lower.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim lines = File.ReadAllLines(Example)
+                    lines(18) = "1000"
+                    lines(19) = "200"
+                    lines(23) = "n"
+                    File.WriteAllLines(lower, lines)
+                    Files.Enqueue(lower)
+                    form.LoadInDataButton.PerformClick()
+                    Enter(form.SignalLevelTextBox, "95")
+                    Assert.Equal(65.0, Main().SignalLevel)
+                End Sub)
+            Assert.Single(Messages)
+        End Sub
+
         <Fact>
         Public Sub FlankersAreLoadedCheckedAndSaved()
             Run(Sub()
