@@ -204,22 +204,22 @@ Partial Public Class ModulationTrial
     SignalLevelTextBox.ReadOnly = True
     Try
       s = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelTextBox.Text))
-      ' AM and FM are bounded by the sine limits, inclusive at both ends. Every other type falls
-      ' to the Else branch here.
+      ' AM and FM are bounded by the sine limits, inclusive at both ends. Every type but BN and NB
+      ' is stored here.
       If (MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM") And (s > MainStartup.MaxLevelForSine Or s < MainStartup.MinLevelForSine) Then
         MsgBox("Number from a range of (" + MainStartup.MinLevelForSine.ToString + " : " + MainStartup.MaxLevelForSine.ToString + ") expected!!", , MainStartup.Msg)
         SignalLevelTextBox.Text = ""
-      Else
+      ElseIf MainStartup.ExperimentType.ToUpper <> "BN" And MainStartup.ExperimentType.ToUpper <> "NB" Then
         MainStartup.SignalLevel = s
         SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
       End If
 
-      ' Only BN and NB are checked against MaxLevelForNoise. For other types the Else branch
-      ' stores the value and rewrites the box again.
+      ' Only BN and NB are checked against MaxLevelForNoise, and only their level is stored
+      ' here.
       If (MainStartup.ExperimentType.ToUpper = "BN" Or MainStartup.ExperimentType.ToUpper = "NB") And (s > MainStartup.MaxLevelForNoise Or s < MainStartup.MinLevelForSine) Then
         MsgBox("Number from a range of (" + MainStartup.MinLevelForSine.ToString + " : " + MainStartup.MaxLevelForNoise.ToString + ") expected!!", , MainStartup.Msg)
         SignalLevelTextBox.Text = ""
-      Else
+      ElseIf MainStartup.ExperimentType.ToUpper = "BN" Or MainStartup.ExperimentType.ToUpper = "NB" Then
         MainStartup.SignalLevel = s
         SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
       End If

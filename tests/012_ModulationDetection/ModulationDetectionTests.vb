@@ -87,6 +87,21 @@ Namespace ModulationDetectionTests
             Assert.Equal({"Number >=0 and <10 expected!"}, UI.Messages)
         End Sub
 
+        ''' <summary>A level refused for the sine carrier, or for the noise band, is not kept.</summary>
+        <Fact>
+        Public Sub RefusedLevelIsNotKept()
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       EnterAM(form, "NN")
+                       UI.Enter(form.SignalLevelTextBox, "120")
+                       Assert.Equal(60.0, Main.SignalLevel)
+                       form.ExperimentTypeComboBox.SelectedIndex = 3
+                       UI.Enter(form.SignalLevelTextBox, "95")
+                       Assert.Equal(60.0, Main.SignalLevel)
+                   End Sub)
+            Assert.Equal(2, UI.Messages.Count)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesInputFileWithTypedDurationAndRefusesExample()
             UI.Run(Sub()
