@@ -539,9 +539,8 @@ Partial Public Class ModulationTrial
         End If
 
         Select Case MainStartup.Ear
-            ' These evaluate to "L" and "R", so only those exact strings pass without the
-            ' exception.
-            Case "l".ToUpper, "r".ToUpper
+            ' L and R pass in either case, as in InputDataValidation.
+            Case "l".ToUpper, "r".ToUpper, "l", "r"
             Case Else
                 Dim Err As Double
                 Err = Convert.ToDouble("")

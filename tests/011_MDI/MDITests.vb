@@ -159,6 +159,24 @@ Namespace MDITests
             Assert.Single(Messages)
         End Sub
 
+        ''' <summary>A lower-case ear, which the ear box and the check accept, comes back from the flankers window.</summary>
+        <Fact>
+        Public Sub ALowerCaseEarComesBackFromTheFlankers()
+            Run(Sub()
+                    Dim form = Setup()
+                    LoadExampleAs(form, "Ann")
+                    form.EarTextBox.Text = "r"
+                    form.FlankersButton.PerformClick()
+                    Dim flankers = Global.MDI.My.MyProject.Forms.NewFlankers
+                    Files.Enqueue(ExampleFlankers)
+                    flankers.LoadFlankersButton.PerformClick()
+                    flankers.GoBackButton.PerformClick()
+                    Assert.True(form.Visible)
+                    Assert.Equal("r", form.EarTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub FlankersAreLoadedCheckedAndSaved()
             Run(Sub()
