@@ -142,6 +142,9 @@ Partial Public Class IntensityDiscriminationTrial
             End If
         Next
 
+        ' Every check in this block throws on bad data, so one Catch handles all failures in the
+        ' same way.
+        Try
         MainStartup.ExperimentType = MyWord(2)
         MainStartup.Subject = MyWord(4)
         MainStartup.Ear = MyWord(5)
@@ -176,10 +179,6 @@ Partial Public Class IntensityDiscriminationTrial
         MainStartup.RiseDecayTime = MyWord(19)
 
         Application.DoEvents()
-
-        ' Every check in this block throws on bad data, so one Catch handles all failures in the
-        ' same way.
-        Try
 
             ExperimentTypeComboBox.Text = MainStartup.ExperimentType
 
@@ -264,8 +263,8 @@ Partial Public Class IntensityDiscriminationTrial
 
         Catch
 
-            ' Only the text boxes are cleared. Values already copied into MainStartup above keep
-            ' what the file held.
+            ' Only the text boxes are cleared. Values already copied into MainStartup before the
+            ' failure keep what the file held.
             MsgBox("Your input file is wrong", MsgBoxStyle.OkOnly, MainStartup.Msg)
             ExperimentTypeTextBox.Text = ""
             SubjectTextBox.Text = ""

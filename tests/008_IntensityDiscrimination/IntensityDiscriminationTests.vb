@@ -123,6 +123,23 @@ Namespace IntensityDiscriminationTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A file whose signal frequency was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim saved As String = Path.Combine(Root, "IntDiscrimination", "Input_data", "Ann", "Ann.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    FillSine(form, "Ann")
+                    form.SaveInDtataButton.PerformClick()
+                    Dim lines = File.ReadAllLines(saved)
+                    lines(5) = "1 kHz"
+                    File.WriteAllLines(saved, lines)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.Equal("", form.SubjectTextBox.Text)
+                End Sub, files:={saved})
+            Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
+        End Sub
+
         ''' <summary>The louder and softer tones sit half the tracked difference above and below the roved level
         ''' they are given, not the nominal one.</summary>
         <Fact>
