@@ -116,6 +116,7 @@ Partial Public Class CMR_Trial
         openFile.InitialDirectory = Directory.GetCurrentDirectory
         openFile.Title = "Loading input data form .in file"
 
+        Try
         If openFile.ShowDialog() = DialogResult.OK Then
             allText = My.Computer.FileSystem.ReadAllText(openFile.FileName)
             txtLine = ""
@@ -174,7 +175,6 @@ Partial Public Class CMR_Trial
             Exit Sub
         End If
 
-        Try
             ExperimentTypeTextBox.Text = CMR.ExperimentType
             SubjectTextBox.Text = CMR.Subject
             EarTextBox.Text = CMR.Ear

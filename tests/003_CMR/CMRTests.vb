@@ -95,6 +95,22 @@ Namespace CMRTests
             Assert.Contains("invalid character", Assert.Single(Messages))
         End Sub
 
+        ''' <summary>A file whose signal frequency was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim kim As String = Path.Combine(Program, "Input_data", "Kim", "Kim.in")
+            Run(Sub()
+                    Dim setup = Start()
+                    Dim lines = File.ReadAllLines(ExampleFile)
+                    lines(5) = "1 kHz"
+                    Directory.CreateDirectory(Path.GetDirectoryName(kim))
+                    File.WriteAllLines(kim, lines)
+                    setup.LoadInDataButton.PerformClick()
+                    Assert.Equal("", setup.SubjectTextBox.Text)
+                End Sub, files:={kim})
+            Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
+        End Sub
+
         ''' <summary>Cancelling the load dialog leaves the form as it was, the number of turnpoints among it.</summary>
         <Fact>
         Public Sub CancelledLoadLeavesTheFormAsItWas()
