@@ -104,6 +104,7 @@ Partial Public Class Trial
         openfd.Filter = "Files|*.in"
         openfd.InitialDirectory = IO.Directory.GetCurrentDirectory
         openfd.Title = "Loading input data form .in file"
+        Try
         If (openfd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             Dim varFileContents As String, TempString As String
             Dim n%
@@ -163,7 +164,6 @@ Partial Public Class Trial
 
         ' This block also runs when the dialog was cancelled, so the current settings are
         ' redisplayed and checked.
-        Try
             ExperimentTypeTextBox.Text = GAP_MAIN.ExperimentType
             SubjectTextBox.Text = GAP_MAIN.Subject
             EarTextBox.Text = GAP_MAIN.Ear

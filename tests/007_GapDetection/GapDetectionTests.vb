@@ -98,6 +98,22 @@ Namespace GapDetectionTests
                    End Sub, files:={Path.Combine(Inputs, "ExampleSin", "ExampleSin.in")})
         End Sub
 
+        ''' <summary>A file whose low cut-off was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim bad = Path.Combine(Inputs, "GDbad", "GDbad.in")
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       Dim lines = File.ReadAllLines(Path.Combine(Inputs, "ExampleNoise", "ExampleNoise.in"))
+                       lines(6) = "1 kHz"
+                       Directory.CreateDirectory(Path.GetDirectoryName(bad))
+                       File.WriteAllLines(bad, lines)
+                       form.LoadInDataButton.PerformClick()
+                       Assert.Equal("", form.LowCutOffFrequencyTextBox.Text)
+                   End Sub, files:={bad})
+            Assert.Equal({"Your input file is wrong"}, UI.Messages.ToArray())
+        End Sub
+
         ''' <summary>A 2AFC noise run to 8 turnpoints: the gap is tracked, the .out file holds the mean of the last 4
         ''' turnpoints, FinalRes shows it and its CLOSE gives the setup back.</summary>
         <Fact>
