@@ -160,10 +160,12 @@ Partial Public Class Trial
             NoOfTurnpointsComboBox.SelectedIndex = Data_in(22 - n)
             MainNoiseLevelTypeComboBox.SelectedIndex = Data_in(23 - n)
             AddNoiseLevelTypeComboBox.SelectedIndex = Data_in(24 - n)
+        Else
+            Directory.SetCurrentDirectory(GAP_MAIN.ApplicationRootDirectory)
+            Exit Sub
         End If
 
-        ' This block also runs when the dialog was cancelled, so the current settings are
-        ' redisplayed and checked.
+        ' The loaded settings are shown and checked.
             ExperimentTypeTextBox.Text = GAP_MAIN.ExperimentType
             SubjectTextBox.Text = GAP_MAIN.Subject
             EarTextBox.Text = GAP_MAIN.Ear

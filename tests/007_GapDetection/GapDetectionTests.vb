@@ -114,6 +114,22 @@ Namespace GapDetectionTests
             Assert.Equal({"Your input file is wrong"}, UI.Messages.ToArray())
         End Sub
 
+        ''' <summary>Cancelling the load dialog leaves the form as it was.</summary>
+        <Fact>
+        Public Sub CancelledLoadLeavesTheFormAsItWas()
+            UI.Run(Sub()
+                       Dim form = Setup()
+                       Dim cancel As New Timer With {.Interval = 100}
+                       AddHandler cancel.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+                       cancel.Start()
+                       form.LoadInDataButton.PerformClick()
+                       cancel.Stop()
+                       Assert.Equal("", form.LowCutOffFrequencyTextBox.Text)
+                       Assert.Equal("", form.SignalDurationTextBox.Text)
+                   End Sub)
+            Assert.Empty(UI.Messages)
+        End Sub
+
         ''' <summary>A 2AFC noise run to 8 turnpoints: the gap is tracked, the .out file holds the mean of the last 4
         ''' turnpoints, FinalRes shows it and its CLOSE gives the setup back.</summary>
         <Fact>
