@@ -279,7 +279,8 @@ Partial Public Class BMLD_Trial
             Next i
 
             ' These strings are converted implicitly to the target property types. A text that is
-            ' not numeric throws, because these lines sit before the Try.
+            ' not numeric throws, and the Catch below reports it.
+            Try
             SignalTypeComboBox.SelectedIndex = symbol(2)
             MaskerTypeComboBox.SelectedIndex = symbol(3)
 
@@ -323,7 +324,6 @@ Partial Public Class BMLD_Trial
             BMLD_1.RightEarSignalNoisebandDelay = symbol(45)
             ' Copies the loaded values back into the text boxes so the next save or validation
             ' reads them from the form.
-            Try
                 SubjectTextBox.Text = BMLD_1.Subject
                 LeftEarSignalFrequencyTextBox.Text = BMLD_1.LeftEarSignalFrequency.ToString
                 LeftEarSignalLevelTextBox.Text = BMLD_1.LeftEarInitialSignalLevel.ToString

@@ -126,6 +126,21 @@ Namespace BinauralUnmaskingBMLDTests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A file whose signal frequency was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub AFileWithTextForANumberIsReportedWrong()
+            Dim edited = Path.Combine(Program, "Edited.in")
+            Run(Sub()
+                    Dim setup = OpenSetup()
+                    Dim lines = File.ReadAllLines(Example("BMLDExampleSIM"))
+                    lines(9) = "500 Hz"
+                    File.WriteAllLines(edited, lines)
+                    setup.LoadInDataButton.PerformClick()
+                    Assert.True(setup.Visible)
+                End Sub, files:={edited})
+            Assert.StartsWith("Some input data are missing or they are in wrong format", Assert.Single(Messages))
+        End Sub
+
         <Fact>
         Public Sub SaveWritesTheSubjectsInputFileAndRefusesTheExamples()
             Run(Sub()
