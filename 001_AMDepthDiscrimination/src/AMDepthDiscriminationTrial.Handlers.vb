@@ -435,19 +435,19 @@ Partial Public Class AMDepthDiscriminationTrial
             Dim rolevel As Double
 
             rolevel = Convert.ToDouble(DalroLix.CheckForComas(SignalLevelTextBox.Text))
-            ' The two range checks below run one after the other, and each has its own Else that
-            ' stores the level.
+            ' The two range checks below run one after the other; the level is stored by the one
+            ' for its type, and only when it is in range.
             If ((MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "SIN") And (rolevel > MainStartup.MaxLevelForSine Or rolevel < MainStartup.MinLevelForSine)) Then
                 MsgBox("Number from a range of (" + MainStartup.MinLevelForSine.ToString + " : " + MainStartup.MaxLevelForSine.ToString + ") expected!!", vbOKOnly, MainStartup.Msg)
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf (MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "SIN") Then
                 MainStartup.SignalLevel = rolevel
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If
             If ((MainStartup.ExperimentType.ToUpper = "BN" Or MainStartup.ExperimentType.ToUpper = "NB") And (rolevel > MainStartup.MaxLevelForNoise Or rolevel < MainStartup.MinLevelForSine)) Then
                 MsgBox("Number from a range of (" + MainStartup.MinLevelForSine.ToString + " : " + MainStartup.MaxLevelForNoise.ToString + ") expected!!", vbOKOnly, MainStartup.Msg)
                 SignalLevelTextBox.Text = ""
-            Else
+            ElseIf (MainStartup.ExperimentType.ToUpper <> "AM" And MainStartup.ExperimentType.ToUpper <> "FM" And MainStartup.ExperimentType.ToUpper <> "SIN") Then
                 MainStartup.SignalLevel = rolevel
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If

@@ -73,6 +73,23 @@ Namespace AMDepthDiscriminationTests
             Assert.StartsWith("Base-line AM depth must be smaller", Messages(2))
         End Sub
 
+        ''' <summary>A level above the tone's (100 dB) or the noise band's (88 dB) limit is refused and the
+        ''' level entered before it kept.</summary>
+        <Fact>
+        Public Sub RefusedLevelKeepsTheLevelBefore()
+            Run(Sub()
+                    Dim form = Setup()
+                    Enter(form.ExperimentTypeTextBox, "SIN")
+                    Enter(form.SignalLevelTextBox, "70")
+                    Enter(form.SignalLevelTextBox, "120")
+                    Assert.Equal(70.0, Main().SignalLevel)
+                    Enter(form.ExperimentTypeTextBox, "NB")
+                    Enter(form.SignalLevelTextBox, "95")
+                    Assert.Equal(70.0, Main().SignalLevel)
+                End Sub)
+            Assert.Equal(2, Messages.Count)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesTheInputFileAndLoadReadsItBack()
             Dim saved As String = Path.Combine(AppRoot, "Input_Data", "Ann", "Ann.in")
