@@ -79,9 +79,11 @@ Partial Public Class AMDepthDiscriminationTrial
 
             MainStartup.SteadyStateDuration = DataRowReadIn(27)
             AMSpacingTypeComboBox.SelectedIndex = DataRowReadIn(28)
+        Else
+            System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
+            Exit Sub
         End If
-        ' This block runs even when the dialog is cancelled. It then checks and shows whatever
-        ' values MainStartup already holds.
+        ' Checks and shows the values just read.
             ExperimentTypeTextBox.Text = MainStartup.ExperimentType
             SubjectTextBox.Text = MainStartup.Subject
             EarTextBox.Text = MainStartup.Ear

@@ -121,6 +121,21 @@ Namespace AMDepthDiscriminationTests
             Assert.Equal("Your input file is wrong", Messages(1))
         End Sub
 
+        ''' <summary>Cancelling the load dialog leaves the form as it was, its empty boxes among it.</summary>
+        <Fact>
+        Public Sub CancelledLoadLeavesTheFormAsItWas()
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim cancel As New System.Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler cancel.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+                    cancel.Start()
+                    form.LoadInDataButton.PerformClick()
+                    cancel.Stop()
+                    Assert.Equal("", form.SignalFrequencyTextBox.Text & form.RemainingAMDepthsTextBox.Text)
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         ''' <summary>A file with a letter above code 127 (in its heading) loads as any other.</summary>
         <Fact>
         Public Sub AFileWithAnAccentedLetterLoads()
