@@ -507,7 +507,8 @@ Public Class AMDepthDiscriminationTrial
                 MsgBox((s(0) & s(1) & s(2) & s(3) & s(4)), , "Warning message")
 
                 SignalLevelTextBox.Text = ""
-            Else : MainStartup.SignalLevel = g
+            ElseIf MainStartup.ExperimentType.ToUpper = "AM" Or MainStartup.ExperimentType.ToUpper = "FM" Or MainStartup.ExperimentType.ToUpper = "SS" Then
+                MainStartup.SignalLevel = g
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If
             If (MainStartup.ExperimentType.ToUpper = "BN" Or MainStartup.ExperimentType.ToUpper = "NB") And (g > MainStartup.MaxLevelForNoise Or g < MainStartup.MinLevelForSine) Then
@@ -520,7 +521,8 @@ Public Class AMDepthDiscriminationTrial
                 MsgBox((s(0) & s(1) & s(2) & s(3) & s(4)), , "Warning message")
 
                 SignalLevelTextBox.Text = ""
-            Else : MainStartup.SignalLevel = g
+            ElseIf MainStartup.ExperimentType.ToUpper <> "AM" And MainStartup.ExperimentType.ToUpper <> "FM" And MainStartup.ExperimentType.ToUpper <> "SS" Then
+                MainStartup.SignalLevel = g
                 SignalLevelTextBox.Text = DalroLix.CheckForComas(SignalLevelTextBox.Text)
             End If
 

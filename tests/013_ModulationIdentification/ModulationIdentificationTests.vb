@@ -198,6 +198,25 @@ Namespace ModulationIdentificationTests
             Assert.Empty(UI.Messages)
         End Sub
 
+        ''' <summary>In the AM depth set-up a level above the sine carrier's (99 dB) or the noise band's (87 dB) limit is
+        ''' refused and the level entered before it kept.</summary>
+        <Fact>
+        Public Sub AMDepthSetupKeepsTheLevelBeforeARefusedOne()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Dim form = Global.Modulation_Identification.My.MyProject.Forms.AMDepthDiscriminationTrial
+                       form.Show()
+                       UI.Enter(form.ExperimentTypeTextBox, "SS")
+                       UI.Enter(form.SignalLevelTextBox, "70")
+                       UI.Enter(form.SignalLevelTextBox, "120")
+                       Assert.Equal(70.0, Main.SignalLevel)
+                       UI.Enter(form.ExperimentTypeTextBox, "NB")
+                       UI.Enter(form.SignalLevelTextBox, "95")
+                       Assert.Equal(70.0, Main.SignalLevel)
+                   End Sub)
+            Assert.Equal(2, UI.Messages.Count)
+        End Sub
+
         <Fact>
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
