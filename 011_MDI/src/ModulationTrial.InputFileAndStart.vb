@@ -105,6 +105,7 @@ Partial Class ModulationTrial
         OpenFileDialogName.Title = "Loading input data form .in file"
 
         Dim DialogAnswer As DialogResult = OpenFileDialogName.ShowDialog()
+        Try
         If DialogAnswer = DialogResult.OK Then
             BigStr = My.Computer.FileSystem.ReadAllText(OpenFileDialogName.FileName)
             Dim SmallStr As String = ""
@@ -176,7 +177,6 @@ Partial Class ModulationTrial
             MsgBox("Wrong File")
         End If
         ' Set all those values active on the screen
-        Try
             ' This block also runs after Cancel, so the screen is refreshed from the values
             ' MainStartup already holds.
             ExperimentTypeComboBox.Text = MainStartup.ExperimentType
@@ -274,7 +274,7 @@ Partial Class ModulationTrial
         End Try
         ' This runs after both success and failure and decides the final visibility of the noise
         ' group.
-        If MainStartup.SignalType.ToUpper = "N" Then
+        If UCase(MainStartup.SignalType) = "N" Then
             NBGroupBox.Visible = True
         Else
             NBGroupBox.Visible = False

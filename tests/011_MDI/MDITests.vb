@@ -235,6 +235,21 @@ Namespace MDITests
             Assert.Empty(Messages)
         End Sub
 
+        ''' <summary>A file cut short (its carrier type and the rows after it missing) is reported as wrong.</summary>
+        <Fact>
+        Public Sub AShortFileIsReportedWrong()
+            Dim cut As String = Path.Combine(AppRoot, "Input_data", "Example", "Cut.in")
+            Run(Sub()
+                    Dim form = Setup()
+                    File.WriteAllLines(cut, File.ReadAllLines(Example).Take(12))
+                    Files.Enqueue(cut)
+                    form.LoadInDataButton.PerformClick()
+                    Assert.True(form.Visible)
+                    Assert.Equal("", form.SubjectTextBox.Text)
+                End Sub)
+            Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
+        End Sub
+
         <Fact>
         Public Sub A2AFCAMRunWithAFlankerSavesTheResultAndShowsIt()
             Run(Sub()
