@@ -173,12 +173,12 @@ Partial Class ModulationTrial
             End If
             NoOfTurnpointsComboBox.SelectedIndex = InputData(25)
         ElseIf DialogAnswer = DialogResult.Cancel Then
+            System.IO.Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
+            Exit Sub
         Else
             MsgBox("Wrong File")
         End If
         ' Set all those values active on the screen
-            ' This block also runs after Cancel, so the screen is refreshed from the values
-            ' MainStartup already holds.
             ExperimentTypeComboBox.Text = MainStartup.ExperimentType
             SubjectTextBox.Text = MainStartup.Subject
             EarTextBox.Text = MainStartup.Ear

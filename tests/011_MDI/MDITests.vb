@@ -250,6 +250,22 @@ Namespace MDITests
             Assert.Equal({"Your input file is wrong"}, Messages.ToArray())
         End Sub
 
+        ''' <summary>Cancelling the load dialog leaves the form as it was, its empty boxes among it.</summary>
+        <Fact>
+        Public Sub CancelledLoadLeavesTheFormAsItWas()
+            Run(Sub()
+                    Dim form = Setup()
+                    Dim cancel As New System.Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler cancel.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+                    cancel.Start()
+                    form.LoadInDataButton.PerformClick()
+                    cancel.Stop()
+                    Assert.Equal("", form.SignalFrequencyTextBox.Text & form.SignalDurationTextBox.Text)
+                    Assert.Equal(AppRoot, Directory.GetCurrentDirectory())
+                End Sub)
+            Assert.Empty(Messages)
+        End Sub
+
         <Fact>
         Public Sub A2AFCAMRunWithAFlankerSavesTheResultAndShowsIt()
             Run(Sub()
