@@ -236,8 +236,9 @@ Partial Public Class ModulationTrial
         OpenF_D.Filter = "Files|*.in" 'we want select only files with this extenison 
         OpenF_D.InitialDirectory = MainStartup.ApplicationRootDirectory & "\" & "Input_data"
         OpenF_D.Title = "Loading input data form .in file"
-        ' On Cancel nothing is read, but the Try block below still runs and refills the form from
-        ' the values already in MainStartup.
+        ' On Cancel nothing is read, but the form is still refilled below from the values already
+        ' in MainStartup.
+        Try
         If OpenF_D.ShowDialog() = DialogResult.OK Then
             FileContents = My.Computer.FileSystem.ReadAllText(OpenF_D.FileName)
             Contents = ""
@@ -317,7 +318,6 @@ Partial Public Class ModulationTrial
             End If
         End If
 
-        Try
             ExperimentTypeComboBox.Text = MainStartup.ExperimentType
             SubjectTextBox.Text = MainStartup.Subject
             EarTextBox.Text = MainStartup.Ear

@@ -141,6 +141,24 @@ Namespace ModulationDetectionTests
             Assert.Equal({"Your input file is wrong"}, UI.Messages)
         End Sub
 
+        ''' <summary>A file whose signal frequency was edited to text is reported as wrong.</summary>
+        <Fact>
+        Public Sub FileWithTextForANumberIsReportedWrong()
+            Dim saved = Path.Combine(Root, "Input_data", "NNtext", "NNtext.in")
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       EnterAM(form, "NNtext")
+                       form.SaveInDtataButton.PerformClick()
+                       Dim lines = File.ReadAllLines(saved)
+                       lines(5) = "1 kHz"
+                       File.WriteAllLines(saved, lines)
+                       form.LoadInDataButton.PerformClick()
+                       Assert.True(form.Visible)
+                       Assert.Equal("", form.SignalFrequencyTextBox.Text)
+                   End Sub, files:={saved})
+            Assert.Equal({"Your input file is wrong"}, UI.Messages)
+        End Sub
+
         ''' <summary>An FM difference-limen file saved with a lower-case ear loads back with the phase shift it holds.</summary>
         <Fact>
         Public Sub FmDifferenceLimenFileWithLowerCaseEarLoadsBackItsPhaseShift()
