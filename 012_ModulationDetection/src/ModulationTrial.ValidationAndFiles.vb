@@ -236,8 +236,6 @@ Partial Public Class ModulationTrial
         OpenF_D.Filter = "Files|*.in" 'we want select only files with this extenison 
         OpenF_D.InitialDirectory = MainStartup.ApplicationRootDirectory & "\" & "Input_data"
         OpenF_D.Title = "Loading input data form .in file"
-        ' On Cancel nothing is read, but the form is still refilled below from the values already
-        ' in MainStartup.
         Try
         If OpenF_D.ShowDialog() = DialogResult.OK Then
             FileContents = My.Computer.FileSystem.ReadAllText(OpenF_D.FileName)
@@ -316,6 +314,9 @@ Partial Public Class ModulationTrial
                 MainStartup.RiseDecayTime = DummyLoad(21)
 
             End If
+        Else
+            Directory.SetCurrentDirectory(MainStartup.ApplicationRootDirectory)
+            Exit Sub
         End If
 
             ExperimentTypeComboBox.Text = MainStartup.ExperimentType

@@ -159,6 +159,23 @@ Namespace ModulationDetectionTests
             Assert.Equal({"Your input file is wrong"}, UI.Messages)
         End Sub
 
+        ''' <summary>Cancelling the load dialog after a level was typed leaves the other boxes empty.</summary>
+        <Fact>
+        Public Sub CancelledLoadLeavesTheFormAsItWas()
+            UI.Run(Sub()
+                       Dim form = OpenTrial()
+                       UI.Enter(form.SignalLevelTextBox, "60")
+                       Dim cancel As New System.Windows.Forms.Timer With {.Interval = 100}
+                       AddHandler cancel.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.CancelButton IsNot Nothing).ToList().ForEach(Sub(f) f.CancelButton.PerformClick())
+                       cancel.Start()
+                       form.LoadInDataButton.PerformClick()
+                       cancel.Stop()
+                       Assert.Equal("60", form.SignalLevelTextBox.Text)
+                       Assert.Equal("", form.SignalFrequencyTextBox.Text & form.SignalDurationTextBox.Text)
+                   End Sub)
+            Assert.Empty(UI.Messages)
+        End Sub
+
         ''' <summary>An FM difference-limen file saved with a lower-case ear loads back with the phase shift it holds.</summary>
         <Fact>
         Public Sub FmDifferenceLimenFileWithLowerCaseEarLoadsBackItsPhaseShift()
