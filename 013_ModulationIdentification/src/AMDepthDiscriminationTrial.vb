@@ -140,7 +140,7 @@ Public Class AMDepthDiscriminationTrial
             End With
 
             With MainStartup
-                .SteadyStateDuration = Convert.ToDouble(MainStartup.SteadyStateDuration)
+                .SteadyStateDuration = Convert.ToDouble(AMSteadyStateDurationTextBox.Text)
                 .SignalLevelRoving = Convert.ToDouble(RLRTextBox.Text)
                 MainStartup.Method = MethodComboBox.Text
                 MainStartup.Procedure = DecisionComboBox.Text
@@ -678,6 +678,10 @@ Public Class AMDepthDiscriminationTrial
                     AMSteadyStateDurationTextBox.Text = ""
                     TransitionDurationTextBox.Text = ""
                     MsgBox("You have to specify steady state time", , MainStartup.Msg)
+                ElseIf AMSteadyStateDurationTextBox.Text <> "" Then
+                    ' A steady-state time that still fits gives a new transition time, as its own box does.
+                    MainStartup.TransitionDuration = Math.Round((1000 / MainStartup.AMModulationRate) / 2 - MainStartup.SteadyStateDuration, 1)
+                    TransitionDurationTextBox.Text = Convert.ToString(MainStartup.TransitionDuration)
                 End If
             End If
         Catch

@@ -217,6 +217,36 @@ Namespace ModulationIdentificationTests
             Assert.Equal(2, UI.Messages.Count)
         End Sub
 
+        ''' <summary>In the AM depth set-up a new AM rate gives the transition time that goes with the steady-state time, and a
+        ''' rate whose half period the steady-state time no longer fits leaves a set-up that validation refuses.</summary>
+        <Fact>
+        Public Sub AMDepthSetupTransitionFollowsTheRate()
+            UI.Run(Sub()
+                       OpenSetup()
+                       Dim form = Global.Modulation_Identification.My.MyProject.Forms.AMDepthDiscriminationTrial
+                       form.Show()
+                       UI.Enter(form.ExperimentTypeTextBox, "SS")
+                       UI.Enter(form.SubjectTextBox, "NN")
+                       UI.Enter(form.EarTextBox, "L")
+                       UI.Enter(form.SignalFrequencyTextBox, "1000")
+                       UI.Enter(form.SignalLevelTextBox, "70")
+                       UI.Enter(form.SignalDurationTextBox, "500")
+                       UI.Enter(form.ISITextBox, "300")
+                       UI.Enter(form.RLRTextBox, "0")
+                       UI.Enter(form.BaseLineAMDepthTextBox, "0.2")
+                       UI.Enter(form.MaxAMDepthTextBox, "0.7")
+                       UI.Enter(form.AMModulationRateTextBox, "10")
+                       UI.Enter(form.AMSteadyStateDurationTextBox, "20")
+                       UI.Enter(form.AMModulationRateTextBox, "20")
+                       Assert.Equal(5.0, MainStartup.TransitionDuration)
+                       Assert.Equal("5", form.TransitionDurationTextBox.Text)
+                       Assert.True(form.InputDataValidation())
+                       UI.Enter(form.AMModulationRateTextBox, "40")
+                       Assert.Equal("", form.AMSteadyStateDurationTextBox.Text)
+                       Assert.False(form.InputDataValidation())
+                   End Sub)
+        End Sub
+
         <Fact>
         Public Sub AboutShowsVersionAndQuitEnds()
             UI.Run(Sub()
