@@ -429,7 +429,12 @@ FinishSaving:
                 If StartingDeviation = 0 Then
                     MsgBox("Starting frequency shift should be higher than zero!", , "TFS1 warning message")
                 End If
+                If FundamentalFrequency >= 35 And StartingDeviation <> 0 Then
+                    MsgBox("Input data has not been saved." + vbNewLine + ex.Message, , "TFS1 warning message")
+                End If
             End If
+            InitialChoice.DataHasBeenSaved = False
+            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDirectory)
             '
             LoadInputDataButton.Visible = True
             SaveInputDataButton.Visible = True

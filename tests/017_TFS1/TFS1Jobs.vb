@@ -204,6 +204,12 @@ Namespace TFS1Tests
                        Assert.Equal({"1", "Anna", f.FundamentalFrequencyTextBox.Text, f.LowestComponentTextBox.Text, f.SignalLevelTextBox.Text,
                                      f.ISITextBox.Text, f.StimulusDurationTextBox.Text}, lines.Take(7).ToArray())
                        Assert.Equal({"RANDOM", f.EarTextBox.Text, f.NoCompsWithinPassbandTextBox.Text, "End", ""}, lines.Skip(9).Take(5).ToArray())
+                       File.WriteAllText(Path.Combine(dir, "TFS1", "Input_data", "Cleo"), "")   ' a file where Cleo's folder would go
+                       Enter(f.SubjectTextBox, "Cleo")
+                       f.SaveInputDataButton.PerformClick()
+                       Assert.StartsWith("Input data has not been saved", UI.Messages.Last())
+                       Assert.False(Global.TFS1.InitialChoice.DataHasBeenSaved)
+                       Assert.Equal(Global.TFS1.InitialChoice.ApplicationRootDirectory, Directory.GetCurrentDirectory())
                    End Sub)
         End Sub
 
