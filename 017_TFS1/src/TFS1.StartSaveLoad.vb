@@ -82,10 +82,11 @@ NewLabel:
                 '
                 ' the input parameters are read from the input array and updated in input window
                 Dim pp As Integer
-                ' Each run takes a block of 12 lines in SSS after the run count in SSS(0), with
-                ' fields at block offsets 1 to 11. For example, RunNumber 3 gives pp = 24, so
-                ' Subject is read from SSS(25) and the Ear from SSS(34).
+                ' Each run takes a block of 12 lines in SSS after the run count in SSS(0) (19 in
+                ' Student mode), with fields at block offsets 1 to 11. For example, RunNumber 3
+                ' gives pp = 24, so Subject is read from SSS(25) and the Ear from SSS(34).
                 pp = 12 * (RunNumber - 1)
+                If InitialChoice.Student Then pp = 19 * (RunNumber - 1)
 
                 'additional stimulus related output are displayed in the window
                 MainGroupBox.Text = "Input data -------------- Maximum level for a sinewave = " + CStr(Math.Round(ExtraFunctions.LevelCalc(CurrentVoltage, InitialChoice.UZero), 0)) + " dB SPL"

@@ -31,6 +31,7 @@ Namespace TFS1Tests
             Global.TFS1.TFS1.MultiRunExperiment = False
             Global.TFS1.TFS1.Subject = "Example"
             Global.TFS1.TFS1.TotalNumberOfRuns = 1
+            Global.TFS1.InitialChoice.Student = False
             Folder = dir
             Return dir
         End Function
@@ -213,18 +214,25 @@ Namespace TFS1Tests
                    End Sub)
         End Sub
 
-        <Fact>
-        Public Sub LoadInput_TwoBlocks_GiveTwoRuns_EachStartTakesItsBlock()
+        ''' <summary>In Student mode each block holds its seven student fields as well.</summary>
+        <Theory>
+        <InlineData(False)>
+        <InlineData(True)>
+        Public Sub LoadInput_TwoBlocks_GiveTwoRuns_EachStartTakesItsBlock(student As Boolean)
             Dim dir = Prepare()
             Dim file2 = Path.Combine(dir, "two.in")
-            File.WriteAllLines(file2, {"2", "Bob", "200", "1800", "60", "50", "50", "100", "45", "RANDOM", "L", "3", "End",
-                                       "Bob", "250", "2000", "60", "400", "300", "100", "45", "COSINE", "R", "5", "End"})
+            Dim extra = If(student, {"S", "CON", "0", "0", "CON", "1", "0"}, {})
+            File.WriteAllLines(file2, {"2", "Bob", "200", "1800", "60", "50", "50", "100", "45", "RANDOM", "L", "3"}.Concat(extra).Concat(
+                                      {"End", "Bob", "250", "2000", "60", "400", "300", "100", "45", "COSINE", "R", "5"}).Concat(extra).Concat({"End"}))
             UI.Run(Sub()
                        Dim f = Start(dir)
-                       Enter(f.SubjectTextBox, "Other")
-                       f.LoadInputDataButton.PerformClick()          ' the Example.in that POCZ writes
-                       Assert.Empty(UI.Messages)
-                       Assert.Equal("Example", f.SubjectTextBox.Text)
+                       Global.TFS1.InitialChoice.Student = student
+                       If Not student Then
+                           Enter(f.SubjectTextBox, "Other")
+                           f.LoadInputDataButton.PerformClick()          ' the Example.in that POCZ writes
+                           Assert.Empty(UI.Messages)
+                           Assert.Equal("Example", f.SubjectTextBox.Text)
+                       End If
                        f.LoadInputDataButton.PerformClick()
                        Assert.True("2 runs to go" = f.RunNumberTextBox.Text, String.Join("|", UI.Messages))
                        f.StartMeasurementButton.PerformClick()       ' run 1 of 2 starts although Save is locked
@@ -236,7 +244,7 @@ Namespace TFS1Tests
                        Assert.Equal(0.4, Global.TFS1.TFS1.isi, 6)
                        Assert.Equal(0.3, Global.TFS1.TFS1.sig_dur_TFS1, 6)
                        OpenForm(Of Global.TFS1.ResponseBox)().BreakButton.PerformClick()
-                   End Sub, files:={Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"), file2})
+                   End Sub, files:=If(student, {file2}, {Path.Combine(dir, "TFS1", "Input_data", "Example", "Example.in"), file2}))
         End Sub
 
         ''' <summary>After Load input the heading gives the maximum sine level of the calibration (1.2 V measured at
