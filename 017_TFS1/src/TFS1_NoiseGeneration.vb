@@ -778,7 +778,7 @@ Public Class TFS1_NoiseGeneration
             Noise_Noise(I) = (FourierMagnitude(I + COMLEN) / (MAX))
         Next
         If InitialChoice.Student = True Then
-            SaveBin("C:\SYG.bin", Noise_Noise)
+            SaveBin(InitialChoice.TempDirectory + "\SYG.bin", Noise_Noise)
         End If
         'If the stimulus is shaped with headphone then the shaping function is run
         If ResponseBox.StimulusType = "Shaped" Then

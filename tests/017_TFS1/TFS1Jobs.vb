@@ -32,6 +32,7 @@ Namespace TFS1Tests
             Global.TFS1.TFS1.Subject = "Example"
             Global.TFS1.TFS1.TotalNumberOfRuns = 1
             Global.TFS1.InitialChoice.Student = False
+            Global.TFS1.InitialChoice.SignalType = "S"
             Folder = dir
             Return dir
         End Function
@@ -214,7 +215,7 @@ Namespace TFS1Tests
                    End Sub)
         End Sub
 
-        ''' <summary>In Student mode each block holds its seven student fields as well.</summary>
+        ''' <summary>In Student mode each block holds its seven student fields as well, and the signals are bands of noise.</summary>
         <Theory>
         <InlineData(False)>
         <InlineData(True)>
@@ -227,6 +228,7 @@ Namespace TFS1Tests
             UI.Run(Sub()
                        Dim f = Start(dir)
                        Global.TFS1.InitialChoice.Student = student
+                       If student Then Global.TFS1.InitialChoice.SignalType = "N"   ' bands of noise, each kept in SYG.bin in Student mode
                        If Not student Then
                            Enter(f.SubjectTextBox, "Other")
                            f.LoadInputDataButton.PerformClick()          ' the Example.in that POCZ writes
