@@ -566,7 +566,11 @@ Partial Public Class BIN_MAIN
                     System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDirectory)
                     MsgBox("Starting phase shift should be higher than zero!", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
                 End If
+                If ToneFrequency >= 35 And StartingPhaseShift <> 0 And Not String.Equals(DataFileName, "Example.in", StringComparison.OrdinalIgnoreCase) Then
+                    MsgBox("Input data has not been saved." & Chr(13) & ex.Message, MsgBoxStyle.OkOnly, "TFS TESTS warning message")
+                End If
             End If
+            InputDataChecked = False
             LoadINputDataButton.Visible = True
             SaveInputDataButton.Visible = True
             StartButton.Visible = True

@@ -123,6 +123,11 @@ Namespace TFSLFTests
                        Assert.Equal({"1", "Tina", f.ToneFrequencyTextBox.Text, f.SignalLevelInLeftEarTextBox.Text, f.SignalLevelInRightEarTextBox.Text,
                                      f.StimulusDurationTextBox.Text, f.ISITextBox.Text}, lines.Take(7).ToArray())
                        Assert.Equal("End", lines(8))
+                       File.WriteAllText(Path.Combine(dir, "TFS_LF", "Input_data", "Cleo"), "")   ' a file where Cleo's folder would go
+                       Enter(f.SubjectTextBox, "Cleo")
+                       f.StartButton.PerformClick()
+                       Assert.StartsWith("Input data has not been saved", UI.Messages.Last())
+                       Assert.Null(OpenForm(Of Global.TFS_TESTS.BIN_ResponseBox)())
                    End Sub)
         End Sub
 
