@@ -245,6 +245,7 @@ Partial Public Class BIN_MAIN
         ' There are 15 slots for the longest layout. Unused trailing slots stay Nothing and are
         ' written as empty lines, which the loader takes as the end of data.
         Dim input(0 To 14) As String ' :tablica na dane z wejscia
+        Try
         Directory.SetCurrentDirectory(InitialChoiceIA.ApplicationRootDirectory)
 
         If Not System.IO.Directory.Exists("Input_data") Then  ' czy trzeba tworzyc folder
@@ -260,7 +261,6 @@ Partial Public Class BIN_MAIN
         Directory.SetCurrentDirectory(Subject)
 
         ' perform parameter checking
-        Try
 
             ' A conversion failure in any field jumps to the Catch, so nothing is written.
             ToneFrequency = Convert.ToDouble(ToneFrequencyTextBox.Text)
@@ -354,7 +354,11 @@ Partial Public Class BIN_MAIN
                 If StartingPhaseShift = 0 Then
                     MsgBox("Starting phase shift should be higher than zero!", , Msg)
                 End If
+                If ToneFrequency >= 35 And StartingPhaseShift <> 0 Then
+                    MsgBox("Input data has not been saved." + vbCrLf + myException.Message, , Msg)
+                End If
             End If
+            InitialChoiceIA.DataHasBeenSaved = False
             LoadINputDataButton.Visible = True
             SaveInputDataButton.Visible = True
             StartButton.Visible = True

@@ -102,6 +102,13 @@ Namespace InterauralDifferencesTests
                        EnterRun(form, "IAsave", 0, 0, 0)
                        form.SaveInputDataButton.PerformClick()
                        Assert.True(InitialChoiceIA.DataHasBeenSaved)
+                       Dim blocker = Path.Combine(Root, "Input_data", "Cleo")   ' a file where Cleo's folder would go
+                       File.WriteAllText(blocker, "")
+                       UI.Enter(form.SubjectTextBox, "Cleo")
+                       form.SaveInputDataButton.PerformClick()
+                       File.Delete(blocker)
+                       Assert.False(InitialChoiceIA.DataHasBeenSaved)
+                       Assert.StartsWith("Input data has not been saved", UI.Messages.Last())
                        UI.Enter(form.SubjectTextBox, "ExampleILDsin")
                        form.SaveInputDataButton.PerformClick()
                        Assert.False(InitialChoiceIA.DataHasBeenSaved)
