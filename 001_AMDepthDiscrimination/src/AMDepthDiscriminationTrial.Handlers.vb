@@ -586,6 +586,10 @@ Partial Public Class AMDepthDiscriminationTrial
                     AMSteadyStateDurationTextBox.Text = ""
                     TransitionDurationTextBox.Text = ""
                     MsgBox("You have to specify steady state time", , MainStartup.Msg)
+                ElseIf AMSteadyStateDurationTextBox.Text <> "" Then
+                    ' A steady-state time that still fits gives a new transition time, as its own box does.
+                    MainStartup.TransitionDuration = Math.Round((1000 / MainStartup.AMModulationRate) / 2 - MainStartup.SteadyStateDuration, 1)
+                    TransitionDurationTextBox.Text = Convert.ToString(MainStartup.TransitionDuration)
                 End If
             End If
         Catch

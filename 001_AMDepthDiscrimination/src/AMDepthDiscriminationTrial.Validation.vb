@@ -63,7 +63,7 @@ Partial Public Class AMDepthDiscriminationTrial
                 MainStartup.MaxLineAMModulationDepth = Convert.ToDouble(MainStartup.MaxLineAMModulationDepth)
 
             End With
-            MainStartup.SteadyStateDuration = Convert.ToDouble(MainStartup.SteadyStateDuration)
+            MainStartup.SteadyStateDuration = Convert.ToDouble(AMSteadyStateDurationTextBox.Text)
             MainStartup.SignalLevelRoving = Convert.ToDouble(RLRTextBox.Text)
 
             MainStartup.Method = MethodComboBox.Text

@@ -73,6 +73,23 @@ Namespace AMDepthDiscriminationTests
             Assert.StartsWith("Base-line AM depth must be smaller", Messages(2))
         End Sub
 
+        ''' <summary>A new AM rate gives the transition time that goes with the steady-state time, and a rate whose half period
+        ''' the steady-state time no longer fits leaves a set-up that validation refuses.</summary>
+        <Fact>
+        Public Sub TransitionFollowsTheRate()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Ann")
+                    Enter(form.AMModulationRateTextBox, "20")
+                    Assert.Equal(5.0, MainStartup.TransitionDuration)
+                    Assert.Equal("5", form.TransitionDurationTextBox.Text)
+                    Assert.True(form.InputDataValidation())
+                    Enter(form.AMModulationRateTextBox, "40")
+                    Assert.Equal("", form.AMSteadyStateDurationTextBox.Text)
+                    Assert.False(form.InputDataValidation())
+                End Sub)
+        End Sub
+
         ''' <summary>A level above the tone's (100 dB) or the noise band's (88 dB) limit is refused and the
         ''' level entered before it kept.</summary>
         <Fact>
