@@ -26,6 +26,10 @@ Partial Public Class FMDepthDiscriminationTrial
                     FMSteadyStateDurationTextBox.Text = ""
                     FMTrasitionDurationTextBox.Text = ""
                     MsgBox("You have to specify steady state time", , MainStartup.Msg)
+                ElseIf FMSteadyStateDurationTextBox.Text <> "" Then
+                    ' A steady-state time that still fits gives a new transition time, as its own box does.
+                    MainStartup.FMTransitionDuration = 1000 / MainStartup.FMModulationRate / 2 - MainStartup.FMSteadyStateDuration
+                    FMTrasitionDurationTextBox.Text = Convert.ToString(Math.Round(MainStartup.FMTransitionDuration, 1))
                 End If
             End If
         Catch

@@ -63,6 +63,18 @@ Namespace FMDepthDiscriminationTests
             Assert.Equal({"Baseline FM deviation must be smaller than the highest FM deviation"}, Messages.ToArray())
         End Sub
 
+        ''' <summary>A new FM rate gives the transition time that goes with the steady-state time.</summary>
+        <Fact>
+        Public Sub TransitionFollowsTheRate()
+            Run(Sub()
+                    Dim form = Setup()
+                    Fill(form, "Bob")
+                    Enter(form.FMModulationRateTextBox, "20")
+                    Assert.Equal(5.0, MainStartup.FMTransitionDuration)
+                    Assert.Equal("5", form.FMTrasitionDurationTextBox.Text)
+                End Sub)
+        End Sub
+
         <Fact>
         Public Sub SaveWritesTheInputFileAndLoadReadsTheExample()
             Dim saved As String = Path.Combine(AppRoot, "Input_data", "Bob", "Bob.in")
